@@ -1,0 +1,5 @@
+Imports Autodesk.AutoCAD.DatabaseServices
+Imports Autodesk.AutoCAD.EditorInput
+Partial Public NotInheritable Class ezCollection
+
+End Class
