@@ -56,3 +56,13 @@ Namespace My
         End Property
     End Class
 End Namespace
+
+Namespace My
+    Friend Module MySettingsProperty
+        Friend ReadOnly Property Settings() As Global.PartialCUI.My.MySettings
+            Get
+                Return Global.PartialCUI.My.MySettings.Default
+            End Get
+        End Property
+    End Module
+End Namespace

@@ -44,3 +44,13 @@ Namespace My
         End Property
     End Class
 End Namespace
+
+Namespace My
+    Friend Module MySettingsProperty
+        Friend ReadOnly Property Settings() As Global.ConvertRTF.My.MySettings
+            Get
+                Return Global.ConvertRTF.My.MySettings.Default
+            End Get
+        End Property
+    End Module
+End Namespace
