@@ -3,7 +3,7 @@ Imports Autodesk.AutoCAD.ApplicationServices
 Imports Xunit
 
 Public Class PartialCUITests
-    Private ReadOnly menuPath As String = Path.Combine(Path.GetDirectoryName(GetType(PartialCUI.AdskMyTimerClass).Assembly.Location), "menu\ac_AutoWall.cuix")
+    Private ReadOnly menuPath As String = Path.GetDirectoryName(GetType(PartialCUI.AdskMyTimerClass).Assembly.Location) & "\menu\ac_AutoWall.cuix"
 
     Private Function Listed() As Boolean
         Return StandIn.Host.MainMenu().PartialCuiFiles.Contains(menuPath)
@@ -15,7 +15,7 @@ Public Class PartialCUITests
         StandIn.Host.Load(GetType(PartialCUI.AdskMyTimerClass).Assembly)
         StandIn.Host.Pump(1500)
         StandIn.Host.Run()
-        Assert.True(Listed())
+        Assert.True(Listed(), StandIn.Host.Output.ToString())
         Assert.Equal(1S, Application.GetSystemVariable("FILEDIA"))
 
         ' A second start sees the menu listed and queues nothing.

@@ -144,6 +144,8 @@ Public Class AdskMyTimerClass
                 While AutoCAD.ApplicationServices.Application.GetSystemVariable("FILEDIA") = 0
                     AutoCAD.ApplicationServices.Application.SetSystemVariable("FILEDIA", 1)
                 End While
+                ' The menu is reloaded once it is unloaded.
+                BuildMenuCUI()
 
             End If
 
