@@ -6,7 +6,8 @@ Namespace Autodesk.AutoCAD.ApplicationServices.Core
 
     Public Class Application
         Private Shared ReadOnly sysVars As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
-            {"FILEDIA", CShort(1)}, {"CMDECHO", CShort(1)}, {"OSMODE", CShort(0)}, {"CLAYER", "0"},
+            {"FILEDIA", CShort(1)}, {"CMDECHO", CShort(1)}, {"OSMODE", CShort(0)}, {"CLAYER", "0"}, {"DIMSTYLE", "Standard"}, {"BACKGROUNDPLOT", CShort(2)}, {"TILEMODE", CShort(1)},
+            {"DIMBLK", ""}, {"VIEWTWIST", 0.0}, {"DWGNAME", "Drawing1.dwg"}, {"DWGPREFIX", IO.Path.GetTempPath()},
             {"MENUNAME", IO.Path.Combine(IO.Path.GetTempPath(), "standin-cad", "acad")}}
 
         Public Shared ReadOnly Property Version As New Version(24, 0)
@@ -22,6 +23,11 @@ Namespace Autodesk.AutoCAD.ApplicationServices.Core
             Dim old As Object = GetSystemVariable(name)
             If TypeOf old Is Short AndAlso Not TypeOf value Is String Then value = CShort(value)
             sysVars(name) = value
+        End Sub
+
+        ''' <summary>A modal message box, as the host shows it.</summary>
+        Public Shared Sub ShowAlertDialog(message As String)
+            Windows.Forms.MessageBox.Show(message)
         End Sub
     End Class
 
@@ -50,6 +56,13 @@ Namespace Autodesk.AutoCAD.ApplicationServices
     Partial Public Class Document
         Public ReadOnly Property Editor As Editor
         Public Property Database As Database
+        Public Property Name As String = "Drawing1.dwg"
+
+        Public ReadOnly Property TransactionManager As TransactionManager
+            Get
+                Return Database.TransactionManager
+            End Get
+        End Property
 
         Public Event CommandWillStart As CommandEventHandler
         Public Event CommandEnded As CommandEventHandler

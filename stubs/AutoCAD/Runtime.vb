@@ -80,6 +80,13 @@ Namespace Autodesk.AutoCAD.Runtime
         DuplicateRecordName = 100
         NotImplementedYet = 125
         InvalidKey = 130
+        WrongObjectType = 6
+        OutOfRange = 29
+        AmbiguousOutput = 175
+        HatchTooDense = 372
+        CannotBeErasedByCaller = 20072
+        FileNotFound = 84
+        InvalidExtents = 128
     End Enum
 
     ''' <summary>The host's error: Message is the error-status name ("eBrokenHandle").</summary>
