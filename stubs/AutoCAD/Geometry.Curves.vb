@@ -590,10 +590,10 @@ Namespace Autodesk.AutoCAD.Geometry
         Inherits Curve3d
         Private _curves As Curve3d()
         Public Sub New(curves As Curve3d())
-            _curves = CType(curves.Clone(), Curve3d())
+            _curves = curves.Select(Function(x) DirectCast(x.Clone(), Curve3d)).ToArray()
         End Sub
         Public Function GetCurves() As Curve3d()
-            Return CType(_curves.Clone(), Curve3d())
+            Return _curves.Select(Function(x) DirectCast(x.Clone(), Curve3d)).ToArray()
         End Function
         Public Overrides Function GetInterval() As Interval
             Return New Interval(0, _curves.Length)

@@ -241,6 +241,11 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return If(i = 0, _x, If(i = 1, _y, _z))
             End Get
         End Property
+        Public ReadOnly Property Coordinate(i As Integer) As Double
+            Get
+                Return Item(i)
+            End Get
+        End Property
         Public Shared ReadOnly Property Origin As Point3d
             Get
                 Return New Point3d(0, 0, 0)
