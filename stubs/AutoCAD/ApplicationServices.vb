@@ -27,7 +27,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices.Core
 
         ''' <summary>A modal message box, as the host shows it.</summary>
         Public Shared Sub ShowAlertDialog(message As String)
-            Windows.Forms.MessageBox.Show(message)
+            System.Windows.Forms.MessageBox.Show(message)
         End Sub
     End Class
 
@@ -51,6 +51,13 @@ Namespace Autodesk.AutoCAD.ApplicationServices
 
     Partial Public Class DocumentCollection
         Public Property MdiActiveDocument As New Document()
+
+        ''' <summary>The host has one drawing open.</summary>
+        Public ReadOnly Property Count As Integer
+            Get
+                Return 1
+            End Get
+        End Property
     End Class
 
     Partial Public Class Document

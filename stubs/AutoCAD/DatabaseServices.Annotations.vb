@@ -104,7 +104,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         ''' <summary>The contents without formatting codes.</summary>
         Public ReadOnly Property Text As String
             Get
-                Dim t = Text.RegularExpressions.Regex.Replace(Contents, "\\[A-Za-z][^;\\{}]*;|[{}]", "")
+                Dim t = System.Text.RegularExpressions.Regex.Replace(Contents, "\\[A-Za-z][^;\\{}]*;|[{}]", "")
                 Return t.Replace("\P", vbLf)
             End Get
         End Property
@@ -300,10 +300,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Ignore = 2
     End Enum
 
-    Public Class DoubleCollection
-        Inherits List(Of Double)
-    End Class
-
     Public Class BulgeVertex
         Public Property Vertex As Point2d
         Public Property Bulge As Double
@@ -354,8 +350,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         ''' <summary>A boundary made of the curves the ids name (a single polyline keeps its vertices).</summary>
         Public Sub AppendLoop(loopType As HatchLoopTypes, dbObjIds As ObjectIdCollection)
             Dim lp As New HatchLoop(loopType)
-            For Each id In dbObjIds
-                Dim c = TryCast(id.Open(False), Curve)
+            For Each oid In dbObjIds
+                Dim c = TryCast(oid.Open(False), Curve)
                 If c Is Nothing Then Throw New Runtime.Exception(ErrorStatus.InvalidInput)
                 lp.Pieces.AddRange(c.Pieces())
                 Dim pl = TryCast(c, Polyline)

@@ -58,9 +58,9 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Register(table)
                 tables(t) = table
             Next
-            For Each d In {"ACAD_LAYOUT", "ACAD_PLOTSETTINGS", "ACAD_GROUP", "ACAD_MATERIAL", "ACAD_MLINESTYLE", "ACAD_PLOTSTYLENAME", "ACAD_TABLESTYLE", "ACAD_VISUALSTYLE"}
-                dicts(d) = New DBDictionary()
-                named.SetAt(d, dicts(d))
+            For Each key In {"ACAD_LAYOUT", "ACAD_PLOTSETTINGS", "ACAD_GROUP", "ACAD_MATERIAL", "ACAD_MLINESTYLE", "ACAD_PLOTSTYLENAME", "ACAD_TABLESTYLE", "ACAD_VISUALSTYLE"}
+                dicts(key) = New DBDictionary()
+                named.SetAt(key, dicts(key))
             Next
             Clayer = Table("Layer").Add(New LayerTableRecord() With {.Name = "0"})
             Table("Block").Add(New BlockTableRecord() With {.Name = BlockTableRecord.ModelSpace})

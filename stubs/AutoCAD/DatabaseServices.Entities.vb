@@ -52,24 +52,24 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Property Linetype As String = "ByLayer"
         Public Property PlotStyleName As String = "ByLayer"
 
-        Private ReadOnly Property Db As Database
+        Private ReadOnly Property OwnDb As Database
             Get
                 Return If(Database, HostApplicationServices.WorkingDatabase)
             End Get
         End Property
 
         Friend Function LayerRecord() As LayerTableRecord
-            Dim table = Db.Table("Layer")
+            Dim table = OwnDb.Table("Layer")
             Return DirectCast(If(table.Find(If(layerName, "0")), table.Find("0")), LayerTableRecord)
         End Function
 
         ''' <summary>The layer's name; setting a layer the drawing lacks throws eKeyNotFound.</summary>
         Public Property Layer As String
             Get
-                Return If(layerName, DirectCast(Db.Clayer.Obj, LayerTableRecord).Name)
+                Return If(layerName, DirectCast(OwnDb.Clayer.Obj, LayerTableRecord).Name)
             End Get
             Set(value As String)
-                Dim r = Db.Table("Layer").Find(value)
+                Dim r = OwnDb.Table("Layer").Find(value)
                 If r Is Nothing Then Throw New Runtime.Exception(ErrorStatus.KeyNotFound)
                 layerName = r.Name
             End Set
@@ -102,7 +102,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Property
 
         Public Sub SetDatabaseDefaults()
-            SetDatabaseDefaults(Db)
+            SetDatabaseDefaults(OwnDb)
         End Sub
 
         Public Sub SetDatabaseDefaults(database As Database)
@@ -164,6 +164,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             End Get
         End Property
 
+        ''' <summary>The markers are Long in a 64-bit process and Integer in a 32-bit one (the code finds them by
+        ''' reflection); IntPtr markers come through 001's PlatformCompatibilityExtensionMethods.</summary>
         Public Sub IntersectWith(entityPointer As Entity, intersectType As Intersect, points As Point3dCollection, thisGraphicSystemMarker As Long, otherGraphicSystemMarker As Long)
             For Each p In Intersections(Me, entityPointer, intersectType)
                 points.Add(p)
@@ -176,12 +178,12 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Next
         End Sub
 
-        Public Sub IntersectWith(entityPointer As Entity, intersectType As Intersect, points As Point3dCollection, thisGraphicSystemMarker As IntPtr, otherGraphicSystemMarker As IntPtr)
-            IntersectWith(entityPointer, intersectType, points, thisGraphicSystemMarker.ToInt64(), otherGraphicSystemMarker.ToInt64())
+        Public Sub IntersectWith(entityPointer As Entity, intersectType As Intersect, points As Point3dCollection, thisGraphicSystemMarker As Integer, otherGraphicSystemMarker As Integer)
+            IntersectWith(entityPointer, intersectType, points, CLng(thisGraphicSystemMarker), CLng(otherGraphicSystemMarker))
         End Sub
 
-        Public Sub IntersectWith(entityPointer As Entity, intersectType As Intersect, projectionPlane As Plane, points As Point3dCollection, thisGraphicSystemMarker As IntPtr, otherGraphicSystemMarker As IntPtr)
-            IntersectWith(entityPointer, intersectType, projectionPlane, points, thisGraphicSystemMarker.ToInt64(), otherGraphicSystemMarker.ToInt64())
+        Public Sub IntersectWith(entityPointer As Entity, intersectType As Intersect, projectionPlane As Plane, points As Point3dCollection, thisGraphicSystemMarker As Integer, otherGraphicSystemMarker As Integer)
+            IntersectWith(entityPointer, intersectType, projectionPlane, points, CLng(thisGraphicSystemMarker), CLng(otherGraphicSystemMarker))
         End Sub
 
         ''' <summary>Crossings in plan of two outlines; an extended Line is endless, an extended Arc a full circle.</summary>

@@ -205,7 +205,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
 
         ''' <summary>The size in millimetres (or pixels) that a medium's name gives: "..._(210.00_x_297.00_MM)".</summary>
         Friend Shared Function MediaSize(media As String) As (Double, Double)
-            Dim m = Text.RegularExpressions.Regex.Match(If(media, ""), "\(([\d.]+)_x_([\d.]+)_(\w+)\)")
+            Dim m = System.Text.RegularExpressions.Regex.Match(If(media, ""), "\(([\d.]+)_x_([\d.]+)_(\w+)\)")
             If Not m.Success Then Return (0, 0)
             Dim f = If(m.Groups(3).Value.StartsWith("Inch"), 25.4, 1.0)
             Return (Double.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture) * f, Double.Parse(m.Groups(2).Value, Globalization.CultureInfo.InvariantCulture) * f)

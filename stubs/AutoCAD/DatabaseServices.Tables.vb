@@ -166,7 +166,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Sub SetShapeRotationAt(index As Integer, value As Double)
         End Sub
         Public Sub SetTextAt(index As Integer, value As String)
-            Dashes(index) = Dashes.GetValueOrDefault(index) & "[" & value & "]"
+            Dashes(index) = If(Dashes.ContainsKey(index), Dashes(index), "") & "[" & value & "]"
         End Sub
     End Class
 

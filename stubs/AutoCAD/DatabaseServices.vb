@@ -301,21 +301,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Sub
     End Class
 
-    Public Structure Extents3d
-        Public ReadOnly Property MinPoint As Point3d
-        Public ReadOnly Property MaxPoint As Point3d
-        Public Sub New(min As Point3d, max As Point3d)
-            MinPoint = min : MaxPoint = max
-        End Sub
-        Public Sub AddPoint(p As Point3d)
-            _MinPoint = New Point3d(Math.Min(MinPoint.X, p.X), Math.Min(MinPoint.Y, p.Y), Math.Min(MinPoint.Z, p.Z))
-            _MaxPoint = New Point3d(Math.Max(MaxPoint.X, p.X), Math.Max(MaxPoint.Y, p.Y), Math.Max(MaxPoint.Z, p.Z))
-        End Sub
-        Public Sub AddExtents(e As Extents3d)
-            AddPoint(e.MinPoint) : AddPoint(e.MaxPoint)
-        End Sub
-    End Structure
-
     Public Structure Extents2d
         Public ReadOnly Property MinPoint As Point2d
         Public ReadOnly Property MaxPoint As Point2d

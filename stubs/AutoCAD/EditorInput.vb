@@ -229,7 +229,7 @@ Namespace Autodesk.AutoCAD.EditorInput
             Select Case op
                 Case "OR" : Return results.Any(Function(r) r)
                 Case "NOT" : Return Not results.All(Function(r) r)
-                Case "XOR" : Return results.Count(Function(r) r) = 1
+                Case "XOR" : Return results.Where(Function(r) r).Count() = 1
                 Case Else : Return results.All(Function(r) r)
             End Select
         End Function
@@ -250,8 +250,8 @@ Namespace Autodesk.AutoCAD.EditorInput
             For Each alt In pattern.Split(","c)
                 Dim negate = alt.StartsWith("~")
                 If negate Then alt = alt.Substring(1)
-                Dim rx = "^" & Text.RegularExpressions.Regex.Escape(alt).Replace("\*", ".*").Replace("\?", ".").Replace("\#", "[0-9]").Replace("@", "[A-Za-z]").Replace("\[", "[").Replace("\]", "]").Replace("[~", "[^") & "$"
-                If Text.RegularExpressions.Regex.IsMatch(If(text, ""), rx, Text.RegularExpressions.RegexOptions.IgnoreCase) Xor negate Then Return True
+                Dim rx = "^" & System.Text.RegularExpressions.Regex.Escape(alt).Replace("\*", ".*").Replace("\?", ".").Replace("\#", "[0-9]").Replace("@", "[A-Za-z]").Replace("\[", "[").Replace("\]", "]").Replace("[~", "[^") & "$"
+                If System.Text.RegularExpressions.Regex.IsMatch(If(text, ""), rx, System.Text.RegularExpressions.RegexOptions.IgnoreCase) Xor negate Then Return True
             Next
             Return False
         End Function
@@ -504,7 +504,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
 
     Public Enum DxfCode
         Invalid = -9999
-        Operator = -4
+        [Operator] = -4
         Start = 0
         Text = 1
         BlockName = 2
