@@ -160,7 +160,16 @@ Public Class Commands1
 
     <CommandMethod("MoveCircle")>
     Public Sub MoveCircle()
-
+        Dim promptOp As New PromptEntityOptions(vbLf & "Select a circle:")
+        promptOp.SetRejectMessage(vbLf & "Only a circle may be selected.")
+        promptOp.AddAllowedClass(GetType(Circle), True)
+        Dim us As PromptEntityResult = Util.AcadEditor.GetEntity(promptOp)
+        If us.Status <> PromptStatus.OK Then Exit Sub
+        Dim ptBase As PromptPointResult = Util.AcadEditor.GetPoint(vbLf & "Base point:")
+        If ptBase.Status <> PromptStatus.OK Then Exit Sub
+        Dim ptDest As PromptPointResult = Util.AcadEditor.GetPoint(vbLf & "Destination point:")
+        If ptDest.Status <> PromptStatus.OK Then Exit Sub
+        EntityModify.Move(us.ObjectId, ptBase.Value, ptDest.Value)
     End Sub
 
     <CommandMethod("GetEnts")>

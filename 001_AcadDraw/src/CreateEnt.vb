@@ -370,12 +370,6 @@ Public Class CreateEnt
 
                     ids.Add(idRegion)
                 Next
-            Else
-                For index As Integer = 0 To regions.Count - 1 Step 1
-                    regions(index) = Nothing
-                Next
-
-                regions.Clear()
             End If
         End Using
 
@@ -414,7 +408,7 @@ Public Class CreateEnt
             .Normal = Vector3d.ZAxis
             .Elevation = 0.0
             .Associative = bAssociative
-            .PlotStyleName = patName
+            .SetHatchPattern(HatchPatternType.PreDefined, patName)
             ' The boundary loop must be appended before EvaluateHatch computes the fill.
             .AppendLoop(HatchLoopTypes.External, objIds)
             .EvaluateHatch(True)

@@ -86,16 +86,16 @@ Partial Public Class MakeEntities
 
 #Region "Create Block Exist"
 	'Create Block Exist
-	Public Shared Function BlockExistInsert(blockname As String, x As Double, y As Double, z As Double) As ObjectId
+	Public Shared Function BlockExistInsert(blockname As String, x As Double, y As Double, Optional z As Double = 0) As ObjectId
 		Dim inspt As New Point3d(x, y, z)
 		Dim s3d As New Scale3d(1.0, 1.0, 1.0)
-		BlockExistInsert(blockname, inspt, s3d, 0.0, "0")
+		Return BlockExistInsert(blockname, inspt, s3d, 0.0, "0")
 	End Function
 
 	Public Shared Function BlockExistInsert(blockname As String, x As Double, y As Double, z As Double, rot As Double, la As String) As ObjectId
 		Dim inspt As New Point3d(x, y, z)
 		Dim s3d As New Scale3d(1.0, 1.0, 1.0)
-		BlockExistInsert(blockname, inspt, s3d, rot, la)
+		Return BlockExistInsert(blockname, inspt, s3d, rot, la)
 	End Function
 
 	Public Shared Function BlockExistInsert(blockname As String, insPt As Point3d) As ObjectId
@@ -123,6 +123,7 @@ Partial Public Class MakeEntities
 						bRef.ScaleFactors = s3d
 						' Rotation is in radians.
 						bRef.Rotation = rot
+						bRef.Layer = la
 
 						' This overload always adds the reference to model space, whatever space
 						' is current.

@@ -350,7 +350,7 @@ Partial Public Class MakeEntities
     ''' fg is set to 0 when building the vertices or setting properties throws. In that case no
     ''' entity is added and the default ObjectId is returned.
     ''' </summary>
-    Public Shared Function DrawPLine(pts As Point2dCollection, la As String, co As Integer, CLOSED As Boolean, ByRef fg As Integer, Optional elevation As Double = 0) As ObjectId
+    Public Shared Function DrawPLine(pts As Point2dCollection, la As String, Optional co As Integer = 0, Optional CLOSED As Boolean = False, Optional ByRef fg As Integer = 0, Optional elevation As Double = 0) As ObjectId
         '---create Pline---
         Dim pv As New Polyline(pts.Count)
         Try

@@ -50,15 +50,16 @@ Partial Public Class MakeEntities
                     Case 0
                         Dim ent As RotatedDimension
 
+                        ' Keeps the first style's record so the next pass can copy from it.
+                        dsd = dimnstylerec
                         Try
-                            ' Assigning a non-dimension entity throws here and is caught, leaving
-                            ' oData as Nothing.
+                            ' Assigning a non-dimension entity throws here and is caught; the
+                            ' running drawing values are then used.
                             ent = dimAnon
                             oData = ent.GetDimstyleData()
-                            ' Keeps the first style's record so the next pass can copy from it.
-                            dsd = dimnstylerec
                         Catch
                             '  this is not a dimension
+                            oData = db.GetDimstyleData()
                         End Try
 
                     Case 1
@@ -85,7 +86,7 @@ Partial Public Class MakeEntities
     Sub DrawAlignedDim(ByVal pt1 As Point3d, ByVal pt2 As Point3d, ByVal pt As Point3d, ByVal la As String, ByVal style As Integer, Optional ByVal txt As String = "")
         DrawAlignedDim(pt1.X, pt1.Y, pt2.X, pt2.Y, pt.X, pt.Y, la, style, txt)
     End Sub
-    Shared Function DrawAlignedDim(ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal x As Double, ByVal y As Double, ByVal la As String, ByVal style As Integer, Optional ByVal txt As String = "")
+    Shared Function DrawAlignedDim(ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal x As Double, ByVal y As Double, ByVal la As String, Optional ByVal style As Integer = 0, Optional ByVal txt As String = "")
         Dim Ed As Editor = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Editor
         Dim db As Database = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
 
@@ -336,7 +337,7 @@ Partial Public Class MakeEntities
         myT.Dispose()
         tm.Dispose()
     End Function
-    Shared Sub DrawHatch(selId As ObjectId, ByVal sHatchPatternType As String, ByVal PatternScale As Single, ByVal color As Integer, la As String)
+    Shared Sub DrawHatch(selId As ObjectId, ByVal sHatchPatternType As String, ByVal PatternScale As Single, Optional ByVal color As Integer = 0, Optional la As String = "0")
         Dim db As Database = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
         Dim tm As Autodesk.AutoCAD.DatabaseServices.TransactionManager = db.TransactionManager
         Dim myT As Transaction = tm.StartTransaction()

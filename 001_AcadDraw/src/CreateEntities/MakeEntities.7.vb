@@ -116,7 +116,6 @@ Partial Public Class MakeEntities
             '
             newHatch.SetDatabaseDefaults()
 
-            ent.Dispose()
             newHatch.HatchStyle = HatchStyle.Normal
 
             ' Solid hatch pattern
@@ -132,6 +131,7 @@ Partial Public Class MakeEntities
             ' Give the hatch the layer of the selected Entity
             '
             newHatch.Layer = ent.Layer
+            ent.Dispose()
 
             ' hid is set only when the append gives a valid id. If it stays Null, the second
             ' transaction is skipped.
