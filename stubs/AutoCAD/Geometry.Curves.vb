@@ -3,27 +3,6 @@
 ' members the parts call, with real evaluation.
 Namespace Autodesk.AutoCAD.Geometry
 
-    Partial Public Class Interval
-        Public Sub New(lowerBound As Double, upperBound As Double)
-            Me.LowerBound = lowerBound : Me.UpperBound = upperBound
-        End Sub
-        Public ReadOnly Property LowerBound As Double
-        Public ReadOnly Property UpperBound As Double
-        Public ReadOnly Property Length As Double
-            Get
-                Return UpperBound - LowerBound
-            End Get
-        End Property
-    End Class
-
-    Partial Public Class PointOnCurve3d
-        Public Sub New(curve As Curve3d, parameter As Double)
-            Me.Curve = curve : Me.Parameter = parameter : Me.Point = curve.EvaluatePoint(parameter)
-        End Sub
-        Public ReadOnly Property Curve As Curve3d
-        Public ReadOnly Property Parameter As Double
-        Public ReadOnly Property Point As Point3d
-    End Class
 
     Partial Public MustInherit Class Entity3d
         Implements IDisposable, ICloneable
@@ -31,9 +10,6 @@ Namespace Autodesk.AutoCAD.Geometry
         Public MustOverride Function TransformBy(m As Matrix3d) As Entity3d
         Public Function TranslateBy(v As Vector3d) As Entity3d
             Return TransformBy(Matrix3d.Displacement(v))
-        End Function
-        Public Function RotateBy(angle As Double, axis As Vector3d, center As Point3d) As Entity3d
-            Return TransformBy(Matrix3d.Rotation(angle, axis, center))
         End Function
         Public Overridable Function Clone() As Object Implements ICloneable.Clone
             Return MemberwiseClone()
@@ -45,49 +21,21 @@ Namespace Autodesk.AutoCAD.Geometry
     ''' <summary>A parametric curve: EvaluatePoint over GetInterval; closest point and length by sampling unless a class knows better.</summary>
     Partial Public MustInherit Class Curve3d
         Inherits Entity3d
-        Public MustOverride Function EvaluatePoint(param As Double) As Point3d
-        Public MustOverride Function GetInterval() As Interval
+        Friend MustOverride Function EvaluatePoint(param As Double) As Point3d
+        Friend MustOverride ReadOnly Property StartParam As Double
+        Friend MustOverride ReadOnly Property EndParam As Double
         Public Overridable ReadOnly Property StartPoint As Point3d
             Get
-                Return EvaluatePoint(GetInterval().LowerBound)
+                Return EvaluatePoint(StartParam)
             End Get
         End Property
         Public Overridable ReadOnly Property EndPoint As Point3d
             Get
-                Return EvaluatePoint(GetInterval().UpperBound)
+                Return EvaluatePoint(EndParam)
             End Get
         End Property
         Public Overridable Function IsClosed() As Boolean
             Return StartPoint.IsEqualTo(EndPoint)
-        End Function
-        Protected Const Samples As Integer = 256
-        Public Overridable Function GetParameterOf(p As Point3d) As Double
-            Dim iv As Interval = GetInterval()
-            Dim h As Double = iv.Length / Samples, best As Double = iv.LowerBound, bd As Double = Double.MaxValue
-            For i As Integer = 0 To Samples
-                Dim t As Double = iv.LowerBound + i * h, d As Double = EvaluatePoint(t).DistanceTo(p)
-                If d < bd Then bd = d : best = t
-            Next
-            Dim a As Double = Math.Max(iv.LowerBound, best - h), b As Double = Math.Min(iv.UpperBound, best + h)
-            For k As Integer = 1 To 100
-                Dim m1 As Double = a + (b - a) / 3, m2 As Double = b - (b - a) / 3
-                If EvaluatePoint(m1).DistanceTo(p) < EvaluatePoint(m2).DistanceTo(p) Then b = m2 Else a = m1
-            Next
-            Return (a + b) / 2
-        End Function
-        Public Function GetClosestPointTo(p As Point3d) As PointOnCurve3d
-            Return New PointOnCurve3d(Me, GetParameterOf(p))
-        End Function
-        Public Overridable Function GetLength(fromParameter As Double, toParameter As Double) As Double
-            Dim s As Double = 0, q As Point3d = EvaluatePoint(fromParameter)
-            For i As Integer = 1 To Samples * 4
-                Dim n As Point3d = EvaluatePoint(fromParameter + (toParameter - fromParameter) * i / (Samples * 4))
-                s += q.DistanceTo(n) : q = n
-            Next
-            Return s
-        End Function
-        Public Function GetLength(fromParameter As Double, toParameter As Double, tolerance As Double) As Double
-            Return GetLength(fromParameter, toParameter)
         End Function
     End Class
 
@@ -97,32 +45,27 @@ Namespace Autodesk.AutoCAD.Geometry
         Protected _p As Point3d
         Protected _d As Vector3d
         Protected MustOverride ReadOnly Property Bounded As Boolean
-        Public ReadOnly Property PointOnLine As Point3d
-            Get
-                Return _p
-            End Get
-        End Property
         Public ReadOnly Property Direction As Vector3d
             Get
                 Return _d.GetNormal()
             End Get
         End Property
-        Public Overrides Function EvaluatePoint(param As Double) As Point3d
+        Friend Overrides Function EvaluatePoint(param As Double) As Point3d
             Return _p + _d * param
         End Function
-        Public Overrides Function GetInterval() As Interval
-            Return If(Bounded, New Interval(0, 1), New Interval(Double.MinValue, Double.MaxValue))
-        End Function
-        Public Overrides Function GetParameterOf(p As Point3d) As Double
-            Dim t As Double = _p.GetVectorTo(p).DotProduct(_d) / _d.LengthSqrd
-            Return If(Bounded, Math.Max(0, Math.Min(1, t)), t)
-        End Function
+        Friend Overrides ReadOnly Property StartParam As Double
+            Get
+                Return If(Bounded, 0, Double.MinValue)
+            End Get
+        End Property
+        Friend Overrides ReadOnly Property EndParam As Double
+            Get
+                Return If(Bounded, 1, Double.MaxValue)
+            End Get
+        End Property
         Public Overrides Function TransformBy(m As Matrix3d) As Entity3d
             _p = _p.TransformBy(m) : _d = _d.TransformBy(m)
             Return Me
-        End Function
-        Public Function IsParallelTo(other As LinearEntity3d) As Boolean
-            Return _d.IsParallelTo(other._d)
         End Function
         ''' <summary>The crossing point of the two lines (within reach of both if bounded), or Nothing.</summary>
         Public Function IntersectWith(other As LinearEntity3d) As Point3d()
@@ -187,19 +130,11 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return _p + _d
             End Get
         End Property
-        Public ReadOnly Property MidPoint As Point3d
-            Get
-                Return _p + _d * 0.5
-            End Get
-        End Property
         Public ReadOnly Property Length As Double
             Get
                 Return _d.Length
             End Get
         End Property
-        Public Overrides Function GetLength(fromParameter As Double, toParameter As Double) As Double
-            Return Math.Abs(toParameter - fromParameter) * _d.Length
-        End Function
         Public Overrides Function IsClosed() As Boolean
             Return False
         End Function
@@ -277,24 +212,21 @@ Namespace Autodesk.AutoCAD.Geometry
             End Get
         End Property
 
-        Public Overrides Function EvaluatePoint(param As Double) As Point3d
+        Friend Overrides Function EvaluatePoint(param As Double) As Point3d
             Return _c + _ref * (_r * Math.Cos(param)) + _n.CrossProduct(_ref) * (_r * Math.Sin(param))
         End Function
-        Public Overrides Function GetInterval() As Interval
-            Return New Interval(_sa, _ea)
-        End Function
+        Friend Overrides ReadOnly Property StartParam As Double
+            Get
+                Return _sa
+            End Get
+        End Property
+        Friend Overrides ReadOnly Property EndParam As Double
+            Get
+                Return _ea
+            End Get
+        End Property
         Public Overrides Function IsClosed() As Boolean
             Return _ea - _sa >= 2 * Math.PI - 0.000000000001
-        End Function
-        Public Overrides Function GetParameterOf(p As Point3d) As Double
-            Dim a As Double = AngleOf(p)
-            While a < _sa : a += 2 * Math.PI : End While
-            If a <= _ea OrElse IsClosed() Then Return a
-            Dim aPrev As Double = a - 2 * Math.PI
-            Return If(Math.Abs(aPrev - _sa) < Math.Abs(a - _ea), _sa, _ea)
-        End Function
-        Public Overrides Function GetLength(fromParameter As Double, toParameter As Double) As Double
-            Return Math.Abs(toParameter - fromParameter) * _r
         End Function
         Public Overrides Function TransformBy(m As Matrix3d) As Entity3d
             Dim u As Vector3d = _ref.TransformBy(m), v As Vector3d = _n.CrossProduct(_ref).TransformBy(m)
@@ -361,12 +293,19 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return _ea
             End Get
         End Property
-        Public Overrides Function EvaluatePoint(param As Double) As Point3d
+        Friend Overrides Function EvaluatePoint(param As Double) As Point3d
             Return _c + _maj * (_rMaj * Math.Cos(param)) + _min * (_rMin * Math.Sin(param))
         End Function
-        Public Overrides Function GetInterval() As Interval
-            Return New Interval(_sa, _ea)
-        End Function
+        Friend Overrides ReadOnly Property StartParam As Double
+            Get
+                Return _sa
+            End Get
+        End Property
+        Friend Overrides ReadOnly Property EndParam As Double
+            Get
+                Return _ea
+            End Get
+        End Property
         Public Overrides Function IsClosed() As Boolean
             Return _ea - _sa >= 2 * Math.PI - 0.000000000001
         End Function
@@ -429,12 +368,12 @@ Namespace Autodesk.AutoCAD.Geometry
             Next
         End Sub
 
-        Public ReadOnly Property Degree As Integer
+        Friend ReadOnly Property Degree As Integer
             Get
                 Return _deg
             End Get
         End Property
-        Public ReadOnly Property IsRational As Boolean
+        Friend ReadOnly Property IsRational As Boolean
             Get
                 Return _w IsNot Nothing
             End Get
@@ -444,20 +383,20 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return New KnotCollection(_knots.ToArray()) With {.Tolerance = _knotTol}
             End Get
         End Property
-        Public ReadOnly Property NumberOfControlPoints As Integer
+        Friend ReadOnly Property NumberOfControlPoints As Integer
             Get
                 Return _pts.Count
             End Get
         End Property
-        Public Function ControlPointAt(index As Integer) As Point3d
+        Friend Function ControlPointAt(index As Integer) As Point3d
             Return _pts(index)
         End Function
-        Public ReadOnly Property NumWeights As Integer
+        Friend ReadOnly Property NumWeights As Integer
             Get
                 Return If(_w Is Nothing, 0, _w.Count)
             End Get
         End Property
-        Public Function GetWeightAt(index As Integer) As Double
+        Friend Function GetWeightAt(index As Integer) As Double
             Return If(_w Is Nothing, 1.0, _w(index))
         End Function
         Public ReadOnly Property DefinitionData As NurbCurve3dData
@@ -468,11 +407,18 @@ Namespace Autodesk.AutoCAD.Geometry
             End Get
         End Property
 
-        Public Overrides Function GetInterval() As Interval
-            Return New Interval(_knots(_deg), _knots(_knots.Count - 1 - _deg))
-        End Function
+        Friend Overrides ReadOnly Property StartParam As Double
+            Get
+                Return _knots(_deg)
+            End Get
+        End Property
+        Friend Overrides ReadOnly Property EndParam As Double
+            Get
+                Return _knots(_knots.Count - 1 - _deg)
+            End Get
+        End Property
 
-        Public Overrides Function EvaluatePoint(param As Double) As Point3d
+        Friend Overrides Function EvaluatePoint(param As Double) As Point3d
             Dim p As Integer = _deg, n As Integer = _pts.Count - 1
             Dim t As Double = Math.Max(_knots(p), Math.Min(_knots(n + 1), param))
             Dim k As Integer = p
@@ -531,7 +477,7 @@ Namespace Autodesk.AutoCAD.Geometry
             If other._deg < _deg AndAlso other._deg = 1 Then other.ElevateLinear(_deg)
             If _deg < other._deg AndAlso _deg = 1 Then ElevateLinear(other._deg)
             If other._deg <> _deg Then Throw New ArgumentException("eInvalidInput")
-            If Not EndPoint.IsEqualTo(other.StartPoint, New Tolerance(0.000000001, 0.000001)) Then Throw New ArgumentException("eInvalidInput")
+            If EndPoint.DistanceTo(other.StartPoint) > 0.000001 Then Throw New ArgumentException("eInvalidInput")
             If _w IsNot Nothing OrElse other._w IsNot Nothing Then
                 Dim f As Double = GetWeightAt(_pts.Count - 1) / other.GetWeightAt(0)
                 Dim w As New List(Of Double)
@@ -564,10 +510,17 @@ Namespace Autodesk.AutoCAD.Geometry
         Public Function ControlPointAt(index As Integer) As Point3d
             Return _pts(index)
         End Function
-        Public Overrides Function GetInterval() As Interval
-            Return New Interval(0, Math.Max(0, _pts.Count - 1))
-        End Function
-        Public Overrides Function EvaluatePoint(param As Double) As Point3d
+        Friend Overrides ReadOnly Property StartParam As Double
+            Get
+                Return 0
+            End Get
+        End Property
+        Friend Overrides ReadOnly Property EndParam As Double
+            Get
+                Return Math.Max(0, _pts.Count - 1)
+            End Get
+        End Property
+        Friend Overrides Function EvaluatePoint(param As Double) As Point3d
             Dim i As Integer = CInt(Math.Max(0, Math.Min(_pts.Count - 2, Math.Floor(param))))
             If _pts.Count = 1 Then Return _pts(0)
             Return _pts(i) + _pts(i).GetVectorTo(_pts(i + 1)) * (param - i)
@@ -595,9 +548,16 @@ Namespace Autodesk.AutoCAD.Geometry
         Public Function GetCurves() As Curve3d()
             Return _curves.Select(Function(x) DirectCast(x.Clone(), Curve3d)).ToArray()
         End Function
-        Public Overrides Function GetInterval() As Interval
-            Return New Interval(0, _curves.Length)
-        End Function
+        Friend Overrides ReadOnly Property StartParam As Double
+            Get
+                Return 0
+            End Get
+        End Property
+        Friend Overrides ReadOnly Property EndParam As Double
+            Get
+                Return _curves.Length
+            End Get
+        End Property
         Public Overrides ReadOnly Property StartPoint As Point3d
             Get
                 Return _curves(0).StartPoint
@@ -608,10 +568,10 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return _curves(_curves.Length - 1).EndPoint
             End Get
         End Property
-        Public Overrides Function EvaluatePoint(param As Double) As Point3d
+        Friend Overrides Function EvaluatePoint(param As Double) As Point3d
             Dim i As Integer = CInt(Math.Max(0, Math.Min(_curves.Length - 1, Math.Floor(param))))
-            Dim iv As Interval = _curves(i).GetInterval()
-            Return _curves(i).EvaluatePoint(iv.LowerBound + iv.Length * (param - i))
+            Dim c As Curve3d = _curves(i)
+            Return c.EvaluatePoint(c.StartParam + (c.EndParam - c.StartParam) * (param - i))
         End Function
         Public Overrides Function TransformBy(m As Matrix3d) As Entity3d
             For Each c As Curve3d In _curves
@@ -662,21 +622,6 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return _e
             End Get
         End Property
-        Public ReadOnly Property Length As Double
-            Get
-                Return _s.GetDistanceTo(_e)
-            End Get
-        End Property
-        Public ReadOnly Property Direction As Vector2d
-            Get
-                Return _s.GetVectorTo(_e).GetNormal()
-            End Get
-        End Property
-        Public ReadOnly Property MidPoint As Point2d
-            Get
-                Return New Point2d((_s.X + _e.X) / 2, (_s.Y + _e.Y) / 2)
-            End Get
-        End Property
         Public Overrides Function IsClosed() As Boolean
             Return False
         End Function
@@ -693,14 +638,7 @@ Namespace Autodesk.AutoCAD.Geometry
         Private ReadOnly _ref As Vector2d
         Private ReadOnly _cw As Boolean
 
-        Public Sub New(center As Point2d, radius As Double)
-            Me.New(center, radius, 0, 2 * Math.PI, Vector2d.XAxis, False)
-        End Sub
 
-        Public Sub New(center As Point2d, radius As Double, startAngle As Double, endAngle As Double, referenceVector As Vector2d, isClockWise As Boolean)
-            _c = center : _r = radius : _sa = startAngle : _ea = endAngle : _ref = referenceVector.GetNormal() : _cw = isClockWise
-            If _ea < _sa Then _ea += 2 * Math.PI * Math.Ceiling((_sa - _ea) / (2 * Math.PI))
-        End Sub
 
         ''' <summary>The arc from startPoint through point to endPoint (reference vector +X).</summary>
         Public Sub New(startPoint As Point2d, point As Point2d, endPoint As Point2d)
@@ -750,7 +688,7 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return _cw
             End Get
         End Property
-        Public Function EvaluatePoint(param As Double) As Point2d
+        Friend Function EvaluatePoint(param As Double) As Point2d
             Return _c + _ref.RotateBy(If(_cw, -param, param)) * _r
         End Function
         Public Overrides ReadOnly Property StartPoint As Point2d
@@ -821,7 +759,7 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return _cw
             End Get
         End Property
-        Public Function EvaluatePoint(param As Double) As Point2d
+        Friend Function EvaluatePoint(param As Double) As Point2d
             Return _c + _maj * (_rMaj * Math.Cos(param)) + _min * (_rMin * Math.Sin(param))
         End Function
         Public Overrides ReadOnly Property StartPoint As Point2d

@@ -1,14 +1,11 @@
 ' Stand-in for the CAD host's geometry API: Autodesk.AutoCAD.Geometry (points, vectors, matrices,
-' planes, tolerances, extents, scale and the point/number collections), only the members the parts call.
+' planes, tolerances, scale and the point/number collections), only the members the parts call.
 Namespace Autodesk.AutoCAD.Geometry
 
     Partial Public Class Tolerance
         Public Property EqualPoint As Double = 0.0000000001
         Public Property EqualVector As Double = 0.000000000001
         Public Sub New()
-        End Sub
-        Public Sub New(equalVector As Double, equalPoint As Double)
-            Me.EqualVector = equalVector : Me.EqualPoint = equalPoint
         End Sub
         Public Shared Property [Global] As New Tolerance()
     End Class
@@ -17,9 +14,6 @@ Namespace Autodesk.AutoCAD.Geometry
         Private ReadOnly _x, _y As Double
         Public Sub New(x As Double, y As Double)
             _x = x : _y = y
-        End Sub
-        Public Sub New(xy As Double())
-            _x = xy(0) : _y = xy(1)
         End Sub
         Public ReadOnly Property X As Double
             Get
@@ -31,33 +25,19 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return _y
             End Get
         End Property
-        Default Public ReadOnly Property Item(i As Integer) As Double
-            Get
-                Return If(i = 0, _x, _y)
-            End Get
-        End Property
         Public Shared ReadOnly Property Origin As Point2d
             Get
                 Return New Point2d(0, 0)
             End Get
         End Property
-        Public Function ToArray() As Double()
-            Return {_x, _y}
-        End Function
         Public Function GetDistanceTo(p As Point2d) As Double
             Return Math.Sqrt((p.X - _x) ^ 2 + (p.Y - _y) ^ 2)
         End Function
         Public Function GetVectorTo(p As Point2d) As Vector2d
             Return New Vector2d(p.X - _x, p.Y - _y)
         End Function
-        Public Function GetAsVector() As Vector2d
-            Return New Vector2d(_x, _y)
-        End Function
         Public Function Add(v As Vector2d) As Point2d
             Return New Point2d(_x + v.X, _y + v.Y)
-        End Function
-        Public Function Subtract(v As Vector2d) As Point2d
-            Return New Point2d(_x - v.X, _y - v.Y)
         End Function
         Public Function TransformBy(m As Matrix2d) As Point2d
             Return m.Apply(_x, _y, 1)
@@ -66,16 +46,13 @@ Namespace Autodesk.AutoCAD.Geometry
             Return TransformBy(Matrix2d.Rotation(angle, center))
         End Function
         Public Function IsEqualTo(p As Point2d) As Boolean
-            Return IsEqualTo(p, Tolerance.Global)
-        End Function
-        Public Function IsEqualTo(p As Point2d, tol As Tolerance) As Boolean
-            Return GetDistanceTo(p) <= tol.EqualPoint
+            Return GetDistanceTo(p) <= Tolerance.Global.EqualPoint
         End Function
         Public Shared Operator +(p As Point2d, v As Vector2d) As Point2d
             Return p.Add(v)
         End Operator
         Public Shared Operator -(p As Point2d, v As Vector2d) As Point2d
-            Return p.Subtract(v)
+            Return New Point2d(p.X - v.X, p.Y - v.Y)
         End Operator
         Public Shared Operator -(p As Point2d, q As Point2d) As Vector2d
             Return q.GetVectorTo(p)
@@ -129,11 +106,6 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return New Vector2d(1, 0)
             End Get
         End Property
-        Public Shared ReadOnly Property YAxis As Vector2d
-            Get
-                Return New Vector2d(0, 1)
-            End Get
-        End Property
         Public ReadOnly Property Length As Double
             Get
                 Return Math.Sqrt(_x * _x + _y * _y)
@@ -150,24 +122,11 @@ Namespace Autodesk.AutoCAD.Geometry
             Dim l As Double = Length
             Return If(l = 0, Me, New Vector2d(_x / l, _y / l))
         End Function
-        Public Function DotProduct(v As Vector2d) As Double
-            Return _x * v.X + _y * v.Y
-        End Function
-        Public Function GetAngleTo(v As Vector2d) As Double
-            Return Math.Abs(Math.Atan2(_x * v.Y - _y * v.X, DotProduct(v)))
-        End Function
         Public Function Negate() As Vector2d
             Return New Vector2d(-_x, -_y)
         End Function
-        Public Function IsZeroLength() As Boolean
-            Return Length <= Tolerance.Global.EqualVector
-        End Function
         Public Function RotateBy(angle As Double) As Vector2d
             Return New Vector2d(_x * Math.Cos(angle) - _y * Math.Sin(angle), _x * Math.Sin(angle) + _y * Math.Cos(angle))
-        End Function
-        Public Function TransformBy(m As Matrix2d) As Vector2d
-            Dim p As Point2d = m.Apply(_x, _y, 0)
-            Return New Vector2d(p.X, p.Y)
         End Function
         Public Function IsEqualTo(v As Vector2d) As Boolean
             Return Math.Abs(_x - v.X) <= Tolerance.Global.EqualVector AndAlso Math.Abs(_y - v.Y) <= Tolerance.Global.EqualVector
@@ -212,9 +171,6 @@ Namespace Autodesk.AutoCAD.Geometry
         Public Sub New(x As Double, y As Double, z As Double)
             _x = x : _y = y : _z = z
         End Sub
-        Public Sub New(xyz As Double())
-            _x = xyz(0) : _y = xyz(1) : _z = If(xyz.Length > 2, xyz(2), 0)
-        End Sub
         ''' <summary>The point of the plane at plane coordinates p.</summary>
         Public Sub New(pln As Plane, p As Point2d)
             Me.New(0, 0, 0)
@@ -251,9 +207,6 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return New Point3d(0, 0, 0)
             End Get
         End Property
-        Public Function ToArray() As Double()
-            Return {_x, _y, _z}
-        End Function
         Public Function DistanceTo(p As Point3d) As Double
             Return GetVectorTo(p).Length
         End Function
@@ -266,58 +219,40 @@ Namespace Autodesk.AutoCAD.Geometry
         Public Function Add(v As Vector3d) As Point3d
             Return New Point3d(_x + v.X, _y + v.Y, _z + v.Z)
         End Function
-        Public Function Subtract(v As Vector3d) As Point3d
-            Return New Point3d(_x - v.X, _y - v.Y, _z - v.Z)
-        End Function
-        Public Function MultiplyBy(d As Double) As Point3d
-            Return New Point3d(_x * d, _y * d, _z * d)
-        End Function
-        Public Function DivideBy(d As Double) As Point3d
-            Return New Point3d(_x / d, _y / d, _z / d)
-        End Function
         Public Function TransformBy(m As Matrix3d) As Point3d
             Return m.Apply(_x, _y, _z, 1)
         End Function
         Public Function RotateBy(angle As Double, axis As Vector3d, center As Point3d) As Point3d
             Return TransformBy(Matrix3d.Rotation(angle, axis, center))
         End Function
-        Public Function ScaleBy(factor As Double, center As Point3d) As Point3d
-            Return TransformBy(Matrix3d.Scaling(factor, center))
-        End Function
         ''' <summary>Plane coordinates of the point's projection onto the plane.</summary>
         Public Function Convert2d(pln As Plane) As Point2d
             Dim v As Vector3d = pln.PointOnPlane.GetVectorTo(Me)
             Return New Point2d(v.DotProduct(pln.UAxis), v.DotProduct(pln.VAxis))
         End Function
-        Public Function OrthoProject(pln As Plane) As Point3d
-            Return New Point3d(pln, Convert2d(pln))
-        End Function
         Public Function IsEqualTo(p As Point3d) As Boolean
-            Return IsEqualTo(p, Tolerance.Global)
-        End Function
-        Public Function IsEqualTo(p As Point3d, tol As Tolerance) As Boolean
-            Return DistanceTo(p) <= tol.EqualPoint
+            Return DistanceTo(p) <= Tolerance.Global.EqualPoint
         End Function
         Public Shared Operator +(p As Point3d, v As Vector3d) As Point3d
             Return p.Add(v)
         End Operator
         Public Shared Operator -(p As Point3d, v As Vector3d) As Point3d
-            Return p.Subtract(v)
+            Return New Point3d(p.X - v.X, p.Y - v.Y, p.Z - v.Z)
         End Operator
         Public Shared Operator -(p As Point3d, q As Point3d) As Vector3d
             Return q.GetVectorTo(p)
         End Operator
         Public Shared Operator *(p As Point3d, d As Double) As Point3d
-            Return p.MultiplyBy(d)
+            Return New Point3d(p.X * d, p.Y * d, p.Z * d)
         End Operator
         Public Shared Operator *(d As Double, p As Point3d) As Point3d
-            Return p.MultiplyBy(d)
+            Return New Point3d(p.X * d, p.Y * d, p.Z * d)
         End Operator
         Public Shared Operator *(m As Matrix3d, p As Point3d) As Point3d
             Return p.TransformBy(m)
         End Operator
         Public Shared Operator /(p As Point3d, d As Double) As Point3d
-            Return p.DivideBy(d)
+            Return New Point3d(p.X / d, p.Y / d, p.Z / d)
         End Operator
         Public Shared Operator =(a As Point3d, b As Point3d) As Boolean
             Return a.IsEqualTo(b)
@@ -342,9 +277,6 @@ Namespace Autodesk.AutoCAD.Geometry
         Public Sub New(x As Double, y As Double, z As Double)
             _x = x : _y = y : _z = z
         End Sub
-        Public Sub New(xyz As Double())
-            _x = xyz(0) : _y = xyz(1) : _z = If(xyz.Length > 2, xyz(2), 0)
-        End Sub
         ''' <summary>The vector of the plane with plane components v.</summary>
         Public Sub New(pln As Plane, v As Vector2d)
             Me.New(0, 0, 0)
@@ -364,11 +296,6 @@ Namespace Autodesk.AutoCAD.Geometry
         Public ReadOnly Property Z As Double
             Get
                 Return _z
-            End Get
-        End Property
-        Default Public ReadOnly Property Item(i As Integer) As Double
-            Get
-                Return If(i = 0, _x, If(i = 1, _y, _z))
             End Get
         End Property
         Public Shared ReadOnly Property XAxis As Vector3d
@@ -391,20 +318,14 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return Math.Sqrt(_x * _x + _y * _y + _z * _z)
             End Get
         End Property
-        Public ReadOnly Property LengthSqrd As Double
+        Friend ReadOnly Property LengthSqrd As Double
             Get
                 Return _x * _x + _y * _y + _z * _z
             End Get
         End Property
-        Public Function ToArray() As Double()
-            Return {_x, _y, _z}
-        End Function
         Public Function GetNormal() As Vector3d
             Dim l As Double = Length
             Return If(l = 0, Me, Me / l)
-        End Function
-        Public Function GetNormal(tol As Tolerance) As Vector3d
-            Return GetNormal()
         End Function
         Public Function DotProduct(v As Vector3d) As Double
             Return _x * v.X + _y * v.Y + _z * v.Z
@@ -415,12 +336,6 @@ Namespace Autodesk.AutoCAD.Geometry
         ''' <summary>Unsigned angle to v, in [0, π].</summary>
         Public Function GetAngleTo(v As Vector3d) As Double
             Return Math.Atan2(CrossProduct(v).Length, DotProduct(v))
-        End Function
-        ''' <summary>Angle to v counterclockwise about the reference vector, in [0, 2π).</summary>
-        Public Function GetAngleTo(v As Vector3d, reference As Vector3d) As Double
-            Dim a As Double = GetAngleTo(v)
-            If CrossProduct(v).DotProduct(reference) < 0 Then a = 2 * Math.PI - a
-            Return If(a >= 2 * Math.PI, 0, a)
         End Function
         ''' <summary>Angle of the projection onto the plane, from the plane's U axis about its normal, in [0, 2π).</summary>
         Public Function AngleOnPlane(pln As Plane) As Double
@@ -436,55 +351,19 @@ Namespace Autodesk.AutoCAD.Geometry
             Return ZAxis.CrossProduct(n).GetNormal()
         End Function
         Public Function IsParallelTo(v As Vector3d) As Boolean
-            Return IsParallelTo(v, Tolerance.Global)
-        End Function
-        Public Function IsParallelTo(v As Vector3d, tol As Tolerance) As Boolean
-            Return GetNormal().CrossProduct(v.GetNormal()).Length <= Math.Max(tol.EqualVector, 0.000000000001)
-        End Function
-        Public Function IsPerpendicularTo(v As Vector3d) As Boolean
-            Return Math.Abs(GetNormal().DotProduct(v.GetNormal())) <= Tolerance.Global.EqualVector
-        End Function
-        Public Function IsCodirectionalTo(v As Vector3d) As Boolean
-            Return IsParallelTo(v) AndAlso DotProduct(v) > 0
+            Return GetNormal().CrossProduct(v.GetNormal()).Length <= Tolerance.Global.EqualVector
         End Function
         Public Function IsZeroLength() As Boolean
-            Return IsZeroLength(Tolerance.Global)
-        End Function
-        Public Function IsZeroLength(tol As Tolerance) As Boolean
-            Return Length <= tol.EqualVector
-        End Function
-        Public Function IsUnitLength() As Boolean
-            Return Math.Abs(Length - 1) <= Tolerance.Global.EqualVector
+            Return Length <= Tolerance.Global.EqualVector
         End Function
         Public Function Negate() As Vector3d
             Return New Vector3d(-_x, -_y, -_z)
         End Function
-        Public Function Add(v As Vector3d) As Vector3d
-            Return Me + v
-        End Function
-        Public Function Subtract(v As Vector3d) As Vector3d
-            Return Me - v
-        End Function
-        Public Function MultiplyBy(d As Double) As Vector3d
-            Return Me * d
-        End Function
-        Public Function DivideBy(d As Double) As Vector3d
-            Return Me / d
-        End Function
         Public Function TransformBy(m As Matrix3d) As Vector3d
             Return m.Apply(_x, _y, _z, 0).GetAsVector()
         End Function
-        Public Function RotateBy(angle As Double, axis As Vector3d) As Vector3d
-            Return TransformBy(Matrix3d.Rotation(angle, axis, Point3d.Origin))
-        End Function
-        Public Function Convert2d(pln As Plane) As Vector2d
-            Return New Vector2d(DotProduct(pln.UAxis), DotProduct(pln.VAxis))
-        End Function
         Public Function IsEqualTo(v As Vector3d) As Boolean
-            Return IsEqualTo(v, Tolerance.Global)
-        End Function
-        Public Function IsEqualTo(v As Vector3d, tol As Tolerance) As Boolean
-            Return (Me - v).Length <= tol.EqualVector
+            Return (Me - v).Length <= Tolerance.Global.EqualVector
         End Function
         Public Shared Operator +(a As Vector3d, b As Vector3d) As Vector3d
             Return New Vector3d(a.X + b.X, a.Y + b.Y, a.Z + b.Z)
@@ -526,9 +405,6 @@ Namespace Autodesk.AutoCAD.Geometry
 
     Partial Public Structure Scale3d
         Private ReadOnly _x, _y, _z As Double
-        Public Sub New(factor As Double)
-            Me.New(factor, factor, factor)
-        End Sub
         Public Sub New(x As Double, y As Double, z As Double)
             _x = x : _y = y : _z = z
         End Sub
@@ -573,11 +449,6 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return _ya
             End Get
         End Property
-        Public ReadOnly Property Zaxis As Vector3d
-            Get
-                Return _xa.CrossProduct(_ya).GetNormal()
-            End Get
-        End Property
     End Structure
 
     ''' <summary>A 4x4 affine matrix (row-major), applied to column vectors: p' = M * p.</summary>
@@ -594,21 +465,8 @@ Namespace Autodesk.AutoCAD.Geometry
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(row As Integer, column As Integer) As Double
-            Get
-                Return M(row * 4 + column)
-            End Get
-        End Property
 
-        Public Function ToArray() As Double()
-            Return CType(M.Clone(), Double())
-        End Function
 
-        Public Shared ReadOnly Property Identity As Matrix3d
-            Get
-                Return New Matrix3d({1.0, 0, 0, 0, 0, 1, 0, 0, 0, 0, 1, 0, 0, 0, 0, 1})
-            End Get
-        End Property
 
         Friend Function Apply(x As Double, y As Double, z As Double, w As Double) As Point3d
             Dim a As Double() = M
@@ -644,15 +502,6 @@ Namespace Autodesk.AutoCAD.Geometry
             Return Displacement(cv) * s * Displacement(-cv)
         End Function
 
-        Public Shared Function Mirroring(pln As Plane) As Matrix3d
-            Dim n As Vector3d = pln.Normal
-            Dim r As New Matrix3d({1 - 2 * n.X * n.X, -2 * n.X * n.Y, -2 * n.X * n.Z, 0,
-                                   -2 * n.X * n.Y, 1 - 2 * n.Y * n.Y, -2 * n.Y * n.Z, 0,
-                                   -2 * n.X * n.Z, -2 * n.Y * n.Z, 1 - 2 * n.Z * n.Z, 0,
-                                   0, 0, 0, 1})
-            Dim cv As Vector3d = pln.PointOnPlane.GetAsVector()
-            Return Displacement(cv) * r * Displacement(-cv)
-        End Function
 
         ''' <summary>Takes the "from" coordinate system onto the "to" coordinate system.</summary>
         Public Shared Function AlignCoordinateSystem(fromOrigin As Point3d, fromXAxis As Vector3d, fromYAxis As Vector3d, fromZAxis As Vector3d,
@@ -683,19 +532,8 @@ Namespace Autodesk.AutoCAD.Geometry
             End Get
         End Property
 
-        Public ReadOnly Property Translation As Vector3d
-            Get
-                Return Apply(0, 0, 0, 1).GetAsVector()
-            End Get
-        End Property
 
-        Public Function PostMultiplyBy(right As Matrix3d) As Matrix3d
-            Return Me * right
-        End Function
 
-        Public Function PreMultiplyBy(left As Matrix3d) As Matrix3d
-            Return left * Me
-        End Function
 
         ''' <summary>The inverse (Gauss-Jordan on the 4x4).</summary>
         Public Function Inverse() As Matrix3d
@@ -751,28 +589,10 @@ Namespace Autodesk.AutoCAD.Geometry
             Return New Matrix3d(r)
         End Operator
 
-        Public Shared Operator =(a As Matrix3d, b As Matrix3d) As Boolean
-            Return a.IsEqualTo(b)
-        End Operator
 
-        Public Shared Operator <>(a As Matrix3d, b As Matrix3d) As Boolean
-            Return Not a.IsEqualTo(b)
-        End Operator
 
-        Public Function IsEqualTo(b As Matrix3d) As Boolean
-            For i As Integer = 0 To 15
-                If Math.Abs(M(i) - b.M(i)) > Tolerance.Global.EqualPoint Then Return False
-            Next
-            Return True
-        End Function
 
-        Public Overrides Function Equals(obj As Object) As Boolean
-            Return TypeOf obj Is Matrix3d AndAlso IsEqualTo(DirectCast(obj, Matrix3d))
-        End Function
 
-        Public Overrides Function GetHashCode() As Integer
-            Return M(3).GetHashCode() Xor M(7).GetHashCode()
-        End Function
     End Structure
 
     ''' <summary>A 3x3 affine matrix of the plane (row-major).</summary>
@@ -794,15 +614,7 @@ Namespace Autodesk.AutoCAD.Geometry
             Return New Point2d(a(0) * x + a(1) * y + a(2) * w, a(3) * x + a(4) * y + a(5) * w)
         End Function
 
-        Public Shared ReadOnly Property Identity As Matrix2d
-            Get
-                Return New Matrix2d({1.0, 0, 0, 0, 1, 0, 0, 0, 1})
-            End Get
-        End Property
 
-        Public Shared Function Displacement(v As Vector2d) As Matrix2d
-            Return New Matrix2d({1.0, 0, v.X, 0, 1, v.Y, 0, 0, 1})
-        End Function
 
         Public Shared Function Rotation(angle As Double, center As Point2d) As Matrix2d
             Dim c As Double = Math.Cos(angle), s As Double = Math.Sin(angle)
@@ -811,15 +623,6 @@ Namespace Autodesk.AutoCAD.Geometry
                                  0, 0, 1})
         End Function
 
-        Public Shared Operator *(a As Matrix2d, b As Matrix2d) As Matrix2d
-            Dim x As Double() = a.M, y As Double() = b.M, r(8) As Double
-            For i As Integer = 0 To 2
-                For j As Integer = 0 To 2
-                    r(i * 3 + j) = x(i * 3) * y(j) + x(i * 3 + 1) * y(3 + j) + x(i * 3 + 2) * y(6 + j)
-                Next
-            Next
-            Return New Matrix2d(r)
-        End Operator
     End Structure
 
     ''' <summary>
@@ -850,14 +653,6 @@ Namespace Autodesk.AutoCAD.Geometry
             Me.New(org, org.GetVectorTo(pntU), org.GetVectorTo(pntV))
         End Sub
 
-        ''' <summary>The plane a*x + b*y + c*z + d = 0.</summary>
-        Public Sub New(a As Double, b As Double, c As Double, d As Double)
-            Dim n As New Vector3d(a, b, c)
-            Dim l2 As Double = n.LengthSqrd
-            Dim p As Point3d = Point3d.Origin + n * (-d / l2)
-            Dim un As Vector3d = n.GetNormal()
-            SetAxes(p, un.GetPerpendicularVector(), un)
-        End Sub
 
         Private Sub SetAxes(o As Point3d, u As Vector3d, n As Vector3d)
             _o = o : _n = n : _u = u : _v = n.CrossProduct(u).GetNormal()
@@ -891,89 +686,15 @@ Namespace Autodesk.AutoCAD.Geometry
             Return New CoordinateSystem3d(_o, _u, _v)
         End Function
 
-        Public Sub [Set](origin As Point3d, normal As Vector3d)
-            Dim n As Vector3d = normal.GetNormal()
-            SetAxes(origin, n.GetPerpendicularVector(), n)
-        End Sub
 
-        ''' <summary>Signed distance of the point from the plane, along the normal.</summary>
-        Public Function SignedDistanceTo(p As Point3d) As Double
-            Return _o.GetVectorTo(p).DotProduct(_n)
-        End Function
 
-        Public Function DistanceTo(p As Point3d) As Double
-            Return Math.Abs(SignedDistanceTo(p))
-        End Function
 
-        Public Function ClosestPointTo(p As Point3d) As Point3d
-            Return p - _n * SignedDistanceTo(p)
-        End Function
 
-        Public Function IsOn(p As Point3d) As Boolean
-            Return DistanceTo(p) <= Tolerance.Global.EqualPoint
-        End Function
 
-        Public Function TransformBy(m As Matrix3d) As Plane
-            Dim o As Point3d = _o.TransformBy(m)
-            SetAxes(o, _u.TransformBy(m).GetNormal(), _u.TransformBy(m).CrossProduct(_v.TransformBy(m)).GetNormal())
-            Return Me
-        End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class
-
-    Partial Public Structure Extents3d
-        Private _min, _max As Point3d
-        Private _set As Boolean
-
-        Public Sub New(min As Point3d, max As Point3d)
-            _min = min : _max = max : _set = True
-        End Sub
-
-        Public ReadOnly Property MinPoint As Point3d
-            Get
-                Return _min
-            End Get
-        End Property
-
-        Public ReadOnly Property MaxPoint As Point3d
-            Get
-                Return _max
-            End Get
-        End Property
-
-        Public Sub AddPoint(p As Point3d)
-            If Not _set Then
-                _min = p : _max = p : _set = True
-            Else
-                _min = New Point3d(Math.Min(_min.X, p.X), Math.Min(_min.Y, p.Y), Math.Min(_min.Z, p.Z))
-                _max = New Point3d(Math.Max(_max.X, p.X), Math.Max(_max.Y, p.Y), Math.Max(_max.Z, p.Z))
-            End If
-        End Sub
-
-        Public Sub AddExtents(e As Extents3d)
-            If Not e._set Then Return
-            AddPoint(e.MinPoint)
-            AddPoint(e.MaxPoint)
-        End Sub
-
-        Public Sub TransformBy(m As Matrix3d)
-            Dim a As Point3d = _min, b As Point3d = _max
-            _set = False
-            For Each x As Double In {a.X, b.X}
-                For Each y As Double In {a.Y, b.Y}
-                    For Each z As Double In {a.Z, b.Z}
-                        AddPoint(New Point3d(x, y, z).TransformBy(m))
-                    Next
-                Next
-            Next
-        End Sub
-
-        Public Overrides Function ToString() As String
-            Return "(" & _min.ToString() & "," & _max.ToString() & ")"
-        End Function
-    End Structure
 
     Partial Public Class Point3dCollection
         Inherits System.Collections.ObjectModel.Collection(Of Point3d)
@@ -985,9 +706,6 @@ Namespace Autodesk.AutoCAD.Geometry
                 Add(p)
             Next
         End Sub
-        Public Function ToArray() As Point3d()
-            Return Items.ToArray()
-        End Function
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class
@@ -997,24 +715,6 @@ Namespace Autodesk.AutoCAD.Geometry
         Implements IDisposable
         Public Sub New()
         End Sub
-        Public Sub New(points As Point2d())
-            For Each p As Point2d In points
-                Add(p)
-            Next
-        End Sub
-        Public Function ToArray() As Point2d()
-            Return Items.ToArray()
-        End Function
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
-    End Class
-
-    Partial Public Class Vector3dCollection
-        Inherits System.Collections.ObjectModel.Collection(Of Vector3d)
-        Implements IDisposable
-        Public Function ToArray() As Vector3d()
-            Return Items.ToArray()
-        End Function
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class
@@ -1029,9 +729,6 @@ Namespace Autodesk.AutoCAD.Geometry
                 Add(v)
             Next
         End Sub
-        Public Function ToArray() As Double()
-            Return Items.ToArray()
-        End Function
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class
@@ -1047,9 +744,6 @@ Namespace Autodesk.AutoCAD.Geometry
                 Add(v)
             Next
         End Sub
-        Public Function ToArray() As Double()
-            Return Items.ToArray()
-        End Function
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class
