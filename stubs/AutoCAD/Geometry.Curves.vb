@@ -3,7 +3,6 @@
 ' members the parts call, with real evaluation.
 Namespace Autodesk.AutoCAD.Geometry
 
-
     Partial Public MustInherit Class Entity3d
         Implements IDisposable, ICloneable
         ''' <summary>Transforms this entity in place and returns it.</summary>
@@ -18,7 +17,7 @@ Namespace Autodesk.AutoCAD.Geometry
         End Sub
     End Class
 
-    ''' <summary>A parametric curve: EvaluatePoint over GetInterval; closest point and length by sampling unless a class knows better.</summary>
+    ''' <summary>A parametric curve: EvaluatePoint over StartParam to EndParam (Friend, for the stand-in's own entities too).</summary>
     Partial Public MustInherit Class Curve3d
         Inherits Entity3d
         Friend MustOverride Function EvaluatePoint(param As Double) As Point3d
@@ -39,7 +38,7 @@ Namespace Autodesk.AutoCAD.Geometry
         End Function
     End Class
 
-    ''' <summary>A straight line through PointOnLine along a vector; segments run over parameters 0 to 1.</summary>
+    ''' <summary>A straight line through a point along a vector; a segment runs over parameters 0 to 1.</summary>
     Partial Public MustInherit Class LinearEntity3d
         Inherits Curve3d
         Protected _p As Point3d
@@ -90,22 +89,9 @@ Namespace Autodesk.AutoCAD.Geometry
         Public Sub New(point1 As Point3d, point2 As Point3d)
             _p = point1 : _d = point1.GetVectorTo(point2)
         End Sub
-        Public Sub New(point As Point3d, vector As Vector3d)
-            _p = point : _d = vector
-        End Sub
         Protected Overrides ReadOnly Property Bounded As Boolean
             Get
                 Return False
-            End Get
-        End Property
-        Public Overrides ReadOnly Property StartPoint As Point3d
-            Get
-                Return _p
-            End Get
-        End Property
-        Public Overrides ReadOnly Property EndPoint As Point3d
-            Get
-                Return _p + _d
             End Get
         End Property
     End Class
@@ -120,24 +106,11 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return True
             End Get
         End Property
-        Public Overrides ReadOnly Property StartPoint As Point3d
-            Get
-                Return _p
-            End Get
-        End Property
-        Public Overrides ReadOnly Property EndPoint As Point3d
-            Get
-                Return _p + _d
-            End Get
-        End Property
         Public ReadOnly Property Length As Double
             Get
                 Return _d.Length
             End Get
         End Property
-        Public Overrides Function IsClosed() As Boolean
-            Return False
-        End Function
     End Class
 
     ''' <summary>
@@ -242,10 +215,6 @@ Namespace Autodesk.AutoCAD.Geometry
         Private _c As Point3d
         Private _maj, _min As Vector3d
         Private _rMaj, _rMin, _sa, _ea As Double
-
-        Public Sub New(center As Point3d, majorAxis As Vector3d, minorAxis As Vector3d, majorRadius As Double, minorRadius As Double)
-            Me.New(center, majorAxis, minorAxis, majorRadius, minorRadius, 0, 2 * Math.PI)
-        End Sub
 
         Public Sub New(center As Point3d, majorAxis As Vector3d, minorAxis As Vector3d, majorRadius As Double, minorRadius As Double, startAngle As Double, endAngle As Double)
             _c = center : _maj = majorAxis.GetNormal() : _min = minorAxis.GetNormal()
@@ -368,11 +337,6 @@ Namespace Autodesk.AutoCAD.Geometry
             Next
         End Sub
 
-        Friend ReadOnly Property Degree As Integer
-            Get
-                Return _deg
-            End Get
-        End Property
         Friend ReadOnly Property IsRational As Boolean
             Get
                 Return _w IsNot Nothing
@@ -381,19 +345,6 @@ Namespace Autodesk.AutoCAD.Geometry
         Public ReadOnly Property Knots As KnotCollection
             Get
                 Return New KnotCollection(_knots.ToArray()) With {.Tolerance = _knotTol}
-            End Get
-        End Property
-        Friend ReadOnly Property NumberOfControlPoints As Integer
-            Get
-                Return _pts.Count
-            End Get
-        End Property
-        Friend Function ControlPointAt(index As Integer) As Point3d
-            Return _pts(index)
-        End Function
-        Friend ReadOnly Property NumWeights As Integer
-            Get
-                Return If(_w Is Nothing, 0, _w.Count)
             End Get
         End Property
         Friend Function GetWeightAt(index As Integer) As Double
@@ -558,16 +509,6 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return _curves.Length
             End Get
         End Property
-        Public Overrides ReadOnly Property StartPoint As Point3d
-            Get
-                Return _curves(0).StartPoint
-            End Get
-        End Property
-        Public Overrides ReadOnly Property EndPoint As Point3d
-            Get
-                Return _curves(_curves.Length - 1).EndPoint
-            End Get
-        End Property
         Friend Overrides Function EvaluatePoint(param As Double) As Point3d
             Dim i As Integer = CInt(Math.Max(0, Math.Min(_curves.Length - 1, Math.Floor(param))))
             Dim c As Curve3d = _curves(i)
@@ -622,9 +563,6 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return _e
             End Get
         End Property
-        Public Overrides Function IsClosed() As Boolean
-            Return False
-        End Function
     End Class
 
     ''' <summary>
@@ -637,8 +575,6 @@ Namespace Autodesk.AutoCAD.Geometry
         Private ReadOnly _r, _sa, _ea As Double
         Private ReadOnly _ref As Vector2d
         Private ReadOnly _cw As Boolean
-
-
 
         ''' <summary>The arc from startPoint through point to endPoint (reference vector +X).</summary>
         Public Sub New(startPoint As Point2d, point As Point2d, endPoint As Point2d)
@@ -727,11 +663,6 @@ Namespace Autodesk.AutoCAD.Geometry
         Public ReadOnly Property MajorAxis As Vector2d
             Get
                 Return _maj
-            End Get
-        End Property
-        Public ReadOnly Property MinorAxis As Vector2d
-            Get
-                Return _min
             End Get
         End Property
         Public ReadOnly Property MajorRadius As Double
