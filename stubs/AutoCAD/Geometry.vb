@@ -468,6 +468,12 @@ Namespace Autodesk.AutoCAD.Geometry
 
 
 
+        Public Shared ReadOnly Property Identity As Matrix3d
+            Get
+                Return New Matrix3d({1.0, 0, 0, 0, 0, 1, 0, 0, 0, 0, 1, 0, 0, 0, 0, 1})
+            End Get
+        End Property
+
         Friend Function Apply(x As Double, y As Double, z As Double, w As Double) As Point3d
             Dim a As Double() = M
             Return New Point3d(a(0) * x + a(1) * y + a(2) * z + a(3) * w,
