@@ -14,12 +14,20 @@ Namespace Autodesk.AutoCAD.ApplicationServices.Core
         Public Shared ReadOnly Property DocumentManager As New DocumentCollection()
 
         Public Shared Function GetSystemVariable(name As String) As Object
+            Dim db = DocumentManager.MdiActiveDocument.Database
+            If String.Equals(name, "CLAYER", StringComparison.OrdinalIgnoreCase) Then Return DirectCast(db.Clayer.GetObject(OpenMode.ForRead), LayerTableRecord).Name
             Dim value As Object = Nothing
             If sysVars.TryGetValue(name, value) Then Return value
             Return Nothing
         End Function
 
         Public Shared Sub SetSystemVariable(name As String, value As Object)
+            If String.Equals(name, "CLAYER", StringComparison.OrdinalIgnoreCase) Then
+                Using tr = DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction()
+                    DocumentManager.MdiActiveDocument.Database.Clayer = DirectCast(tr.GetObject(DocumentManager.MdiActiveDocument.Database.LayerTableId, OpenMode.ForRead), LayerTable)(value.ToString())
+                End Using
+                Exit Sub
+            End If
             Dim old As Object = GetSystemVariable(name)
             If TypeOf old Is Short AndAlso Not TypeOf value Is String Then value = CShort(value)
             sysVars(name) = value

@@ -72,6 +72,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Entities.Add(ent)
             ent.owner = Me
             db.Register(ent)
+            If ent.layerName Is Nothing Then ent.layerName = DirectCast(db.Clayer.Obj, LayerTableRecord).Name
             Return ent.ObjectId
         End Function
 
