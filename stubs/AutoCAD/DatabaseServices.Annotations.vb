@@ -452,7 +452,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         ''' <summary>The text shown: the measurement where the text is empty or holds "<>".</summary>
         Friend ReadOnly Property ShownText As String
             Get
-                Dim m = Measurement.ToString("F" & style.Dimdec)
+                Dim m = If(TypeOf Me Is Point3AngularDimension OrElse TypeOf Me Is LineAngularDimension2, (Measurement * 180 / Math.PI).ToString("0.##") & "°", Measurement.ToString("F" & style.Dimdec))
                 Return If(DimensionText = "", m, DimensionText.Replace("<>", m))
             End Get
         End Property
@@ -660,7 +660,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Function
     End Class
 
-    ''' <summary>Angular dimensions: the angle at Center between the two extension points, in degrees.</summary>
+    ''' <summary>Angular dimensions: the angle at Center between the two extension points (radians).</summary>
     Partial Public Class Point3AngularDimension
         Inherits Dimension
         Public Property CenterPoint As Point3d
@@ -679,7 +679,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Friend Shared Function Angle(a0 As Point3d, a1 As Point3d, b0 As Point3d, b1 As Point3d) As Double
             Dim d = Math.Atan2(b1.Y - b0.Y, b1.X - b0.X) - Math.Atan2(a1.Y - a0.Y, a1.X - a0.X)
             d = Math.Abs(d) Mod (2 * Math.PI)
-            Return If(d > Math.PI, 2 * Math.PI - d, d) * 180 / Math.PI
+            Return If(d > Math.PI, 2 * Math.PI - d, d)
         End Function
         Friend Overrides ReadOnly Property DefaultTextPosition As Point3d
             Get
@@ -741,7 +741,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Sub
         Public Overrides ReadOnly Property Measurement As Double
             Get
-                Return Point3AngularDimension.Angle(CenterPoint, XLine1Point, CenterPoint, XLine2Point) * Math.PI / 180 * CenterPoint.DistanceTo(XLine1Point)
+                Return Point3AngularDimension.Angle(CenterPoint, XLine1Point, CenterPoint, XLine2Point) * CenterPoint.DistanceTo(XLine1Point)
             End Get
         End Property
         Friend Overrides ReadOnly Property DefaultTextPosition As Point3d

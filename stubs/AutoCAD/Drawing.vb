@@ -103,7 +103,7 @@ Namespace StandIn
                     Text(g, t.TextString, t.Anchor, t.Height, t.Rotation, pen.Color, toScreen, scale)
                 Case TypeOf e Is MText
                     Dim t = DirectCast(e, MText)
-                    Text(g, t.Text, t.Location, t.TextHeight, t.Rotation, pen.Color, toScreen, scale)
+                    Text(g, t.Text, t.Location, t.TextHeight, t.Rotation, pen.Color, toScreen, scale, t.Attachment > AttachmentPoint.TopRight)
                 Case TypeOf e Is BlockReference
                     Dim b = DirectCast(e, BlockReference)
                     For Each part In DirectCast(b.BlockTableRecord.Obj, BlockTableRecord).Entities.Where(Function(x) Not x.IsErased)
@@ -126,14 +126,15 @@ Namespace StandIn
             End Select
         End Sub
 
-        Private Shared Sub Text(g As Graphics, s As String, at As Point3d, height As Double, rotation As Double, color As Color, toScreen As Func(Of Point3d, PointF), scale As Double)
+        ''' <summary>A text standing on its point, or hanging from it (an MText attached at the top).</summary>
+        Private Shared Sub Text(g As Graphics, s As String, at As Point3d, height As Double, rotation As Double, color As Color, toScreen As Func(Of Point3d, PointF), scale As Double, Optional standing As Boolean = True)
             Dim px = CSng(Math.Max(1, height * scale))
             Dim c = toScreen(at)
             Dim state = g.Save()
             g.TranslateTransform(c.X, c.Y)
             g.RotateTransform(CSng(-rotation * 180 / Math.PI))
             Using font As New Font(FontFamily.GenericSansSerif, px, GraphicsUnit.Pixel), brush As New SolidBrush(color)
-                g.DrawString(s, font, brush, 0, -px * 1.2F)
+                g.DrawString(s, font, brush, 0, If(standing, -px * 1.2F, -px * 0.2F))
             End Using
             g.Restore(state)
         End Sub
