@@ -114,6 +114,12 @@ Namespace StandIn
         ''' <summary>Runs one command by name, as typed on the command line, then what it queued.</summary>
         Public Shared Sub RunCommand(line As String)
             Dim name = CommandName(line)
+            Dim space = name.IndexOf(" "c)
+            If space > 0 Then
+                ' "PNGOUT file.png": what follows the name answers the first prompt.
+                Input.Insert(0, name.Substring(space + 1).Trim())
+                name = name.Substring(0, space)
+            End If
             If name = "" Then Exit Sub
             Dim cancelled = False
             running = True
@@ -181,6 +187,10 @@ Namespace StandIn
                                                         String.Equals(IO.Path.GetFileNameWithoutExtension(p.Replace("\"c, "/"c)), group, StringComparison.OrdinalIgnoreCase))
                     main.Save()
                     Write(vbLf & "Menu unloaded: " & group)
+                Case "LISTALL"
+                    Write(vbLf & Drawing.List())
+                Case "PNGOUT"
+                    Drawing.PngOut(NextLine())
                 Case "QUIT"
                     Quit = True
                 Case Else
