@@ -1,4 +1,4 @@
-Imports System.Xml.Serialization
+﻿Imports System.Xml.Serialization
 Imports System.IO
 
 
@@ -187,6 +187,10 @@ Namespace AutoWallLib
                 versionField = value
             End Set
         End Property
+        ''' <summary>
+        ''' Horizontal spacing of strip reinforcement (m), read back as the project's spacing.
+        ''' </summary>
+        Public Property HorSpace() As Double
         ''' <summary>
         ''' An XmlSerializer is costly to build, so it is made on first use and reused for every
         ''' later call on this type.
