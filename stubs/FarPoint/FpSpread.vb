@@ -49,6 +49,7 @@ Namespace FarPoint.Win.Spread
 
         Public Sub New()
             Sheets = New SheetViewCollection(Me)
+            SetStyle(ControlStyles.SupportsTransparentBackColor, True)
             dgv.Dock = DockStyle.Fill
             dgv.VirtualMode = True
             dgv.AllowUserToAddRows = False
