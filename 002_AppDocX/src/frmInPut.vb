@@ -260,7 +260,7 @@ Public Class frmInPut
             Dim minSl As Decimal = Decimal.MaxValue, minBr As Decimal = Decimal.MaxValue, minPo As Decimal = Decimal.MaxValue
             Dim minSlS As Decimal = Decimal.MaxValue, minBrS As Decimal = Decimal.MaxValue, minPoS As Decimal = Decimal.MaxValue
             Dim r As Integer = 0
-            For i As Integer = design.Result.Internal.Count - 1 To 0 Step -1
+            For i As Integer = 0 To design.Result.Internal.Count - 1
                 Dim a As Internal = design.Result.Internal(i)
                 Dim s As Internal = If(sm, design.Result.SeismicInternal(i), Nothing)
                 .spGrid_Sheet1.SetValue(r, 0, F(a.GridH)) : .spGrid_Sheet1.SetValue(r, 1, F(a.Length, "0.00"))
