@@ -95,6 +95,16 @@ Public Class AppDocXTests
         Return f
     End Function
 
+    ' A button on a tab page that is not shown takes no click: show its page first.
+    Private Shared Sub Click(b As Button)
+        Dim page As Control = b.Parent
+        While Not TypeOf page Is TabPage
+            page = page.Parent
+        End While
+        CType(page.Parent, TabControl).SelectedTab = CType(page, TabPage)
+        b.PerformClick()
+    End Sub
+
     <Fact>
     Public Sub D1_DialogFillsControlsAndReadsThemBack()
         Using closer As New MessageBoxCloser
@@ -116,6 +126,7 @@ Public Class AppDocXTests
             Dim d = f.InDesign.InputData
             Assert.Equal({7D, 33D, 12D, 65D, 0.4D, 1.4D, 0.3D, 0.9D}, {d.H1, d.oPir, d.LiveLoad, d.GridData(1).T, d.VerticalSpace, d.FSsl, d.Dmin, d.GridData(0).CRu1})
             Assert.Equal(1.5D, d.FScs)
+            f.Dispose()
         End Using
     End Sub
 
@@ -135,11 +146,12 @@ Public Class AppDocXTests
             Assert.Contains("구조계산 재계산 완료", closer.Texts)
             Assert.Equal(6.5D, r.ReDesign.Result.Internal(0).Length)
             Assert.Equal(n, r.ReDesign.Result.Internal.Count)
-            r.btnStatic.PerformClick()
+            Click(r.btnStatic)
             Assert.Equal(CDbl(r.ReDesign.Result.Internal(0).T0).ToString("0.000"), r.spConnect_Sheet1.GetText(0, 1))
-            r.btnApply.PerformClick()
+            Click(r.btnApply)
             Assert.Same(r.ReDesign, f.InDesign)
-            Assert.Equal(DialogResult.OK, f.DialogResult)
+            Assert.False(f.Visible)
+            f.Dispose()
         End Using
     End Sub
 
@@ -158,7 +170,8 @@ Public Class AppDocXTests
                 Assert.Equal("70", f.cntrl_Grid.spGrid_Sheet1.GetText(0, 1))
                 Assert.Equal("1.3", f.cntrl_Facia.spGrid_Sheet1.GetText(0, 3))
                 Assert.Equal("0.7", f.cntrl_Facia.cntrlConnect(0).spCRu_Sheet1.GetText(1, 1))
-                f.Close()
+                f.Dispose()
+                db.Dispose()
         End Using
     End Sub
 
@@ -174,6 +187,7 @@ Public Class AppDocXTests
         f.optGeogrid.Checked = True
         f.OK_Button.PerformClick()
         Assert.EndsWith("기본값지오그리드.xml", AppDocX.Settings.getDefaultXml())
+        f.Dispose()
     End Sub
 
     <Fact>

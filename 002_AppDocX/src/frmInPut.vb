@@ -24,6 +24,8 @@ Public Class frmInPut
             cntrl_Result.ReDesign = InDesign
         End If
         cntrl_Result.btnReRun.Enabled = True
+        ' Started from the main program, the recalculated result can be applied to the section.
+        cntrl_Result.btnApply.Visible = (runType = 1)
     End Sub
 
     Private Shared Function Dec(ByVal text As String) As Decimal
