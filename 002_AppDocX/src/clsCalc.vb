@@ -22,6 +22,7 @@ Public Class clsCalc
 
     Public Sub Do_DesignMode(ByVal bSuperWall As Boolean)
         d = Design.InputData
+        If d.GridData.Count = 0 Then Exit Sub
         H = d.H1 + If(bSuperWall, d.H2, 0D)
         Am = If(d.seismic > 0, (1.45 - d.A) * d.A, 0)
         KaInt = Ka(d.oPir, 0, If(d.Coulomb, d.oTha, 0), 0)

@@ -242,6 +242,8 @@ Public Class frmInPut
         With cntrl_Result
             .ReDesign = design
             .btnReRun.Enabled = True
+            .btnApply.Enabled = True
+            .btnReport.Enabled = True
             .l_outKa.Text = F(ex.Ka_external, "0.0000") : .l_inKa.Text = F(ex.Ka_internal, "0.0000")
             .l_qult.Text = F(ex.qult) : .l_ov.Text = F(ex.meyerhof) : .l_e.Text = F(ex.Eccentricity)
             .l_el.Text = F(ex.EccentricityeL, "0.0000") : .l_fs.Text = F(ex.BearingFS)
@@ -315,7 +317,8 @@ Public Class frmInPut
             Dim drawing As New DrawWall
             drawing.Design = design
             Try
-                drawing.GeometryDraw(0)
+                drawing.PicResultGridDraw(0)
+                .PictureBox1.BackgroundImageLayout = ImageLayout.Zoom
                 .PictureBox1.BackgroundImage = drawing.Geometry
             Catch ex2 As Exception
             End Try

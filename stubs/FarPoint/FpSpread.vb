@@ -38,8 +38,31 @@ Namespace FarPoint.Win.Spread
         Public Property ButtonDrawMode As ButtonDrawModes
         Public Property ColumnSplitBoxPolicy As SplitBoxPolicy
         Public Property RowSplitBoxPolicy As SplitBoxPolicy
+        Private hPolicy, vPolicy As ScrollBarPolicy
+
         Public Property HorizontalScrollBarPolicy As ScrollBarPolicy
+            Get
+                Return hPolicy
+            End Get
+            Set(ByVal value As ScrollBarPolicy)
+                hPolicy = value
+                SetScrollBars()
+            End Set
+        End Property
+
         Public Property VerticalScrollBarPolicy As ScrollBarPolicy
+            Get
+                Return vPolicy
+            End Get
+            Set(ByVal value As ScrollBarPolicy)
+                vPolicy = value
+                SetScrollBars()
+            End Set
+        End Property
+
+        Private Sub SetScrollBars()
+            dgv.ScrollBars = If(hPolicy = ScrollBarPolicy.Never, If(vPolicy = ScrollBarPolicy.Never, ScrollBars.None, ScrollBars.Vertical), If(vPolicy = ScrollBarPolicy.Never, ScrollBars.Horizontal, ScrollBars.Both))
+        End Sub
         Public Property EditModeReplace As Boolean
         Public Property MoveActiveOnFocus As Boolean
         Public Property ScrollBarMaxAlign As Boolean
@@ -126,6 +149,8 @@ Namespace FarPoint.Win.Spread
                 End If
                 dgv.Columns.Add(col)
             Next
+            Dim rowHeader As Column = shown.RowHeader.Columns.Find(0)
+            If rowHeader IsNot Nothing Then dgv.RowHeadersWidth = CInt(Math.Max(rowHeader.Width, 4))
             If shown.ColumnCount > 0 Then dgv.RowCount = shown.RowCount
         End Sub
 
