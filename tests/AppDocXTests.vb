@@ -53,6 +53,11 @@ Public Class AppDocXTests
         Assert.Equal(0.6667, CDbl(a.Strength), 3)
         Assert.Equal(206.73, CDbl(a.Pullout), 1)
         Assert.Empty(ds.Result.SeismicInternal)
+        ' NCMA: Coulomb with δ = 2/3·φ gives Ka = 0.2973; the connection Ta = min(Tult·CRu/FScs, Td) = 20 < Tmax
+        ds.InputData.Method = 1
+        Calc(ds, 0)
+        Assert.Equal(0.2973, ds.Result.External.Ka_external, 4)
+        Assert.Equal({"20.00", "N.G"}, {ds.Result.Internal(0).ConnTa, ds.Result.Internal(0).ConnFg})
     End Sub
 
     <Fact>

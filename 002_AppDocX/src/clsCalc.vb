@@ -18,6 +18,7 @@ Public Class clsCalc
     Private KaExt, KaInt As Double
     Private Am As Double
     Private heights As New List(Of Double)
+    Private deltaExt As Double      ' inclination of the external thrust (degrees)
     Private lengthOk As Boolean     ' pullout and Le pass (a longer layer mends them)
 
     Public Sub Do_DesignMode(ByVal bSuperWall As Boolean)
@@ -25,9 +26,18 @@ Public Class clsCalc
         If d.GridData.Count = 0 Then Exit Sub
         H = d.H1 + If(bSuperWall, d.H2, 0D)
         Am = If(d.seismic > 0, (1.45 - d.A) * d.A, 0)
-        KaInt = Ka(d.oPir, 0, If(d.Coulomb, d.oTha, 0), 0)
         Dim beta As Double = If(d.S1 > 0, d.oBta1, 0)
-        KaExt = Ka(d.oPif, beta, 0, If(d.Coulomb, beta, 0))
+        If d.Method = 1 Then
+            ' NCMA: Coulomb with the wall friction 2/3·φ and the face batter, Kr/Ka = 1.
+            KaInt = Ka(d.oPir, beta, d.oTha, 2 / 3 * d.oPir)
+            deltaExt = 2 / 3 * d.oPif
+            KaExt = Ka(d.oPif, beta, d.oTha, deltaExt)
+        Else
+            ' FHWA: Rankine, or Coulomb with the face batter inside and the backslope outside.
+            KaInt = Ka(d.oPir, 0, If(d.Coulomb, d.oTha, 0), 0)
+            deltaExt = beta
+            KaExt = Ka(d.oPif, beta, 0, If(d.Coulomb, beta, 0))
+        End If
 
         Dim layers As List(Of Internal)
         If gDesignType = NumCalculate.AUTO Then
@@ -172,7 +182,7 @@ Public Class clsCalc
         Dim y As Double = a.GridH, z As Double = Max(0, H - y), L As Double = a.Length
         Dim strip As Boolean = d.ReinforcementType = TYPE_STRIP
         Dim kr As Double = KaInt * (d.KrKa0 + (d.KrKa6 - d.KrKa0) * Min(z, 6) / 6)
-        If kr <= 0 Then kr = KaInt
+        If kr <= 0 OrElse d.Method = 1 Then kr = KaInt
         Dim extra As Double = ExtraStress(z)
         Dim sDead As Double = d.Gmr * z + d.DeadLoad + extra
         Dim sLive As Double = d.LiveLoad
@@ -292,9 +302,12 @@ Public Class clsCalc
         Dim ht As Double = h + slope
         Dim w1 As Double = d.Gmr * h * L, w2 As Double = 0.5 * L * slope * d.GMf
         Dim qd As Double = d.DeadLoad, ql As Double = d.LiveLoad
+        ' The uniform load starts DeadLoadX1 behind the face: it pushes over the whole height but
+        ' weighs only on the part of the mass behind its start.
+        Dim x1 As Double = Min(Max(d.DeadLoadX1, 0), L), lq As Double = L - x1, arm As Double = (L + x1) / 2
         Dim f1 As Double = 0.5 * KaExt * d.GMf * ht * ht
         Dim f2 As Double = KaExt * (qd + ql) * ht
-        Dim dl As Double = Rad(beta)
+        Dim dl As Double = Rad(deltaExt)
         Dim fh As Double = (f1 + f2) * Cos(dl), fv As Double = (f1 + f2) * Sin(dl)
         Dim mo As Double = f1 * Cos(dl) * ht / 3 + f2 * Cos(dl) * ht / 2
         If seismic Then
@@ -303,11 +316,11 @@ Public Class clsCalc
             fh += 0.5 * pae + pir
             mo += 0.5 * pae * 0.6 * ht + pir * h / 2
         End If
-        Dim v As Double = w1 + w2 + qd * L + fv
-        Dim mr As Double = w1 * L / 2 + w2 * 2 * L / 3 + qd * L * L / 2 + fv * L
+        Dim v As Double = w1 + w2 + qd * lq + fv
+        Dim mr As Double = w1 * L / 2 + w2 * 2 * L / 3 + qd * lq * arm + fv * L
         Dim e As Double = L / 2 - (mr - mo) / v
-        Dim vl As Double = v + ql * L
-        Dim el As Double = L / 2 - (mr + ql * L * L / 2 - mo) / vl
+        Dim vl As Double = v + ql * lq
+        Dim el As Double = L / 2 - (mr + ql * lq * arm - mo) / vl
         Return New Double() {v, fh, e, vl, el, mr, mo}
     End Function
 
