@@ -83,11 +83,6 @@ Namespace FarPoint.Win.Spread
         Public Sub Put(ByVal key As Keystroke, ByVal action As Object)
             map(key) = action
         End Sub
-        Public Function [Get](ByVal key As Keystroke) As Object
-            Dim a As Object = Nothing
-            map.TryGetValue(key, a)
-            Return a
-        End Function
     End Class
 
     Public Class CellClickEventArgs

@@ -83,20 +83,13 @@ Namespace FarPoint.Win.Spread
             Controls.Add(dgv)
         End Sub
 
-        ''' <summary>The DataGridView that shows the first sheet.</summary>
-        Public ReadOnly Property View As DataGridView
-            Get
-                Return dgv
-            End Get
-        End Property
-
         Public Function GetInputMap(ByVal mode As InputMapMode) As InputMap
             If Not maps.ContainsKey(mode) Then maps(mode) = New InputMap
             Return maps(mode)
         End Function
 
         ''' <summary>Raises CellClick as a click on a cell would.</summary>
-        Public Sub OnCellClick(ByVal row As Integer, ByVal column As Integer, ByVal button As MouseButtons)
+        Friend Sub OnCellClick(ByVal row As Integer, ByVal column As Integer, ByVal button As MouseButtons)
             If shown IsNot Nothing Then shown.ActiveRowIndex = row : shown.ActiveColumnIndex = column
             RaiseEvent CellClick(Me, New CellClickEventArgs(row, column, button))
         End Sub

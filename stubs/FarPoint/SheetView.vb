@@ -64,11 +64,6 @@ Namespace FarPoint.Win.Spread
             End While
             Return list(index)
         End Function
-        Default Public ReadOnly Property Item(ByVal index As Integer) As Column
-            Get
-                Return [Get](index)
-            End Get
-        End Property
         Friend Function Find(ByVal index As Integer) As Column
             If index < list.Count Then Return list(index)
             Return Nothing
@@ -180,10 +175,6 @@ Namespace FarPoint.Win.Spread
         Public Sub SetValue(ByVal row As Integer, ByVal column As Integer, ByVal value As Object)
             area.GetCell(row, column, True).Value = value
         End Sub
-        Public Function GetValue(ByVal row As Integer, ByVal column As Integer) As Object
-            Dim c As Cell = area.GetCell(row, column, False)
-            Return If(c Is Nothing, Nothing, c.Value)
-        End Function
     End Class
 
     Public Class SheetModels
@@ -277,7 +268,7 @@ Namespace FarPoint.Win.Spread
         End Function
 
         ''' <summary>The cell type that applies to a cell: its own, else its column's.</summary>
-        Public Function GetCellType(ByVal row As Integer, ByVal column As Integer) As BaseCellType
+        Friend Function GetCellType(ByVal row As Integer, ByVal column As Integer) As BaseCellType
             Dim c As Cell = GetCell(row, column, False)
             If c IsNot Nothing AndAlso c.CellType IsNot Nothing Then Return c.CellType
             Dim col As Column = Columns.Find(column)

@@ -268,7 +268,7 @@ Namespace Novacode
         End Property
 
         ''' <summary>The paragraph's text.</summary>
-        Public ReadOnly Property Text As String
+        Friend ReadOnly Property Text As String
             Get
                 Return String.Concat(Element.Descendants(Of W.Text)().Select(Function(t) t.Text))
             End Get

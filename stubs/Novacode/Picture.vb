@@ -39,8 +39,8 @@ Namespace Novacode
         Private Shared count As UInteger
         Private ReadOnly img As Image
         Public Property Rotation As Integer
-        Public Property Width As Integer
-        Public Property Height As Integer
+        Friend Width As Integer
+        Friend Height As Integer
 
         Friend Sub New(ByVal image As Image)
             img = image
