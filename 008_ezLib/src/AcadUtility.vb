@@ -25,10 +25,10 @@ Partial Public Module AcadUtility
         DOWN = 4
     End Enum
 
-    Public kOrigin As Point3d                 '원점 
-    Public kXAxis As Vector3d              'x 축
-    Public kYAxis As Vector3d             'y 축
-    Public kZAxis As Vector3d             'z 축
+    Public kOrigin As Point3d = New Point3d(0, 0, 0)                 '원점 
+    Public kXAxis As Vector3d = New Vector3d(1, 0, 0)              'x 축
+    Public kYAxis As Vector3d = New Vector3d(0, 1, 0)             'y 축
+    Public kZAxis As Vector3d = New Vector3d(0, 0, 1)             'z 축
 
     ''' <summary>
     ''' Pline 높이 이동
@@ -635,6 +635,16 @@ Partial Public Module AcadUtility
         End If
     End Sub
 
+    ''' <summary>
+    ''' 레이어의 모든 객체를 소거
+    ''' </summary>
+    Public Sub EraseEntityFromLayerName(ByVal sLayer As String)
+        Dim psResult As PromptSelectionResult = SelectSet.GetEntitysAll(sLayer)
+        If psResult.Status = PromptStatus.OK Then
+            EraseEntities(psResult.Value.GetObjectIds())
+        End If
+    End Sub
+
     ' Transform the point according to the current UCS
     Public Function TransformByUCS(ByVal point As Point3d, ByVal db As Database) As Point3d
         Return point.TransformBy(GetUcsMatrix(db))
@@ -1163,6 +1173,63 @@ Partial Public Module AcadUtility
         If la <> "" Then
             MakePolylines(la, co)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' 레이어 la, 색상 co 의 선(LINE)들 중 끝점이 맞닿는 것끼리 이어 폴리라인을 만들고 선들은 지운다.
+    ''' A chain that comes back to its first point gives a closed polyline.
+    ''' </summary>
+    Public Sub MakePolylines(ByVal la As String, ByVal co As Integer)
+        Dim psr As PromptSelectionResult = SelectSet.GetEntitysAll("LINE", la, co)
+        If psr.Status <> PromptStatus.OK Then Exit Sub
+        Dim db As Database = HostApplicationServices.WorkingDatabase
+        Using tr As Transaction = db.TransactionManager.StartTransaction()
+            Dim lines As New List(Of Line)
+            For Each id As ObjectId In psr.Value.GetObjectIds()
+                lines.Add(tr.GetObject(id, OpenMode.ForWrite))
+            Next
+            Dim btr As BlockTableRecord = tr.GetObject(db.CurrentSpaceId, OpenMode.ForWrite)
+            Do While lines.Count > 0
+                Dim pts As New List(Of Point3d) From {lines(0).StartPoint, lines(0).EndPoint}
+                lines(0).Erase()
+                lines.RemoveAt(0)
+                Dim found As Boolean = True
+                Do While found
+                    found = False
+                    For Each ln As Line In lines
+                        If ln.StartPoint.IsEqualTo(pts(pts.Count - 1)) Then
+                            pts.Add(ln.EndPoint)
+                        ElseIf ln.EndPoint.IsEqualTo(pts(pts.Count - 1)) Then
+                            pts.Add(ln.StartPoint)
+                        ElseIf ln.EndPoint.IsEqualTo(pts(0)) Then
+                            pts.Insert(0, ln.StartPoint)
+                        ElseIf ln.StartPoint.IsEqualTo(pts(0)) Then
+                            pts.Insert(0, ln.EndPoint)
+                        Else
+                            Continue For
+                        End If
+                        ln.Erase()
+                        lines.Remove(ln)
+                        found = True
+                        Exit For
+                    Next
+                Loop
+                Dim pl As New Polyline
+                If pts.Count > 2 AndAlso pts(0).IsEqualTo(pts(pts.Count - 1)) Then
+                    pts.RemoveAt(pts.Count - 1)
+                    pl.Closed = True
+                End If
+                For i As Integer = 0 To pts.Count - 1
+                    pl.AddVertexAt(i, New Point2d(pts(i).X, pts(i).Y), 0, 0, 0)
+                Next
+                pl.Elevation = pts(0).Z
+                pl.Layer = la
+                pl.ColorIndex = co
+                btr.AppendEntity(pl)
+                tr.AddNewlyCreatedDBObject(pl, True)
+            Loop
+            tr.Commit()
+        End Using
     End Sub
 
     ''' <summary>

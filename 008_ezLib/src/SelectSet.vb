@@ -66,6 +66,35 @@ Public Module SelectSet
             MsgBox(ex.Message.ToString)
         End Try
     End Function
+    ''' <summary>
+    ''' 타입, 레이어, 색상으로 창 교차 선택. Types and layers may each list several names separated by
+    ''' commas; a colour of -1 selects any colour.
+    ''' </summary>
+    Public Function GetEntitysCrossingWindow(sEntityType As String, sLayer As String, ll As Point3d, ur As Point3d, Color As Integer) As PromptSelectionResult
+        Dim M_Ed As Editor = Core.Application.DocumentManager.MdiActiveDocument.Editor
+        Return M_Ed.SelectCrossingWindow(ll, ur, GetFilter(sEntityType, sLayer, Color))
+    End Function
+    ''' <summary>
+    ''' 도면 전체에서 타입, 레이어, 색상으로 선택 (-1 = any colour).
+    ''' </summary>
+    Public Function GetEntitysAll(sEntityType As String, sLayer As String, Color As Integer) As PromptSelectionResult
+        Dim M_Ed As Editor = Core.Application.DocumentManager.MdiActiveDocument.Editor
+        Return M_Ed.SelectAll(GetFilter(sEntityType, sLayer, Color))
+    End Function
+    ''' <summary>
+    ''' 도면 전체에서 레이어의 모든 객체를 선택
+    ''' </summary>
+    Public Function GetEntitysAll(sLayer As String) As PromptSelectionResult
+        Dim M_Ed As Editor = Core.Application.DocumentManager.MdiActiveDocument.Editor
+        Return M_Ed.SelectAll(New SelectionFilter(New TypedValue() {New TypedValue(DxfCode.LayerName, sLayer)}))
+    End Function
+    Private Function GetFilter(sEntityType As String, sLayer As String, Color As Integer) As SelectionFilter
+        Dim acEntFilters As New List(Of TypedValue)
+        acEntFilters.Add(New TypedValue(DxfCode.Start, sEntityType))
+        acEntFilters.Add(New TypedValue(DxfCode.LayerName, sLayer))
+        If Color <> -1 Then acEntFilters.Add(New TypedValue(DxfCode.Color, Color))
+        Return New SelectionFilter(acEntFilters.ToArray())
+    End Function
     Public Function GetEntitysLast() As PromptSelectionResult
 
         Dim db As Database = HostApplicationServices.WorkingDatabase
@@ -372,6 +401,14 @@ Public Module SelectSet
         ' Selects every object that the open polyline through these points crosses.
         Dim M_psr As PromptSelectionResult = M_Ed.SelectFence(myPtColl)
         Return M_psr
+    End Function
+
+    ''' <summary>
+    ''' 펜스에 걸리는 객체 중 타입, 레이어, 색상이 맞는 것 (-1 = any colour).
+    ''' </summary>
+    Public Function SelectFence(myPtColl As Point3dCollection, sEntityType As String, sLayer As String, Color As Integer) As PromptSelectionResult
+        Dim M_Ed As Editor = Core.Application.DocumentManager.MdiActiveDocument.Editor
+        Return M_Ed.SelectFence(myPtColl, GetFilter(sEntityType, sLayer, Color))
     End Function
 
     ' Select DBText , MText
