@@ -1685,8 +1685,8 @@ Partial Public Module AcadUtility
             LWPLine.SetPointAt(i, Vertices(cRev - i))
         Next i
 
-        ' Only the segments between vertices are rewritten; the bulge stored on the last vertex is
-        ' left as it was.
+        ' The segments between vertices are rewritten here; the closing segment of a closed
+        ' polyline, stored on the last vertex, is negated after the loop.
         For i = 0 To cRev - 1
             ' Bulges is a one-based Collection, so Bulges(cRev - i) holds the bulge of original
             ' segment cRev - i - 1, the segment that becomes new segment i once it is walked
@@ -1695,6 +1695,7 @@ Partial Public Module AcadUtility
             ' bulge of old segment 1.
             LWPLine.SetBulgeAt(i, -1 * Bulges(cRev - i))
         Next i
+        If LWPLine.Closed Then LWPLine.SetBulgeAt(cRev, -1 * Bulges(cRev + 1))
         Return LWPLine
     End Function
 
