@@ -3,7 +3,7 @@ Imports Autodesk.AutoCAD.ApplicationServices
 Imports Autodesk.AutoCAD.DatabaseServices
 Imports Autodesk.AutoCAD.Geometry
 Imports BDY.Generic
-Module [struct]
+Public Module [struct]
 #Region "struct"
     Public Sub acutPrintf(s As String)
     End Sub
@@ -490,6 +490,8 @@ Module [struct]
     End Class
     Public Class str_TopLink
         Public row_count As Integer
+        Public dx As Double
+        Public dy As Double
         Public col_count As Integer
         Public ExtendX1 As Double
         Public ExtendY1 As Double
@@ -515,7 +517,7 @@ Module [struct]
         Public col1 As Integer
 
         Public row1 As Integer
-        Public cow2 As Integer
+        Public col2 As Integer
         Public row2 As Integer
 
         Public ez5_limits As Integer

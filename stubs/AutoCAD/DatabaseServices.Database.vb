@@ -31,7 +31,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Private ReadOnly dicts As New Dictionary(Of String, DBDictionary)
         Private dimStyleData As New DimStyleTableRecord()
 
-        Public ReadOnly Property TransactionManager As New TransactionManager()
+        Public ReadOnly Property TransactionManager As TransactionManager = New ApplicationServices.TransactionManager()
         Public Property Filename As String = ""
         Public Property TileMode As Boolean = True
         Public Property Cecolor As Color = Color.FromColorIndex(ColorMethod.ByLayer, 256)

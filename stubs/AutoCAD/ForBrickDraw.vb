@@ -154,3 +154,27 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     End Class
 
 End Namespace
+
+Namespace Autodesk.AutoCAD.ApplicationServices
+
+    ''' <summary>The document's lock: nothing else writes to the drawing, so it only has to be released.</summary>
+    Public Class DocumentLock
+        Implements IDisposable
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
+    End Class
+
+    Partial Public Class Document
+
+        Public Function LockDocument() As DocumentLock
+            Return New DocumentLock()
+        End Function
+    End Class
+
+    ''' <summary>The document's transaction manager: the database's one is made of this kind.</summary>
+    Public Class TransactionManager
+        Inherits DatabaseServices.TransactionManager
+    End Class
+
+End Namespace
