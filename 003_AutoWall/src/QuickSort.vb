@@ -1,4 +1,4 @@
-Module QuickSort
+Public Module QuickSort
     ''' <summary>
     ''' -2 marks an omitted bound, so a caller cannot pass -2 as a real index; it is replaced by the
     ''' array's own bound.

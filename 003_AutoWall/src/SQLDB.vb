@@ -215,7 +215,12 @@ Public Class SQLDB
     Public Function IsConnectedToInternet(Optional ByRef pConnectMode As Int32 = 2) As Boolean
         Dim dwConnectionState As Long
         Dim bIntene As Boolean
-        bIntene = InternetGetConnectedState(dwConnectionState, 0&)
+        ' Without the wininet library (not Windows) there is no connection to check: not connected.
+        Try
+            bIntene = InternetGetConnectedState(dwConnectionState, 0&)
+        Catch ex As DllNotFoundException
+            Return False
+        End Try
         pConnectMode = dwConnectionState
         Return bIntene
     End Function

@@ -876,7 +876,7 @@ Public Class clsReadFile
                     dWallS1 = dWallS1 * 1000
                     lin_a = lin_a.Remove(0, lin_a.IndexOf(":") + 1)
                     lin = lin_a.Remove(0, lin_a.IndexOf(":") + 1)
-                    dWallSlope1 = (Rad(Math.Atan(Val(lin))))
+                    dWallSlope1 = (Degrees(Math.Atan(Val(lin))))
                 End If
                 If lin.IndexOf("작용하중크기") > -1 Then
                     lin = lin.Remove(0, lin.IndexOf(":") + 1)

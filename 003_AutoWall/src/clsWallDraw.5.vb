@@ -425,7 +425,7 @@ Partial Public Class clsWallDraw
         Dim curEL As Double = LOW
         BH = LOW
         BRKL(B).x1 = BS
-        BRKL(B).x2 = CDbl(Module2.dhRound(BS + BRW, 3))
+        BRKL(B).x2 = CDbl(ezLib.ezFunction.dhRound(BS + BRW, 3))
         BRKL(B).y1 = BH
         BRKL(B).s = S
         BRKL(B).y2 = BH + BRH
@@ -436,15 +436,15 @@ Partial Public Class clsWallDraw
         Do
             pts(0, 0) = BS * Module1.Hscl
             ' Y values are measured from minEL, so the lowest elevation lands at drawing y=0.
-            pts(0, 1) = Module2.SubtractDec(curEL, minEL) * Module1.Vscl
+            pts(0, 1) = ezLib.ezFunction.SubtractDec(curEL, minEL) * Module1.Vscl
             pts(1, 0) = BS * Module1.Hscl
-            pts(1, 1) = Module2.SubtractDec(curEL + BRH, minEL) * Module1.Vscl
+            pts(1, 1) = ezLib.ezFunction.SubtractDec(curEL + BRH, minEL) * Module1.Vscl
             pts(2, 0) = (BS + BRW) * Module1.Hscl
-            pts(2, 1) = Module2.SubtractDec(curEL + BRH, minEL) * Module1.Vscl
+            pts(2, 1) = ezLib.ezFunction.SubtractDec(curEL + BRH, minEL) * Module1.Vscl
             pts(3, 0) = (BS + BRW) * Module1.Hscl
-            pts(3, 1) = Module2.SubtractDec(curEL, minEL) * Module1.Vscl
+            pts(3, 1) = ezLib.ezFunction.SubtractDec(curEL, minEL) * Module1.Vscl
             pts(4, 0) = BS * Module1.Hscl
-            pts(4, 1) = Module2.SubtractDec(curEL, minEL) * Module1.Vscl
+            pts(4, 1) = ezLib.ezFunction.SubtractDec(curEL, minEL) * Module1.Vscl
             If Module1.fgDrawBrick Then
                 If Draw_fg = 1 Then
                     MakeEntities.DrawPLine(pts, "블럭", 0, False, plineFg, 0)
@@ -466,7 +466,7 @@ Partial Public Class clsWallDraw
             curEL += BRH * 2
         Loop While curEL + BRH < TOP + 1
         BRKT(T).x1 = BS
-        BRKT(T).x2 = CDbl(Module2.dhRound(BS + BRW, 3))
+        BRKT(T).x2 = CDbl(ezLib.ezFunction.dhRound(BS + BRW, 3))
         BRKT(T).y1 = TH
         BRKT(T).s = S
         BRKT(T).y2 = TH + BRH
