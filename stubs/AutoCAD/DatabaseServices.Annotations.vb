@@ -830,8 +830,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
 
         Public ReadOnly Property Area As Double
             Get
-                Dim areas = Loops.Select(Function(p) Math.Abs(Enumerable.Range(0, p.Count - 1).Sum(Function(i) p(i).X * p(i + 1).Y - p(i + 1).X * p(i).Y)) / 2).OrderByDescending(Function(a) a).ToList()
-                Return If(areas.Count = 0, 0, areas(0) - areas.Skip(1).Sum())
+                ' Several separate pieces (after a union) and holes: see Shape in ForEzLib.vb.
+                Return Shape().Area
             End Get
         End Property
 

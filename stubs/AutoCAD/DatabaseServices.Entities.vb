@@ -240,16 +240,24 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     Partial Public Class Curve
         Inherits Entity
 
-        Public Overridable ReadOnly Property StartPoint As Point3d
+        ''' <summary>Setting it is for the curves that allow it (a Line); the others refuse.</summary>
+        Public Overridable Property StartPoint As Point3d
             Get
                 Return Pieces().First().P
             End Get
+            Set(value As Point3d)
+                Throw New Runtime.Exception(ErrorStatus.NotApplicable)
+            End Set
         End Property
 
-        Public Overridable ReadOnly Property EndPoint As Point3d
+        ''' <summary>Setting it is for the curves that allow it (a Line); the others refuse.</summary>
+        Public Overridable Property EndPoint As Point3d
             Get
                 Return Pieces().Last().Q
             End Get
+            Set(value As Point3d)
+                Throw New Runtime.Exception(ErrorStatus.NotApplicable)
+            End Set
         End Property
 
         Public Overridable ReadOnly Property Closed As Boolean
@@ -271,7 +279,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             p1 = pointer1 : p2 = pointer2
         End Sub
 
-        Public Shadows Property StartPoint As Point3d
+        Public Overrides Property StartPoint As Point3d
             Get
                 Return p1
             End Get
@@ -280,7 +288,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             End Set
         End Property
 
-        Public Shadows Property EndPoint As Point3d
+        Public Overrides Property EndPoint As Point3d
             Get
                 Return p2
             End Get
