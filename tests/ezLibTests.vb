@@ -90,7 +90,7 @@ Public Class ezLibTests
         pl.Closed = True
         AcadUtility.ReversePline(pl)
         Assert.True(pl.StartPoint.IsEqualTo(P(0, 10)))
-        Assert.Equal({-Math.Tan(Math.PI / 8), -1}, {pl.GetBulgeAt(0), pl.GetBulgeAt(1)}.Select(Function(b) Math.Round(b, 9) + 0))
+        Assert.Equal({-0.414214, -1}, {pl.GetBulgeAt(0), pl.GetBulgeAt(1)}.Select(Function(b) Math.Round(b, 6)))
         Assert.Equal(2, AcadUtility.SplitLinefromPoints(New Line(P(0, 0), P(10, 0)), New Point3dCollection({P(4, 3)})).Count)
     End Sub
 

@@ -396,6 +396,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Property
 
         Public Overrides Sub TransformBy(transform As Matrix3d)
+            If OutOfPlan(transform) Then TransformBy3d(transform) : Exit Sub
             Dim s = StartPoint.TransformBy(transform), e = EndPoint.TransformBy(transform)
             Dim mirrored = Vector3d.XAxis.TransformBy(transform).CrossProduct(Vector3d.YAxis.TransformBy(transform)).Z < 0
             Center = Center.TransformBy(transform)
@@ -408,6 +409,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Sub
 
         Friend Overrides Function Pieces() As List(Of Piece)
+            If Not InPlan() Then Return Pieces3d()
             Return New List(Of Piece) From {Piece.Round(Center, Radius, StartAngle, TotalAngle)}
         End Function
     End Class

@@ -591,7 +591,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Return If(n.Length < 0.000000001, Vector3d.ZAxis, n.GetNormal())
         End Function
 
-        Public Function GetPlane() As Plane
+        Public Overridable Function GetPlane() As Plane
             Return New Plane(Paths().SelectMany(Function(p) p).DefaultIfEmpty(Point3d.Origin).First(), OutlineNormal())
         End Function
 
@@ -685,10 +685,10 @@ Namespace Autodesk.AutoCAD.DatabaseServices
 
     Partial Public Class Arc
         Friend Overrides Function ParamAt(t As Double) As Double
-            Return StartAngle + t * TotalAngle
+            Return StartAngle + t / Pieces().Count * TotalAngle
         End Function
         Friend Overrides Function TAt(param As Double) As Double
-            Return (param - StartAngle) / TotalAngle
+            Return (param - StartAngle) / TotalAngle * Pieces().Count
         End Function
     End Class
 
@@ -791,7 +791,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Return arc
         End Function
 
-        Public Function GetPlane() As Plane
+        Public Overrides Function GetPlane() As Plane
             Return New Plane(New Point3d(0, 0, Elevation), Normal)
         End Function
     End Class
@@ -1079,6 +1079,50 @@ Namespace Autodesk.AutoCAD.EditorInput
                 Return flags(name)
             End Get
         End Property
+    End Class
+
+End Namespace
+
+Namespace Autodesk.AutoCAD.DatabaseServices
+
+    ''' <summary>An arc out of the XY plane: its angles run in the plane of its normal (the host's arbitrary-axis
+    ''' X and Y); its outline is straight pieces of at most 5 degrees.</summary>
+    Partial Public Class Arc
+        Private Function Axes() As Vector3d()
+            Dim x = Normal.GetPerpendicularVector()
+            Return {x, Normal.GetNormal().CrossProduct(x)}
+        End Function
+
+        ''' <summary>The normal is +Z.</summary>
+        Friend Function InPlan() As Boolean
+            Dim n = Normal.GetNormal()
+            Return Math.Abs(n.X) < 0.000000001 AndAlso Math.Abs(n.Y) < 0.000000001 AndAlso n.Z > 0
+        End Function
+
+        Friend Function Pieces3d() As List(Of Piece)
+            Dim ax = Axes(), n = Math.Max(1, CInt(Math.Ceiling(TotalAngle / (Math.PI / 36)))), list As New List(Of Piece)
+            Dim at = Function(a As Double) Center + ax(0) * (Radius * Math.Cos(a)) + ax(1) * (Radius * Math.Sin(a))
+            For i = 0 To n - 1
+                list.Add(Piece.Straight(at(StartAngle + TotalAngle * i / n), at(StartAngle + TotalAngle * (i + 1) / n)))
+            Next
+            Return list
+        End Function
+
+        ''' <summary>True when the arc or its image is not in plan: then TransformBy3d does the work.</summary>
+        Friend Function OutOfPlan(transform As Matrix3d) As Boolean
+            Dim ax = Axes()
+            Return Not InPlan() OrElse Not ax(0).TransformBy(transform).CrossProduct(ax(1).TransformBy(transform)).IsParallelTo(Vector3d.ZAxis)
+        End Function
+
+        Friend Sub TransformBy3d(transform As Matrix3d)
+            Dim ax = Axes(), s = StartPoint.TransformBy(transform), e = EndPoint.TransformBy(transform)
+            Normal = ax(0).TransformBy(transform).CrossProduct(ax(1).TransformBy(transform)).GetNormal()
+            Center = Center.TransformBy(transform)
+            Radius = Center.DistanceTo(s)
+            ax = Axes()
+            StartAngle = Math.Atan2(Center.GetVectorTo(s).DotProduct(ax(1)), Center.GetVectorTo(s).DotProduct(ax(0)))
+            EndAngle = Math.Atan2(Center.GetVectorTo(e).DotProduct(ax(1)), Center.GetVectorTo(e).DotProduct(ax(0)))
+        End Sub
     End Class
 
 End Namespace
