@@ -76,7 +76,7 @@ Partial Public Class clsProfileCut
 
             For Each id As ObjectId In acBlkTblRec
 
-                Application.DoEvents()
+                System.Windows.Forms.Application.DoEvents()
 
                 Dim acEnt As Entity = _
                     DirectCast(trans.GetObject(id, OpenMode.ForWrite), _
@@ -310,7 +310,7 @@ Partial Public Class clsProfileCut
                 'Get the corresponding Ids
                 PickedEntities = acSSet.GetObjectIds()
                 For Each id As ObjectId In PickedEntities
-                    Application.DoEvents()
+                    System.Windows.Forms.Application.DoEvents()
 
                     Dim acEnt As Entity = _
                         DirectCast(trans.GetObject(id, OpenMode.ForWrite), Entity)
@@ -372,7 +372,7 @@ Partial Public Class clsProfileCut
             If (aSSRes.Status = PromptStatus.OK) AndAlso _
                 aSSRes.Value.Count > 0 Then
                 For Each id As ObjectId In aSSRes.Value.GetObjectIds()
-                    Application.DoEvents()
+                    System.Windows.Forms.Application.DoEvents()
                     Dim acEnt As Entity = _
                         DirectCast(trans.GetObject(id, OpenMode.ForWrite), Entity)
 

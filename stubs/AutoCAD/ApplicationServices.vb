@@ -16,6 +16,8 @@ Namespace Autodesk.AutoCAD.ApplicationServices.Core
         Public Shared Function GetSystemVariable(name As String) As Object
             Dim db = DocumentManager.MdiActiveDocument.Database
             If String.Equals(name, "CLAYER", StringComparison.OrdinalIgnoreCase) Then Return DirectCast(db.Clayer.GetObject(OpenMode.ForRead), LayerTableRecord).Name
+            If String.Equals(name, "EXTMIN", StringComparison.OrdinalIgnoreCase) Then Return db.Extmin
+            If String.Equals(name, "EXTMAX", StringComparison.OrdinalIgnoreCase) Then Return db.Extmax
             Dim value As Object = Nothing
             If sysVars.TryGetValue(name, value) Then Return value
             Return Nothing
