@@ -1,6 +1,6 @@
 ' Stand-in for the CAD host's API: the members that 007 DwgCutting calls beyond the common ones: the
-' document lock (also with a mode), the drawing's extents (EXTMIN/EXTMAX), and copying objects into a
-' block of the same drawing (DeepCloneObjects) or of another one (WblockCloneObjects) with their id map.
+' document lock (also with a mode), the drawing's extents (EXTMIN/EXTMAX), and copying entities within
+' the drawing (DeepCloneObjects) with the pairs of its id map.
 Imports Autodesk.AutoCAD.Geometry
 
 Namespace Autodesk.AutoCAD.ApplicationServices
@@ -37,53 +37,29 @@ End Namespace
 
 Namespace Autodesk.AutoCAD.DatabaseServices
 
-    Public Enum DuplicateRecordCloning
-        NotApplicable = 0
-        Ignore = 1
-        Replace = 2
-        XrefMangleName = 3
-        MangleName = 4
-        MustBeUnique = 5
-    End Enum
-
     ''' <summary>One source object and its copy.</summary>
     Public Structure IdPair
         Public ReadOnly Property Key As ObjectId
         Public ReadOnly Property Value As ObjectId
         Public ReadOnly Property IsCloned As Boolean
         Public ReadOnly Property IsPrimary As Boolean
-        Public ReadOnly Property IsOwnerXlated As Boolean
 
-        Public Sub New(key As ObjectId, value As ObjectId, isCloned As Boolean, isPrimary As Boolean, isOwnerXlated As Boolean)
-            Me.Key = key : Me.Value = value : Me.IsCloned = isCloned : Me.IsPrimary = isPrimary : Me.IsOwnerXlated = isOwnerXlated
+        Public Sub New(key As ObjectId, value As ObjectId, isCloned As Boolean, isPrimary As Boolean)
+            Me.Key = key : Me.Value = value : Me.IsCloned = isCloned : Me.IsPrimary = isPrimary
         End Sub
     End Structure
 
-    ''' <summary>The source-to-copy pairs of a clone.</summary>
-    Public Class IdMapping
-        Implements IEnumerable(Of IdPair), IDisposable
-        Private ReadOnly pairs As New List(Of IdPair)
-
-        Public Sub Add(pair As IdPair)
-            pairs.Add(pair)
-        End Sub
-
-        Default Public ReadOnly Property Item(key As ObjectId) As IdPair
-            Get
-                Return pairs.Last(Function(p) p.Key = key)
-            End Get
-        End Property
+    ''' <summary>The pairs of a copy, enumerated (the map itself is in ForEzLib.vb).</summary>
+    Partial Public Class IdMapping
+        Implements IEnumerable(Of IdPair)
 
         Public Function GetEnumerator() As IEnumerator(Of IdPair) Implements IEnumerable(Of IdPair).GetEnumerator
-            Return pairs.GetEnumerator()
+            Return Pairs.Select(Function(p) New IdPair(p.Key, p.Value, True, True)).ToList().GetEnumerator()
         End Function
 
         Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return GetEnumerator()
         End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
     End Class
 
     Partial Public Class Database
@@ -109,31 +85,11 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Return ModelSpace.Entities.Where(Function(e) Not e.IsErased).SelectMany(Function(e) e.Paths()).SelectMany(Function(p) p).ToList()
         End Function
 
-        ''' <summary>Copies the entities into the block owner of this drawing, each entry of idMap pairing a source with its copy.</summary>
+        ''' <summary>Copies the entities into the block owner of this drawing; idMap pairs each source with its copy.</summary>
         Public Sub DeepCloneObjects(identifiers As ObjectIdCollection, owner As ObjectId, idMap As IdMapping, deferXlation As Boolean)
-            CloneInto(identifiers, owner, idMap, DuplicateRecordCloning.Ignore)
-        End Sub
-
-        ''' <summary>Copies the entities (of any drawing) into the block owner (of any drawing); the layers they
-        ''' are on come along, and with Replace an existing layer of that name takes the source's settings.</summary>
-        Public Sub WblockCloneObjects(identifiers As ObjectIdCollection, id As ObjectId, mapping As IdMapping, cloning As DuplicateRecordCloning, deferTranslation As Boolean)
-            CloneInto(identifiers, id, mapping, cloning)
-        End Sub
-
-        Private Shared Sub CloneInto(ids As ObjectIdCollection, owner As ObjectId, map As IdMapping, cloning As DuplicateRecordCloning)
             Dim target = DirectCast(owner.Open(False), BlockTableRecord)
-            Dim layers = target.Database.Table("Layer")
-            For Each id In ids
-                Dim src = DirectCast(id.Open(False), Entity)
-                Dim srcLayer = src.LayerRecord()
-                Dim layer = DirectCast(layers.Find(srcLayer.Name), LayerTableRecord)
-                If layer Is Nothing Then
-                    layers.Add(New LayerTableRecord() With {.Name = srcLayer.Name, .Color = srcLayer.Color, .IsOff = srcLayer.IsOff})
-                ElseIf cloning = DuplicateRecordCloning.Replace AndAlso layer IsNot srcLayer Then
-                    layer.Color = srcLayer.Color : layer.IsOff = srcLayer.IsOff
-                End If
-                Dim copy = DirectCast(src.Clone(), Entity)
-                map.Add(New IdPair(id, target.AppendEntity(copy), True, True, True))
+            For Each id In identifiers
+                idMap.Pairs(id) = target.AppendEntity(DirectCast(id.Open(False).Clone(), Entity))
             Next
         End Sub
     End Class
