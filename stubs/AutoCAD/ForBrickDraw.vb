@@ -1,5 +1,5 @@
 ' Stand-in for the CAD host's API: the members that 005 BrickDraw calls beyond the rest of the stand-in
-' (a polyline's segments, the document lock, the document's transaction manager).
+' (a polyline's segments, the document's transaction manager; the document lock is in ForDwgCutting.vb).
 Imports Autodesk.AutoCAD.Geometry
 
 Namespace Autodesk.AutoCAD.DatabaseServices
@@ -14,21 +14,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
 End Namespace
 
 Namespace Autodesk.AutoCAD.ApplicationServices
-
-    ''' <summary>The document's lock: nothing else writes to the drawing, so it only has to be released.</summary>
-    Public Class DocumentLock
-        Implements IDisposable
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
-    End Class
-
-    Partial Public Class Document
-
-        Public Function LockDocument() As DocumentLock
-            Return New DocumentLock()
-        End Function
-    End Class
 
     ''' <summary>The document's transaction manager: the database's one is made of this kind.</summary>
     Public Class TransactionManager
