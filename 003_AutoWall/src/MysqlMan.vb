@@ -222,7 +222,7 @@ Public Class MySqlMan
 
         Dim nowY As Decimal = Year(Date.Now)
         Dim nowM As Decimal = Month(Date.Now)
-        Dim nowD As Decimal = Day(Date.Now)
+        Dim nowD As Decimal = Microsoft.VisualBasic.Day(Date.Now)
         Dim freeDay As Date = DateSerial(Int(nowY), Int(nowM), Int(nowD) + 15)
         insertCommand.Parameters.Add("?free_day", freeDay)
         Dim myError As MySql.Data.MySqlClient.MySqlException
@@ -259,7 +259,7 @@ Public Class MySqlMan
 
         Dim nowY As Decimal = Year(Date.Now)
         Dim nowM As Decimal = Month(Date.Now)
-        Dim nowD As Decimal = Day(Date.Now)
+        Dim nowD As Decimal = Microsoft.VisualBasic.Day(Date.Now)
         Dim freeDay As Date = DateSerial(Int(nowY), Int(nowM + m), Int(nowD) + 15)
 
         If lic_type = LicenseType.rent Then

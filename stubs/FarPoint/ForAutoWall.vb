@@ -90,3 +90,33 @@ Namespace FarPoint.Win.Spread
         End Sub
     End Class
 End Namespace
+
+Namespace FarPoint.Win
+    Public Enum ButtonAlign
+        Left = 0
+        Right = 1
+    End Enum
+End Namespace
+
+Namespace FarPoint.Win.Spread
+    Partial Public Class HeaderArea
+        Public Property Visible As Boolean = True
+    End Class
+End Namespace
+
+Namespace FarPoint.Win.Spread.CellType
+    Partial Public Class CheckBoxCellType
+        Public Property Caption As String
+    End Class
+
+    Partial Public Class TextCellType
+        Public Property WordWrap As Boolean
+        Public Property ButtonAlign As FarPoint.Win.ButtonAlign
+    End Class
+
+    ''' <summary>A cell that offers a list of items to choose from.</summary>
+    Public Class ListBoxCellType
+        Inherits BaseCellType
+        Public Property Items As String()
+    End Class
+End Namespace
