@@ -240,16 +240,24 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     Partial Public Class Curve
         Inherits Entity
 
-        Public Overridable ReadOnly Property StartPoint As Point3d
+        ''' <summary>Setting it is for the curves that allow it (a Line); the others refuse.</summary>
+        Public Overridable Property StartPoint As Point3d
             Get
                 Return Pieces().First().P
             End Get
+            Set(value As Point3d)
+                Throw New Runtime.Exception(ErrorStatus.NotApplicable)
+            End Set
         End Property
 
-        Public Overridable ReadOnly Property EndPoint As Point3d
+        ''' <summary>Setting it is for the curves that allow it (a Line); the others refuse.</summary>
+        Public Overridable Property EndPoint As Point3d
             Get
                 Return Pieces().Last().Q
             End Get
+            Set(value As Point3d)
+                Throw New Runtime.Exception(ErrorStatus.NotApplicable)
+            End Set
         End Property
 
         Public Overridable ReadOnly Property Closed As Boolean
@@ -271,7 +279,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             p1 = pointer1 : p2 = pointer2
         End Sub
 
-        Public Shadows Property StartPoint As Point3d
+        Public Overrides Property StartPoint As Point3d
             Get
                 Return p1
             End Get
@@ -280,7 +288,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             End Set
         End Property
 
-        Public Shadows Property EndPoint As Point3d
+        Public Overrides Property EndPoint As Point3d
             Get
                 Return p2
             End Get
@@ -388,6 +396,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Property
 
         Public Overrides Sub TransformBy(transform As Matrix3d)
+            If OutOfPlan(transform) Then TransformBy3d(transform) : Exit Sub
             Dim s = StartPoint.TransformBy(transform), e = EndPoint.TransformBy(transform)
             Dim mirrored = Vector3d.XAxis.TransformBy(transform).CrossProduct(Vector3d.YAxis.TransformBy(transform)).Z < 0
             Center = Center.TransformBy(transform)
@@ -400,6 +409,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Sub
 
         Friend Overrides Function Pieces() As List(Of Piece)
+            If Not InPlan() Then Return Pieces3d()
             Return New List(Of Piece) From {Piece.Round(Center, Radius, StartAngle, TotalAngle)}
         End Function
     End Class
