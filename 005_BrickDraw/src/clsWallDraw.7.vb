@@ -228,7 +228,7 @@ Partial Public Class clsWallDraw
         p1 = New P3 : P2 = New P3
         p1.X = L(1).LENGTH * Hscl : p1.Y = (L(1).EL - minEL) * Vscl
         P2.X = L(1).LENGTH * Hscl : P2.Y = (L(1).FH - minEL) * Vscl
-        Dim d = (p1.Y - minEL) / PanelA
+        Dim d = p1.Y / PanelA
         Dim H_s As Integer = Math.Floor(d) + 1
         ' mo shifts the row grid. Example with minEL 0: p1.Y 2.5 and PanelA 1 give H_s 3 and mo
         ' -0.5, so the rows start at -0.5, 0.5, 1.5 and so on.
@@ -282,8 +282,50 @@ Partial Public Class clsWallDraw
         Next
 
 
-        Return PanelDrawLeft
+        Return bs + dx
     End Function
+    ''' <summary>
+    ''' Draws every panel column after the first, xmY apart (xmY is where the first column ends),
+    ''' up to the wall's end. Each column is laid as in PanelDrawLeft, with its levels taken at the
+    ''' column's middle; odd columns are raised half a panel, and the last column is cut at the end.
+    ''' </summary>
+    Private Sub PanelDrawCenter(ByVal CutSta() As STATION, ByVal xmY As Double, ByVal mY As Double)
+        Dim hw As Double = PanelA / 2
+        Dim xe As Double = CutSta(CutSta.Length - 1).LENGTH * Hscl
+        Dim bs As Double = xmY
+        Dim c As Integer = 1
+        Dim EL1 As Double, FH1 As Double
+        If xmY <= 0 Then Exit Sub
+
+        Do While bs < xe - 0.001
+            Call Cal_Elevation(1, CutSta, (bs + Math.Min(bs + xmY, xe)) / 2, FH1, EL1)
+            Dim m As Double = mY + (c Mod 2) * hw
+            Dim So As Integer = Math.Floor(((EL1 - minEL) / PanelA) - 2)
+            Dim Eo As Integer = Math.Floor(((FH1 - minEL) / PanelA) + 1)
+            For k As Integer = So To Eo
+                Dim yy1 = k * PanelA + m
+                Dim yy2 = yy1 + PanelA
+                Dim px As Polyline = Nothing
+                Dim bTop As Boolean = yy1 + PanelA > FH1 - minEL
+                If bTop Then
+                    ' As in the first column: the top row is cut to the nearest allowed quarter.
+                    Dim dt As Double = ClosePoint(yy1, FH1)
+                    If dt = 0 Then Exit For
+                    px = PanelDivid(PanelLines(bs, yy1, emCutSlope.LEVEL, 0), bs, yy1, yy1 + dt, emCut.UP)
+                ElseIf yy2 > EL1 - minEL Then
+                    px = PanelLines(bs, yy1, emCutSlope.LEVEL, 0)
+                End If
+                If px IsNot Nothing AndAlso bs + PanelB > xe Then px = PanelDivid(px, bs, yy1, xe, emCut.TOP1)
+                If px IsNot Nothing Then
+                    px.Layer = FaciaLayer
+                    MakeEntities.AddEntity(px)
+                End If
+                If bTop Then Exit For
+            Next
+            bs = bs + xmY
+            c = c + 1
+        Loop
+    End Sub
     ''' <summary>
     ''' Returns the offset above the row base that comes closest to the finish level: 0, a quarter,
     ''' a half, three quarters or a full panel. b34TopPanel allows the quarter and three-quarter

@@ -225,7 +225,7 @@ Partial Public Class clsWallDraw
         Dim d1 As Double = 0.5 * A / Tan(a1)
         Dim C As Point3d = New Point3d(pt.X + d1, pt.Y + 0.5 * A, 0)
         Dim pl As New Polyline
-        Dim d As Double = Distance(pt, C)
+        Dim d As Double = ezFunction.Distance(pt, C)
         ' The six corners sit at 0°, 60° … 300° around C. The corner at 240° lands exactly on pt,
         ' so pt is the lower-left corner and A is the height across the flat top and bottom.
         For i As Integer = 0 To 5
@@ -243,7 +243,7 @@ Partial Public Class clsWallDraw
     End Function
 
     Private Function PanelMake(ByVal x1 As Double, ByVal y1 As Double, Optional ByVal AddY As Double = 0) As Polyline
-        Dim pl As Polyline = PanelLines(x1, y1, AddY, 0)
+        Dim pl As Polyline = PanelLines(x1, y1, emCutSlope.LEVEL, AddY)
         ' The layer is set before AddEntity so the panel goes in on the facing layer.
         pl.Layer = FaciaLayer
         AddEntity(pl)

@@ -13,7 +13,7 @@ Partial Public Class clsWallDraw
 #Region "Main Variable "
     Public Shared kOrigin As Point3d
     Public Shared kXAxis As Vector3d
-    Public Shared kYAxis As Vector3d
+    Public Shared kYAxis As Vector3d = New Vector3d(0.0, 1.0, 0.0)
     Public Shared kZAxis As Vector3d
 
     Public bAlignFlag As Boolean
