@@ -32,7 +32,7 @@ Partial Public Class WallArea
         XL.BRH = Me.BRH
         XL.CBRW = Me.CBRW
         XL.CBRH = Me.CBRH
-        If GRDLS.Count = 0 Then Me.Read_DFLAG()
+        If GRDLS Is Nothing OrElse GRDLS.Count = 0 Then Me.Read_DFLAG()
         Me.excelH_Input()
         If Me.GRIDS.Count > 0 Then
             Me.excelBogangto()
@@ -113,6 +113,26 @@ Partial Public Class WallArea
         Return 1
     End Function
 
+    ''' <summary>
+    ''' The cap area: the sum of the areas of the (lightweight) polylines on the layer, one per cap block, in m² like
+    ''' WallAreas (drawing units are mm). 0 when the layer has none.
+    ''' </summary>
+    Public Function Area_Cap_Out(ByVal sLayerName As String) As Double
+        Dim ss As PromptSelectionResult = ezLib.SelectSet.GetEntitysAll("LWPOLYLINE,POLYLINE", sLayerName, -1)
+        If ss Is Nothing OrElse ss.Status <> PromptStatus.OK Then Return 0
+        Dim acTrans As Transaction = HostApplicationServices.WorkingDatabase.TransactionManager.StartTransaction
+        Dim area As Double = 0
+        Try
+            For Each id As ObjectId In ss.Value.GetObjectIds()
+                Dim pl As Polyline = TryCast(acTrans.GetObject(id, OpenMode.ForRead), Polyline)
+                If pl IsNot Nothing Then area += pl.Area
+            Next
+        Finally
+            acTrans.Dispose()
+        End Try
+        Return area / 1000000
+    End Function
+
     Private Function PlineGeomExtents(ByVal pPoly As Polyline) As Extents3d
         Dim extPoly = pPoly.GeometricExtents
         Return extPoly
@@ -158,13 +178,15 @@ Partial Public Class WallArea
                 H = Me.getWallFH(X2)
                 L = Me.getWallBH(X2)
                 Me.STA(StaNO).RightTOP = (H.Item(1) - L.Item(1)) / 1000
+            Else
+                Me.WallAreas.Add(0)
             End If
             DoEvents()
             pResult1.Dispose()
             pl.Dispose()
             Rinter.Dispose()
-            ' StaNO advances for every key. WallAreas only grows when the strip intersects the
-            ' wall.
+            ' StaNO advances for every key, and WallAreas grows by one area (0 for a strip beside
+            ' the wall) for every key.
             pt1 = New Point3d(X2, pt1.Y, pt1.Z)
             StaNO += 1
         Next

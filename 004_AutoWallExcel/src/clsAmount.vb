@@ -123,8 +123,7 @@ Partial Public Class clsAmount
         XL.BRH = BRH
         XL.CBRW = CBRW
         XL.CBRH = CBRH
-        ' GRDLS must already exist, because only Read_DFLAG creates it.
-        If GRDLS.Count = 0 Then
+        If GRDLS Is Nothing OrElse GRDLS.Count = 0 Then
             Read_DFLAG()
         End If
         ' excelSokche and excelBogangto read STA, so Data_Sort must have run before this.
@@ -365,8 +364,8 @@ Partial Public Class clsAmount
                 XL.SetupColor(col, "B", row, "O", row, 36)
             ElseIf i = 37 Then
                 row = row + 8
-                XL.InputToGongS(col, row + 1)
-                XL.InputToGongT(col, row + 1, i - 36, i)
+                XL.InputToGongS(col, row)
+                XL.InputToGongT(col, row, i - 36, i)
                 XL.SetupColor(col, "B", row, "O", row, 36)
             ElseIf 1 < i And i < 13 Then
                 XL.InputToGongT(col, row, i, i)
@@ -588,5 +587,29 @@ Partial Public Class clsAmount
             Exit Sub
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' Brick width and height in drawing units (mm) from the polylines on the layer, one per brick: the size
+    ''' most of them have, so that cut bricks do not count. W and H are left as they are when the layer has none.
+    ''' </summary>
+    Public Sub Read_BrickSize(ByVal sLayerName As String, ByRef W As Double, ByRef H As Double)
+        Dim ss As PromptSelectionResult = ezLib.SelectSet.GetEntitysAll("LWPOLYLINE,POLYLINE", sLayerName, -1)
+        If ss Is Nothing OrElse ss.Status <> PromptStatus.OK Then Exit Sub
+        Dim sizes As New Dictionary(Of (W As Double, H As Double), Integer)
+        Dim tr As Transaction = Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction()
+        Try
+            For Each objID As ObjectId In ss.Value.GetObjectIds()
+                Dim ext As Extents3d = CType(tr.GetObject(objID, OpenMode.ForRead), Entity).GeometricExtents
+                Dim size = (Math.Round(ext.MaxPoint.X - ext.MinPoint.X, 1), Math.Round(ext.MaxPoint.Y - ext.MinPoint.Y, 1))
+                If sizes.ContainsKey(size) Then sizes(size) += 1 Else sizes.Add(size, 1)
+            Next
+        Finally
+            tr.Dispose()
+        End Try
+        If sizes.Count = 0 Then Exit Sub
+        Dim most = sizes.OrderByDescending(Function(s) s.Value).First().Key
+        W = most.W
+        H = most.H
     End Sub
 End Class
