@@ -134,7 +134,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         ''' <summary>
         ''' 1-4: the left, right, top, bottom edge of every cell (Excel 4's numbering); 7-10: the range's left, top,
-        ''' bottom, right edge; 11, 12: the lines inside it, vertical and horizontal.
+        ''' bottom, right edge; 12: the horizontal lines inside it.
         ''' </summary>
         Public ReadOnly Property Borders(Index As Object) As Border
             Get
@@ -404,7 +404,6 @@ Namespace Microsoft.Office.Interop.Excel
                     Case 10 : If col = rng.C2 Then side = 2
                     Case 8 : If r = rng.R1 Then side = 3
                     Case 9 : If r = rng.R2 Then side = 4
-                    Case 11 : If col < rng.C2 Then side = 2
                     Case 12 : If r < rng.R2 Then side = 4
                 End Select
                 If side <> 0 Then Yield Tuple.Create(c, side)
