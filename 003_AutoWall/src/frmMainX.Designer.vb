@@ -110,48 +110,48 @@ Partial Public Class frmMainX
         Me.spWall.Location = New System.Drawing.Point(6, 6)
         Me.spWall.Name = "spWall"
         Me.spWall.Sheets.AddRange(New FarPoint.Win.Spread.SheetView() {Me.spWall_Sheet1})
-        Me.spWall.Size = New System.Drawing.Size(520, 420)
+        Me.spWall.Size = New System.Drawing.Size(514, 420)
         Me.spWall_Sheet1.SheetName = "Sheet1"
         Me.spWall_Sheet1.ColumnCount = 7
         Me.spWall_Sheet1.RowCount = 100
         Me.spWall_Sheet1.Columns.Get(0).Label = "측점"
-        Me.spWall_Sheet1.Columns.Get(0).Width = 100
+        Me.spWall_Sheet1.Columns.Get(0).Width = 90
         Me.spWall_Sheet1.Columns.Get(1).Label = "부지고"
-        Me.spWall_Sheet1.Columns.Get(1).Width = 65
+        Me.spWall_Sheet1.Columns.Get(1).Width = 60
         Me.spWall_Sheet1.Columns.Get(2).Label = "FH"
-        Me.spWall_Sheet1.Columns.Get(2).Width = 65
+        Me.spWall_Sheet1.Columns.Get(2).Width = 60
         Me.spWall_Sheet1.Columns.Get(3).Label = "GH"
-        Me.spWall_Sheet1.Columns.Get(3).Width = 65
+        Me.spWall_Sheet1.Columns.Get(3).Width = 60
         Me.spWall_Sheet1.Columns.Get(4).Label = "하단고"
-        Me.spWall_Sheet1.Columns.Get(4).Width = 65
+        Me.spWall_Sheet1.Columns.Get(4).Width = 60
         Me.spWall_Sheet1.Columns.Get(5).Label = "연장"
-        Me.spWall_Sheet1.Columns.Get(5).Width = 65
+        Me.spWall_Sheet1.Columns.Get(5).Width = 60
         Me.spWall_Sheet1.Columns.Get(6).Label = "근입깊이"
-        Me.spWall_Sheet1.Columns.Get(6).Width = 65
+        Me.spWall_Sheet1.Columns.Get(6).Width = 60
         '
         'spGrid
         '
-        Me.spGrid.Location = New System.Drawing.Point(532, 6)
+        Me.spGrid.Location = New System.Drawing.Point(524, 6)
         Me.spGrid.Name = "spGrid"
         Me.spGrid.Sheets.AddRange(New FarPoint.Win.Spread.SheetView() {Me.spGrid_Sheet1})
-        Me.spGrid.Size = New System.Drawing.Size(100, 420)
+        Me.spGrid.Size = New System.Drawing.Size(110, 420)
         Me.spGrid_Sheet1.SheetName = "Sheet1"
         Me.spGrid_Sheet1.ColumnCount = 1
         Me.spGrid_Sheet1.RowCount = 100
         Me.spGrid_Sheet1.Columns.Get(0).Label = "그리드 측점"
-        Me.spGrid_Sheet1.Columns.Get(0).Width = 80
+        Me.spGrid_Sheet1.Columns.Get(0).Width = 60
         '
         'spCut
         '
         Me.spCut.Location = New System.Drawing.Point(638, 6)
         Me.spCut.Name = "spCut"
         Me.spCut.Sheets.AddRange(New FarPoint.Win.Spread.SheetView() {Me.spCut_Sheet1})
-        Me.spCut.Size = New System.Drawing.Size(100, 420)
+        Me.spCut.Size = New System.Drawing.Size(110, 420)
         Me.spCut_Sheet1.SheetName = "Sheet1"
         Me.spCut_Sheet1.ColumnCount = 1
         Me.spCut_Sheet1.RowCount = 100
         Me.spCut_Sheet1.Columns.Get(0).Label = "절단 측점"
-        Me.spCut_Sheet1.Columns.Get(0).Width = 80
+        Me.spCut_Sheet1.Columns.Get(0).Width = 60
         '
         'spWallHeight
         '
@@ -165,9 +165,9 @@ Partial Public Class frmMainX
         Me.spWallHeight_Sheet1.Columns.Get(0).Label = "No"
         Me.spWallHeight_Sheet1.Columns.Get(0).Width = 40
         Me.spWallHeight_Sheet1.Columns.Get(1).Label = "STA1"
-        Me.spWallHeight_Sheet1.Columns.Get(1).Width = 90
+        Me.spWallHeight_Sheet1.Columns.Get(1).Width = 85
         Me.spWallHeight_Sheet1.Columns.Get(2).Label = "STA2"
-        Me.spWallHeight_Sheet1.Columns.Get(2).Width = 90
+        Me.spWallHeight_Sheet1.Columns.Get(2).Width = 85
         Me.spWallHeight_Sheet1.Columns.Get(3).Label = "상단"
         Me.spWallHeight_Sheet1.Columns.Get(3).Width = 65
         Me.spWallHeight_Sheet1.Columns.Get(4).Label = "하단"
@@ -175,7 +175,7 @@ Partial Public Class frmMainX
         Me.spWallHeight_Sheet1.Columns.Get(5).Label = "H"
         Me.spWallHeight_Sheet1.Columns.Get(5).Width = 65
         Me.spWallHeight_Sheet1.Columns.Get(6).Label = "파일명"
-        Me.spWallHeight_Sheet1.Columns.Get(6).Width = 110
+        Me.spWallHeight_Sheet1.Columns.Get(6).Width = 100
         Me.spWallHeight_Sheet1.Columns.Get(7).Label = "타입"
         Me.spWallHeight_Sheet1.Columns.Get(7).Width = 45
         '
