@@ -18,7 +18,7 @@ Public Module Module1
     Public iConWall As Integer
     Public OptDir As String = ""
     Public Desc As String = ""
-    Public AutoWall_Type As Integer = 1
+    Public AutoWall_Type As Integer
     Public iReinforcement As Integer
     Public AutoWallXML As New AppDocX.AutoWallLib.AutoWallXML
     Public GridProName(6) As String
