@@ -4,7 +4,7 @@ Imports Autodesk.AutoCAD.DatabaseServices
 Imports Autodesk.AutoCAD.Geometry
 Imports Xunit
 
-''' <summary>007: the wall's profile drawing cut into sheets, each drawn on a drawing of its own.</summary>
+''' <summary>007: the wall's profile drawing cut into sheets (each test on a new drawing, the other one put back after).</summary>
 Public Class DwgCuttingTests
     Implements IDisposable
     Private ReadOnly other As Document = Core.Application.DocumentManager.MdiActiveDocument
