@@ -160,18 +160,18 @@ Partial Public Class clsWallDraw
             Return sta(s).EMBED
         ElseIf EmbedType = Embed.Library Then
 
-            ' Library table: up to 5 gives 0.3, up to 10 gives 0.5, up to 15 gives 0.7, anything
-            ' above gives 0.9.
-            If dh <= 5 Then
-                Return 0.3
-            ElseIf dh <= 10 Then
-                Return 0.5
-            ElseIf dh <= 15 Then
-                Return 0.7
-            ElseIf dh <= 20 Then
-                Return 0.9
+            ' Library table (dh and the result in mm): up to 5 m gives 0.3 m, up to 10 m gives 0.5 m,
+            ' up to 15 m gives 0.7 m, anything above gives 0.9 m.
+            If dh <= 5000 Then
+                Return 300
+            ElseIf dh <= 10000 Then
+                Return 500
+            ElseIf dh <= 15000 Then
+                Return 700
+            ElseIf dh <= 20000 Then
+                Return 900
             Else
-                Return 0.9
+                Return 900
             End If
 
         End If

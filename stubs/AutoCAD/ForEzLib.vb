@@ -35,7 +35,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Dim rings = Loops.Where(Function(l) l.Count > 2).Select(Function(l) factory.CreatePolygon(Ring(l))).ToList()
             Dim result As NTS.Geometry = factory.CreatePolygon()
             For Each r In rings
-                Dim depth = rings.Where(Function(o) o IsNot r).Count(Function(o) o.Contains(r.InteriorPoint))
+                Dim depth = rings.Where(Function(o) o IsNot r).Count(Function(o) o.Contains(r))
                 Dim g As NTS.Geometry = If(r.IsValid, r, r.Buffer(0))
                 result = If(depth Mod 2 = 0, result.Union(g), result.Difference(g))
             Next
