@@ -5,14 +5,14 @@ Imports AppDocX.AutoWallLib
 Imports Xunit
 
 Public Class AppDocXTests
-    Private Shared ReadOnly DataDir As String = DataPath()
+    Friend Shared ReadOnly DataDir As String = DataPath()
 
     Private Shared Function DataPath(<Runtime.CompilerServices.CallerFilePath> Optional src As String = "") As String
         Return Path.Combine(Path.GetDirectoryName(src), "..", "002_AppDocX", "data", "Brivevel", "AutoWall")
     End Function
 
     ''' <summary>A wall worked by hand: H = 5, γ = 20, φ = 30 (Ka = 1/3), no load, layers every 1 m, L = 4.</summary>
-    Private Shared Function HandWall(strip As Boolean) As Design
+    Friend Shared Function HandWall(strip As Boolean) As Design
         Dim ds As New Design
         Dim d = ds.InputData
         d.H1 = 5 : d.Gmr = 20 : d.GMf = 20 : d.GMb = 20 : d.oPir = 30 : d.oPif = 30 : d.oPib = 30 : d.oBBa = 30 : d.oBBo = 30
@@ -31,7 +31,7 @@ Public Class AppDocXTests
         Return ds
     End Function
 
-    Private Shared Function Calc(ds As Design, type As Integer) As Design
+    Friend Shared Function Calc(ds As Design, type As Integer) As Design
         Dim c As New clsCalc With {.gDesignType = type, .Design = ds}
         c.Do_DesignMode(False)
         Return ds
@@ -93,7 +93,7 @@ Public Class AppDocXTests
         Assert.Equal(4D, ds.InputData.GridLength)
     End Sub
 
-    Private Shared Function OpenForm(ds As Design) As frmInPut
+    Friend Shared Function OpenForm(ds As Design) As frmInPut
         Dim f As New frmInPut With {.runType = 1, .InDesign = ds}
         f.Show()
         Application.DoEvents()
@@ -101,7 +101,7 @@ Public Class AppDocXTests
     End Function
 
     ' A button on a tab page that is not shown takes no click: show its page first.
-    Private Shared Sub Click(b As Button)
+    Friend Shared Sub Click(b As Button)
         Dim page As Control = b.Parent
         While Not TypeOf page Is TabPage
             page = page.Parent

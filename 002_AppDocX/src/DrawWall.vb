@@ -1175,8 +1175,13 @@ Public Class DrawWall
         ' This is reached only if no early Exit Sub occurred. The field is replaced, and with draw
         ' = 1 the same bitmap is also saved to the fixed path.
         Me.Geometry = Geometry
-        If draw = 1 Then Geometry.Save(My.Computer.FileSystem.SpecialDirectories.MyDocuments _
-      & "\Brivevel\AutoWall\Forms\ee3.bmp")
+        ' Written by the file API, which maps the backslashes of the path on Mono; GDI+ takes them literally.
+        If draw = 1 Then
+            Dim bmp As New IO.MemoryStream
+            Geometry.Save(bmp, Drawing.Imaging.ImageFormat.Bmp)
+            IO.File.WriteAllBytes(My.Computer.FileSystem.SpecialDirectories.MyDocuments _
+      & "\Brivevel\AutoWall\Forms\ee3.bmp", bmp.ToArray())
+        End If
 
     End Sub
     ''' <summary>

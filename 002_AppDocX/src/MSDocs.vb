@@ -187,8 +187,8 @@ Public Class MSDocs
 
             table52.Rows(1).Cells(4).Paragraphs(0).InsertText(String.Format("{0:0.0}", Design.InputData.FSbc), True)
             ' Shown as the reciprocal of NE. A zero NE gives an infinity text rather than an
-            ' exception, because VB's "/" returns a Double.
-            table52.Rows(2).Cells(4).Paragraphs(0).InsertText(String.Format("{0:0.000}", 1 / Design.InputData.NE), True)
+            ' exception, because the division is done in Double.
+            table52.Rows(2).Cells(4).Paragraphs(0).InsertText(String.Format("{0:0.000}", 1 / CDbl(Design.InputData.NE)), True)
             table52.Rows(3).Cells(4).Paragraphs(0).InsertText(String.Format("{0:0.0}", Design.InputData.FSpo), True)
             table52.Rows(4).Cells(4).Paragraphs(0).InsertText(String.Format("{0:0.0}", Design.InputData.Le), True)
             table52.Rows(6).Cells(4).Paragraphs(0).InsertText(String.Format("{0:0.00}", Design.InputData.GridLength), True)
@@ -202,7 +202,7 @@ Public Class MSDocs
                 table52.Rows(2).Cells(2).Paragraphs(0).InsertText(String.Format("{0:0.0}", Design.InputData.FSotsm), True)
                 table52.Rows(3).Cells(2).Paragraphs(0).InsertText(String.Format("{0:0.0}", Design.InputData.FSbrsm), True)
                 table52.Rows(1).Cells(5).Paragraphs(0).InsertText(String.Format("{0:0.0}", Design.InputData.FSbcsm), True)
-                table52.Rows(2).Cells(5).Paragraphs(0).InsertText(String.Format("{0:0.000}", 1 / Design.InputData.NEsm), True)
+                table52.Rows(2).Cells(5).Paragraphs(0).InsertText(String.Format("{0:0.000}", 1 / CDbl(Design.InputData.NEsm)), True)
                 table52.Rows(3).Cells(5).Paragraphs(0).InsertText(String.Format("{0:0.0}", Design.InputData.FSposm), True)
             End If
 
@@ -214,7 +214,7 @@ Public Class MSDocs
 
             'Table53
             Dim table53 As Table = document.Tables(tableNum)
-            If Design.InputData.seismic = 0 Then
+            If Design.InputData.seismic <> 1 Then
                 ' The page break is inserted before the table is removed, so the break stays where
                 ' the seismic table used to be.
                 table53.InsertPageBreakAfterSelf()
@@ -565,7 +565,7 @@ Public Class MSDocs
                 row1.Cells(4).Paragraphs(0).InsertText(Round((b.T0), 3).ToString, True)
                 row1.Cells(5).Paragraphs(0).InsertText(Round((b.Strength), 3).ToString, True)
                 ' Column 6 shows pullout capacity divided by Tmax for each layer.
-                row1.Cells(6).Paragraphs(0).InsertText(Round((b.Pullout / b.Tmax), 3).ToString, True)
+                row1.Cells(6).Paragraphs(0).InsertText(Round((b.Pullout / CDbl(b.Tmax)), 3).ToString, True)
                 row1.Cells(7).Paragraphs(0).InsertText(Round((b.sliding), 3).ToString, True)
                 row1.Cells(8).Paragraphs(0).InsertText(Round((b.Eccntricity), 4).ToString, True)
             Next
@@ -734,7 +734,7 @@ Public Class MSDocs
                 row1.Cells(5).Paragraphs(0).InsertText(String.Format("{0:0.00}", b.Le), True)
                 row1.Cells(6).Paragraphs(0).InsertText(String.Format("{0:0.00}", b.La), True)
                 row1.Cells(7).Paragraphs(0).InsertText(String.Format("{0:0.00}", b.Pullout), True)
-                row1.Cells(8).Paragraphs(0).InsertText(String.Format("{0:0.00}", b.Pullout / b.Tmax), True)
+                row1.Cells(8).Paragraphs(0).InsertText(String.Format("{0:0.00}", b.Pullout / CDbl(b.Tmax)), True)
             Next
             If Design.InputData.seismic = 1 Then
                 col = 0
@@ -743,7 +743,7 @@ Public Class MSDocs
                     col += 1
                     tableInternal5.Rows(col).Cells(4).Paragraphs(0).InsertText(String.Format("{0:0.00}", b.Tmd), True)
                     tableInternal5.Rows(col).Cells(9).Paragraphs(0).InsertText(String.Format("{0:0.00}", b.Pullout), True)
-                    tableInternal5.Rows(col).Cells(10).Paragraphs(0).InsertText(String.Format("{0:0.00}", b.Pullout / b.Tmax), True)
+                    tableInternal5.Rows(col).Cells(10).Paragraphs(0).InsertText(String.Format("{0:0.00}", b.Pullout / CDbl(b.Tmax)), True)
                 Next
                 document.ReplaceText("<<인발 설계 안전율 : 평상시 2.500 , 지진시 N/A>>", "인발 설계 안전율 : 평상시 " & String.Format("{0:0.0}", Design.InputData.FSpo) & "  지진시 " & String.Format("{0:0.0}", Design.InputData.FSposm))
             Else
@@ -760,9 +760,18 @@ Public Class MSDocs
 
             ' Method 1 fills one connection table from the connection strength results. Any other
             ' method fills connection tables from the facing factors of the first grid type only.
+            If Design.InputData.LiveLoadMethod = 1 Then
+                FailureMode = "Tmax에 활하중 미포함"
+            Else
+                FailureMode = "Tmax에 활하중 포함"
+            End If
+            document.ReplaceText("<<연결부 Tmax에 활하중 포함1>>", FailureMode)
             If Design.InputData.Method = 1 Then
                 Dim tableInternal7 As Table = document.Tables(tableNum)
                 tableNum += 1
+                ' The template heads the connection table with an FHWA row (0) and an NCMA row (1).
+                tableInternal7.RemoveRow(0)
+                document.ReplaceText("<<연결부 평상시 설계 안전율 : 파단 2.500 , 인발 2.500>>", "연결부 설계 안전율 : FScs " & Design.InputData.FScs.ToString)
                 'Table
                 '////////////////////////////////////////////////////////////////////////////////////////////////////////////////
                 For Each b As Internal In Design.Result.Internal
@@ -772,23 +781,21 @@ Public Class MSDocs
                     row1.Cells(1).Paragraphs(0).InsertText(String.Format("{0:0.00}", b.GridH), True)
                     row1.Cells(2).Paragraphs(0).InsertText(String.Format("{0:0.00}", b.Tultconn), True)
                     row1.Cells(3).Paragraphs(0).InsertText(Design.InputData.FScs.ToString, True)
-                    row1.Cells(4).Paragraphs(0).InsertText(String.Format("{0:0.00}", b.Tultconn / Design.InputData.FScs), True)
+                    row1.Cells(4).Paragraphs(0).InsertText(String.Format("{0:0.00}", b.Tultconn / CDbl(Design.InputData.FScs)), True)
                     row1.Cells(5).Paragraphs(0).InsertText(String.Format("{0:0.00}", b.Td), True)
                     row1.Cells(6).Paragraphs(0).InsertText(b.ConnTa, True)
                     row1.Cells(7).Paragraphs(0).InsertText(String.Format("{0:0.00}", b.Tmax), True)
                     row1.Cells(8).Paragraphs(0).InsertText(b.ConnFg, True)
                 Next
+                ' NCMA has no seismic connection check: that table and its heading go.
+                document.ReplaceText("<<연결부 지진시 설계 안전율 : 파단 2.500 , 인발 2.500>>", "")
+                document.Tables(tableNum).Remove()
             Else
-                If Design.InputData.LiveLoadMethod = 1 Then
-                    FailureMode = "Tmax에 활하중 미포함"
-                Else
-                    FailureMode = "Tmax에 활하중 포함"
-                End If
-                document.ReplaceText("<<연결부 Tmax에 활하중 포함1>>", FailureMode)
                 ' GridData must have at least one entry, or this throws.
                 Dim firstGrid As GridData = Design.InputData.GridData(0)
                 document.ReplaceText("<<연결부 평상시 설계 안전율 : 파단 2.500 , 인발 2.500>>", "연결부 평상시 설계 안전율 : 파단 " & Round(firstGrid.FACIABreak, 3).ToString & ",   인발 " & Round(firstGrid.FACIAPullout, 3).ToString)
                 Dim tableinternal = document.Tables(tableNum)
+                tableinternal.RemoveRow(1)
 
                 '////////////////////////////////////////////////////////////////////////////////////////////////////////////////
                 For Each b As Internal In Design.Result.Internal
@@ -840,6 +847,8 @@ Public Class MSDocs
                         row1.Cells(10).Paragraphs(0).InsertText(String.Format("{0:0.00}", b.cnnStrength), True)
                         col = col + 1
                     Next
+                    ' The index moves on only when a seismic connection table remained.
+                    tableNum += 1
                 Else
                     document.ReplaceText("<<연결부 지진시 설계 안전율 : 파단 2.500 , 인발 2.500>>", "")
                     ' The seismic connection table is removed when not needed. tableNum is then
@@ -849,8 +858,6 @@ Public Class MSDocs
 
             End If
 
-            ' The index moves on only when a seismic connection table remained.
-            If Design.InputData.seismic = 1 Then tableNum += 1
             Dim trafficTable = document.Tables(tableNum)
             If Design.InputData.TrafficFlag = True Then
                 If Design.InputData.TrafficSurchargeType = 1 Then

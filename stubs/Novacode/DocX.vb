@@ -190,6 +190,10 @@ Namespace Novacode
             Return New Row(owner, row)
         End Function
 
+        Public Sub RemoveRow(ByVal index As Integer)
+            Element.Elements(Of W.TableRow)().ElementAt(index).Remove()
+        End Sub
+
         Public Sub InsertPageBreakAfterSelf()
             Element.InsertAfterSelf(New W.Paragraph(New W.Run(New W.Break With {.Type = W.BreakValues.Page})))
         End Sub
@@ -226,8 +230,9 @@ Namespace Novacode
         Public Sub SetBorder(ByVal borderType As TableCellBorderType, ByVal border As Border)
             Dim props As W.TableCellProperties = Element.GetFirstChild(Of W.TableCellProperties)()
             If props Is Nothing Then props = Element.PrependChild(New W.TableCellProperties())
-            Dim borders As W.TableCellBorders = props.GetFirstChild(Of W.TableCellBorders)()
-            If borders Is Nothing Then borders = props.AppendChild(New W.TableCellBorders())
+            ' The typed properties keep the schema's order of the elements.
+            If props.TableCellBorders Is Nothing Then props.TableCellBorders = New W.TableCellBorders()
+            Dim borders As W.TableCellBorders = props.TableCellBorders
             Dim b As W.BorderType
             Select Case borderType
                 Case TableCellBorderType.Top : b = New W.TopBorder
@@ -239,10 +244,12 @@ Namespace Novacode
             b.Size = CUInt(4 * (border.Size + 1))
             b.Space = CUInt(border.Space)
             b.Color = String.Format("{0:X2}{1:X2}{2:X2}", border.Color.R, border.Color.G, border.Color.B)
-            For Each old As OpenXmlElement In borders.ChildElements.Where(Function(x) x.GetType() = b.GetType()).ToList()
-                old.Remove()
-            Next
-            borders.Append(b)
+            Select Case borderType
+                Case TableCellBorderType.Top : borders.TopBorder = CType(b, W.TopBorder)
+                Case TableCellBorderType.Bottom : borders.BottomBorder = CType(b, W.BottomBorder)
+                Case TableCellBorderType.Left : borders.LeftBorder = CType(b, W.LeftBorder)
+                Case Else : borders.RightBorder = CType(b, W.RightBorder)
+            End Select
         End Sub
     End Class
 
