@@ -1175,10 +1175,11 @@ Public Class DrawWall
         ' This is reached only if no early Exit Sub occurred. The field is replaced, and with draw
         ' = 1 the same bitmap is also saved to the fixed path.
         Me.Geometry = Geometry
-        ' Written by the file API, which maps the backslashes of the path on Mono; GDI+ takes them literally.
+        ' Written by the file API, which maps the backslashes of the path on Mono; GDI+ takes them
+        ' literally. The data is PNG, as GDI+ writes a bitmap made in memory, so the background stays clear.
         If draw = 1 Then
             Dim bmp As New IO.MemoryStream
-            Geometry.Save(bmp, Drawing.Imaging.ImageFormat.Bmp)
+            Geometry.Save(bmp, Drawing.Imaging.ImageFormat.Png)
             IO.File.WriteAllBytes(My.Computer.FileSystem.SpecialDirectories.MyDocuments _
       & "\Brivevel\AutoWall\Forms\ee3.bmp", bmp.ToArray())
         End If

@@ -108,7 +108,8 @@ Partial Public Class UserResult
         Dim Docs As New MSDocs
         Docs.Design = ReDesign
 
-        ' The report expects this template file to exist in the user's Documents folder.
+        ' Report takes the template for the design from this folder: FHWA_traffic.DOCX, or
+        ' FHWA_m_traffic.DOCX with an anchor.
         Docs.FHWA_fileName = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\Brivevel\AutoWall\Forms\FHWA.DOCX"
 
         Docs.Report(fileName)
