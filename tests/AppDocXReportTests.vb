@@ -30,7 +30,7 @@ Public Class AppDocXReportTests
         Private ReadOnly timer As New Timer() With {.Interval = 200}
         Public Sub New(file As String)
             AddHandler timer.Tick, Sub()
-                                       For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Assembly Is GetType(Form).Assembly).ToList()
                                            Dim name = AllControls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
                                            If name Is Nothing OrElse f.AcceptButton Is Nothing Then Continue For
                                            name.Text = file
