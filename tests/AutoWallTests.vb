@@ -15,7 +15,7 @@ Public Class AutoWallTests
     End Sub
 
     ''' <summary>A main window as atwmain makes it, shown so that its sheets take typing.</summary>
-    Private Shared Function NewMain() As frmMainX
+    Friend Shared Function NewMain() As frmMainX
         Module1.frmMain = New frmMainX
         Module1.frmMain.Show()
         Return Module1.frmMain
