@@ -1,17 +1,25 @@
 Imports System.IO
 Imports AutoWall
+Imports AcApp = Autodesk.AutoCAD.ApplicationServices
 Imports Autodesk.AutoCAD.DatabaseServices
 Imports NPOI.HSSF.UserModel
 Imports Xunit
 
 Public Class AutoWallExcelTests
+    Implements IDisposable
+    Private ReadOnly other As AcApp.Document = AcApp.Core.Application.DocumentManager.MdiActiveDocument
 
-    ''' <summary>The report copies its template from MyDocuments\Brivevel\AutoWall\Forms: the shipped one is put there.</summary>
+    ''' <summary>A drawing of its own; the report copies its template from MyDocuments\Brivevel\AutoWall\Forms: the shipped one is put there.</summary>
     Public Sub New()
+        AcApp.Core.Application.DocumentManager.MdiActiveDocument = New AcApp.Document()
         StandIn.Host.Load(GetType(AutoWallExcel.WallArea).Assembly)
         Dim forms = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "Brivevel", "AutoWall", "Forms")
         Directory.CreateDirectory(forms)
         File.Copy(Path.Combine(DataDir(), "data2.xls"), Path.Combine(forms, "data2.xls"), True)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        AcApp.Core.Application.DocumentManager.MdiActiveDocument = other
     End Sub
 
     Private Shared Function DataDir(<Runtime.CompilerServices.CallerFilePath> Optional src As String = "") As String
