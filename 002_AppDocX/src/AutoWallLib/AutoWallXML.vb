@@ -188,6 +188,10 @@ Namespace AutoWallLib
             End Set
         End Property
         ''' <summary>
+        ''' Horizontal spacing of strip reinforcement (m), read back as the project's spacing.
+        ''' </summary>
+        Public Property HorSpace() As Double
+        ''' <summary>
         ''' An XmlSerializer is costly to build, so it is made on first use and reused for every
         ''' later call on this type.
         ''' </summary>
