@@ -89,6 +89,7 @@ Public Class TIN
         read.Pointsc = Pointsc
         read.Linesc = Linesc
 
+        read.DwgScale = dwgscale
         read.Read_DwgData(sLayerName)
         ' Taken back from the reader because Read_DwgData may replace the lists it was given.
         Linesc = read.Linesc
@@ -98,6 +99,7 @@ Public Class TIN
         ymax = read.ymax 'ymax
         xmin = read.xmin 'xmin
         ymin = read.ymin ' ymin
+        zmin = read.Zmin : zmax = read.Zmax
 
 
         CreatTriangle()

@@ -7,17 +7,17 @@ Imports Autodesk.AutoCAD.Colors
 Imports Autodesk.AutoCAD.Geometry
 Public Module TINFunctions
     ''' <summary>
-    ''' Shows the dialog, then builds a TIN from the chosen layers. Cancel ends the command with no
-    ''' drawing change.
+    ''' Shows the dialog, then builds a TIN from the chosen layers, into TinMake when one is given.
+    ''' Cancel ends the command with no drawing change.
     ''' </summary>
-    Sub Do_Triangle()
+    Sub Do_Triangle(Optional ByVal TinMake As TIN = Nothing)
         Dim Tri_DLG = New frmTri
         Application.ShowModalDialog(Tri_DLG)
         If (Tri_DLG.DialogResult = System.Windows.Forms.DialogResult.OK) Then
             ' Handles pending window messages so the closed dialog is cleared from the screen
             ' before the long build starts.
             System.Windows.Forms.Application.DoEvents()
-            Dim TinMake = New TIN
+            If TinMake Is Nothing Then TinMake = New TIN
             TinMake.BreakLine = Tri_DLG.CheckBox1.Checked
             Dim sLayerset As Collection = New Collection
             Dim sLayerName As String
@@ -105,7 +105,7 @@ Public Module TINFunctions
             DemMaker.PRECISION = 0.1F
             DemMaker.fn_DEM()
             DemMaker = Nothing
-        Catch ex As Exception
+        Catch ex As System.Exception
 
         Finally
             Tri_DLG = Nothing

@@ -144,6 +144,8 @@ Public Class TinContourinterpolation
 
         Acad_Draw.CreateEntities.MakeEntities.CreateNewLayer(MainContourLy, co)
         Acad_Draw.CreateEntities.MakeEntities.CreateNewLayer(SubContourLy, co)
+        ' The lines carry xdata of "_EZAUTOELE", which the drawing must know first.
+        AcadUtility.XdataAddRegAppTableRecord("_EZAUTOELE")
         Dim n As Long
         Dim N1 As Long, N2 As Long, N3 As Long
         Dim nb1 As Integer, nb2 As Integer, nb3 As Integer

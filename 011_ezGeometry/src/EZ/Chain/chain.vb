@@ -92,12 +92,15 @@ Public Class chain
                             ' Both loops include dst itself. Because dst is a vertex distance,
                             ' DrawChain with -1 skips it there, and the vertex loop below draws
                             ' it.
+                            ' A zero spacing would never advance, so only the vertex marks are drawn.
+                            If ChainDis <> 0 Then
                             For dist = dst To 0 Step -ChainDis
                                 DrawChain(Obj, dist, L, R, -1)
                             Next
                             For dist = dst To Obj.GetDistanceAtParameter(Obj.EndParam) Step +ChainDis
                                 DrawChain(Obj, dist, L, R, -1)
                             Next
+                            End If
 
                             ' Covers vertices 0 to EndParam - 1, so the vertex at EndParam gets no
                             ' vertex mark. With EndParam 4, vertices 0 to 3 are marked.
@@ -643,6 +646,7 @@ L10:
                                             dir = ezFunction.calLdRd(sObjCurve.GetPointAtParameter(iParam - 1).X, sObjCurve.GetPointAtParameter(iParam - 1).Y, sObjCurve.GetPointAtParameter(iParam).X, sObjCurve.GetPointAtParameter(iParam).Y, XsecP1X, XsecP1Y, XsecP2X, XsecP2Y, ptX, ptY, Parp1X, Parp1Y)
 
                                             If dir = 1 Then
+                                                plOID.UpgradeOpen()
                                                 If TypeOf plOID Is Autodesk.AutoCAD.DatabaseServices.Line Then
                                                     Dim lineA As Autodesk.AutoCAD.DatabaseServices.Line = CType(plOID, Autodesk.AutoCAD.DatabaseServices.Line)
                                                     pt3dB = lineA.StartPoint
@@ -792,8 +796,8 @@ L10:
                 Dim Ent As Curve
 
                 For Each OID As ObjectId In OIDs
-                    Ent = FAt_Object.GetObject(OID, OpenMode.ForWrite)
-                    If Not Ent.StartPoint.Z = 0 Then
+                    Ent = TryCast(FAt_Object.GetObject(OID, OpenMode.ForWrite), Curve)
+                    If Ent IsNot Nothing AndAlso Not Ent.StartPoint.Z = 0 Then
                         MoveEntities(Ent, Ent.StartPoint, New Point3d(Ent.StartPoint.X, Ent.StartPoint.Y, 0))
                     End If
 
