@@ -293,4 +293,35 @@ Public Class ezGeometryTests
             Assert.True(off.GetPointAtParameter(i).DistanceTo(expected(i)) < 0.000001, off.GetPointAtParameter(i).ToString())
         Next
     End Sub
+
+    <Fact>
+    Public Sub G11_CrossSectionAreaTextsAndPlainContours()
+        ' Ground crosses the flat design line at x 5 and 15: fill 5 + cut 10 + fill 5, and the ground's length.
+        Dim area As Double, length As Double
+        Using boxes As New MessageBoxCloser()
+            ezGeometry.clsVolumes.XsecAr(PL(0, 10, 20, 10), PL(0, 8, 10, 12, 20, 8), 0, 20, 1, 1, area, length)
+            Assert.Equal(20, area, 6)
+            Assert.Equal(2 * Math.Sqrt(116), length, 6)
+            ' The nearest level text below the point: "GH:" texts and numbers count, stations do not.
+            Add(New DBText() With {.Position = P(5, 0), .TextString = "GH: 3.20"}, "LEV")
+            Add(New DBText() With {.Position = P(5, 2), .TextString = "NO.1"}, "LEV")
+            Add(New DBText() With {.Position = P(5, 20), .TextString = "9.9"}, "LEV")
+            Assert.Equal(3.2, ezGeometry.clsVolumes.Search_ClossText(P(5, 10), "LEV", P(0, -5), P(10, 25)), 6)
+            ' A quantity right of its label in a table, with two first labels at the same distance (that threw).
+            For Each t In {(-3, "TOTAL"), (3, "TOTAL"), (10, "CUT"), (15, "123.5")}
+                Add(New DBText() With {.Position = P(t.Item1, -104), .TextString = t.Item2}, "QTY")
+            Next
+            Dim co As Integer
+            Assert.Equal("123.5", ezGeometry.clsVolumes.Serach_Vol2(P(0, -100), "QTY", P(-10, -110), P(30, -90), 10, "TOTAL", "CUT", co, 0))
+            ' Plain contours of a TIN every 1, every fifth on the main layer (the caller makes the layers).
+            Dim tin As New ezGeometry.TIN With {.Pointsc = Ground.Select(Function(q) New Double() {q.X, q.Y, q.Z}).ToList(), .Linesc = New List(Of Double()),
+                .xmin = 0, .ymin = 0, .xmax = 100, .ymax = 100, .dwgscale = 1, .PRECISION = 0.01F}
+            MakeEntities.CreateNewLayer("PMAIN", 1) : MakeEntities.CreateNewLayer("PSUB", 3)
+            tin.CreatTriangle()
+            tin.Draw_Contour(tin.nTriangles, 1, "PMAIN", "PSUB")
+            Assert.Equal({15.0, 20}, Ents(Of Line)("PMAIN").Select(Function(l) Math.Round(l.StartPoint.Z, 4)).Distinct().OrderBy(Function(z) z))
+            Assert.Equal({11.0, 12, 13, 14, 16, 17, 18, 19}, Ents(Of Line)("PSUB").Select(Function(l) Math.Round(l.StartPoint.Z, 4)).Distinct().OrderBy(Function(z) z))
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
 End Class

@@ -602,7 +602,7 @@ Public Class clsVolumes
                         If Sn < 10 Or Sn > 170 Then IsVisible = False
 
                         Dim Dist As Single = cp.DistanceTo(Point)
-                        If IsVisible And (Not SPTS2.Keys.Contains(Dist)) Then
+                        If IsVisible And (Not Spts.Keys.Contains(Dist)) Then
                             Spts.Add(Dist, Point)
 
                         End If
@@ -628,7 +628,7 @@ Public Class clsVolumes
                     End Select
                     If IsVisible And (CurTempText.IndexOf(SearchText) > -1 And CurTempText.Length > 0) Then
                         Dim Dist As Single = Closs.DistanceTo(Point)
-                        If (Not SPTS2.Keys.Contains(Dist)) And Closs.X < Point.X Then
+                        If (Not Spts.Keys.Contains(Dist)) And Closs.X < Point.X Then
 
                             Spts.Add(Dist, Point)
 
