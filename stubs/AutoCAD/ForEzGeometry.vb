@@ -1,27 +1,15 @@
 ' Stand-in for the CAD host's API: the members that 011 ezGeometry calls beyond the common ones: the
-' progress meter of the TIN, DEM and contour jobs, the modal dialog call, distance prompts, opening an
-' object id with erased objects, offset curves, the document lock and the internal command line.
+' progress meter's release, the modal dialog call, distance prompts, opening an object id with erased
+' objects, offset curves and the internal command line.
 Imports Autodesk.AutoCAD.DatabaseServices
 Imports Autodesk.AutoCAD.EditorInput
 Imports Autodesk.AutoCAD.Geometry
 
 Namespace Autodesk.AutoCAD.Runtime
 
-    ''' <summary>The host's progress bar on the status line: here it only counts.</summary>
-    Public Class ProgressMeter
+    ''' <summary>The progress meter (ForAutoWall.vb) is released by the contour job.</summary>
+    Partial Public Class ProgressMeter
         Implements IDisposable
-        Private limit As Integer, pos As Integer
-        Public Sub Start(message As String)
-            pos = 0
-        End Sub
-        Public Sub SetLimit(max As Integer)
-            limit = max
-        End Sub
-        Public Sub MeterProgress()
-            pos += 1
-        End Sub
-        Public Sub [Stop]()
-        End Sub
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class
@@ -33,34 +21,6 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         ''' <summary>Shows the form as the host's modal dialog.</summary>
         Public Shared Function ShowModalDialog(formToShow As System.Windows.Forms.Form) As System.Windows.Forms.DialogResult
             Return formToShow.ShowDialog()
-        End Function
-    End Class
-
-    Public Enum DocumentLockMode
-        NotLocked = 0
-        Read = 1
-        ProtectedAutoWrite = 2
-        AutoWrite = 4
-        Write = 8
-        ExclusiveWrite = 16
-    End Enum
-
-    ''' <summary>The document's lock: nothing else writes to the drawing, so it only has to be released.</summary>
-    Public Class DocumentLock
-        Implements IDisposable
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
-    End Class
-
-    Partial Public Class Document
-
-        Public Function LockDocument() As DocumentLock
-            Return New DocumentLock()
-        End Function
-
-        Public Function LockDocument(lockMode As DocumentLockMode, globalCommandName As String, localCommandName As String, promptIfFails As Boolean) As DocumentLock
-            Return New DocumentLock()
         End Function
     End Class
 End Namespace
