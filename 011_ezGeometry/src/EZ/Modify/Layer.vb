@@ -76,13 +76,13 @@ Public Class Layer
                 For Each id As ObjectId In objIDs
                     ' The picked label is skipped so it keeps its own layer.
                     If id <> txtid Then
-                        Dim te As DBText = CType(tm.GetObject(id, OpenMode.ForWrite), DBText)
+                        Dim te As Entity = CType(tm.GetObject(id, OpenMode.ForWrite), Entity)
 
                         Dim intpoint As Point3d
                         ' Hidden text leaves intpoint at its default (0,0,0), so the inside test
                         ' then runs on the origin.
                         If te.Visible = True Then
-                            intpoint = te.Position
+                            intpoint = ezFunction.GetTextPosition(te)
                         End If
 
                         If PointinSide.isPointInside(intpoint, PL) = 1 Then
@@ -133,11 +133,11 @@ Public Class Layer
                     Dim objIDs As ObjectId() = ss.GetObjectIds()
                     For Each id As ObjectId In objIDs
 
-                        Dim te As DBText = CType(tm.GetObject(id, OpenMode.ForWrite), DBText)
+                        Dim te As Entity = CType(tm.GetObject(id, OpenMode.ForWrite), Entity)
 
                         Dim intpoint As Point3d
                         If te.Visible = True Then
-                            intpoint = te.Position
+                            intpoint = ezFunction.GetTextPosition(te)
                         End If
 
                         ' Only the first label found inside is used. With several, selection order
@@ -197,11 +197,11 @@ Public Class Layer
                 Dim objIDs As ObjectId() = ss.GetObjectIds()
                 For Each id As ObjectId In objIDs
 
-                    Dim te As DBText = CType(tm.GetObject(id, OpenMode.ForWrite, True), DBText)
+                    Dim te As Entity = CType(tm.GetObject(id, OpenMode.ForWrite, True), Entity)
 
                     Dim intpoint As Point3d
                     If te.Visible = True Then
-                        intpoint = te.Position
+                        intpoint = ezFunction.GetTextPosition(te)
                     End If
 
                     If PointinSide.isPointInside(intpoint, pPoly) = 1 Then
@@ -392,11 +392,11 @@ Public Class Layer
                 If ss.Count > 0 Then
                     Dim objIDs As ObjectId() = ss.GetObjectIds()
                     For Each id As ObjectId In objIDs
-                        Dim te As DBText = CType(tm.GetObject(id, OpenMode.ForWrite), DBText)
+                        Dim te As Entity = CType(tm.GetObject(id, OpenMode.ForWrite), Entity)
 
                         Dim intpoint As Point3d
                         If te.Visible = True Then
-                            intpoint = te.Position
+                            intpoint = ezFunction.GetTextPosition(te)
                         End If
 
                         If objid <> id Then
