@@ -14,6 +14,7 @@ Public Class ezGeometryTests
         Private ReadOnly timer As New Timer() With {.Interval = 100}
         Private ReadOnly fill As Action(Of Form)
         Public Preview As Image
+        Private waited As Integer
 
         Public Sub New(fill As Action(Of Form))
             Me.fill = fill
@@ -25,7 +26,8 @@ Public Class ezGeometryTests
             For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().ToList()
                 If TypeOf f Is ezGeometry.frmSurface Then
                     Preview = Ctl(Of PictureBox)(f, "Picture1").Image
-                    If Preview IsNot Nothing Then f.Close()
+                    waited += 1
+                    If Preview IsNot Nothing OrElse waited > 50 Then f.Close()
                 ElseIf (TypeOf f Is ezGeometry.frmTri OrElse TypeOf f Is ezGeometry.frmChain) AndAlso f.Visible AndAlso f.Tag Is Nothing Then
                     f.Tag = "filled" : fill(f) : Ctl(Of Button)(f, "OK_Button").PerformClick()
                 End If
