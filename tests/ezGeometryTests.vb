@@ -103,16 +103,16 @@ Public Class ezGeometryTests
 
     <Fact>
     Public Sub G1_ChainTicksAlongPolylineAfterFlattening()
-        Dim cl = Add(PL(0, 0, 100, 0, 100, 50), "CL")
+        Add(PL(0, 0, 100, 0, 100, 50), "CL")
         Add(New DBText() With {.Position = P(200, 0, 3), .TextString = "note"}, "X")
         Dim raised = Add(New Line(P(200, 10, 5), P(210, 10, 5)), "X")
-        Dim dis = "20"
+        Dim dis = "20", matchLine = False
         Using boxes As New MessageBoxCloser(), d As New Dialogs(Sub(f)
-                                                     Ctl(Of RadioButton)(f, "RadioButton4").Checked = True
-                                                     Ctl(Of CheckBox)(f, "chkStartNo").Checked = False
-                                                     Ctl(Of TextBox)(f, "txtChainDis").Text = dis
-                                                     Ctl(Of TextBox)(f, "txtSectionWidth").Text = "10"
-                                                 End Sub)
+                                                                    Ctl(Of RadioButton)(f, If(matchLine, "rbMatchLine", "RadioButton4")).Checked = True
+                                                                    Ctl(Of CheckBox)(f, "chkStartNo").Checked = False
+                                                                    Ctl(Of TextBox)(f, "txtChainDis").Text = dis
+                                                                    Ctl(Of TextBox)(f, "txtSectionWidth").Text = "10"
+                                                                End Sub)
             StandIn.Host.Run("EZ_MKCHAIN", "ALL")
             Assert.Equal(0, raised.StartPoint.Z)
             ' Every 20 from vertex 0 (vertices skipped), then one at vertices 0 and 1, 10 wide across the segment.
@@ -123,6 +123,14 @@ Public Class ezGeometryTests
             dis = "0"
             StandIn.Host.Run("EZ_MKCHAIN", "ALL")
             Assert.Equal(10, Ents(Of Line)("CL").Count)
+            ' Match-line mode: each tick runs out to the nearest MATCHLINE curve on either side.
+            Core.Application.DocumentManager.MdiActiveDocument = New Document()
+            Add(PL(0, 0, 100, 0), "CL")
+            Add(New Line(P(-10, 20), P(110, 20)), "MATCHLINE")
+            Add(New Line(P(-10, -15), P(110, -15)), "MATCHLINE")
+            dis = "25" : matchLine = True
+            StandIn.Host.Run("EZ_MKCHAIN", "ALL")
+            Assert.Equal({"0,-15 0,20", "25,-15 25,20", "50,-15 50,20", "75,-15 75,20"}, Ends(Ents(Of Line)("CL")))
         End Using
     End Sub
 
