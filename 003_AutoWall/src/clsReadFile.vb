@@ -23,28 +23,26 @@ Public Class clsReadFile
                     ' path.
                     f_MagNo = LTrim(FileName) & ".dat"
                     fName = OptDir & "\" & f_MagNo
-                    ReadSRwall(nn, fName)
+                    ReadStc = ReadSRwall(nn, fName)
 
                 Case 2 '미국식 ME방식
                     f_MagNo = LTrim(FileName) & ".txt"
                     fName = OptDir & "\" & f_MagNo
-                    ReadMSEW(nn, fName)
+                    ReadStc = ReadMSEW(nn, fName)
 
                 Case 0
                     f_MagNo = LTrim(FileName) & ".xls"
                     fName = OptDir & "\" & f_MagNo
                     '벽체해석 엑셀파일 읽기
-                    ReadReco(nn, fName)
+                    ReadStc = ReadReco(nn, fName)
                 Case 3
                     f_MagNo = LTrim(FileName) & ".rtf"
                     fName = OptDir & "\" & f_MagNo
-                    ' ReadRTF gets the bare name and builds its own path from OptDir with an .RTF
-                    ' extension.
-                    ReadRTF(nn, fName)
+                    ReadStc = ReadRTF(nn, fName)
                 Case 4
                     f_MagNo = LTrim(FileName) & ".txt"
                     fName = OptDir & "\" & f_MagNo
-                    ReadStrip(nn, fName)
+                    ReadStc = ReadStrip(nn, fName)
                 Case 5
                     ReadStc = Read_AutoWallGrid(nn)
             End Select
@@ -132,7 +130,7 @@ Public Class clsReadFile
             dWallSlope1 = 0
             dWallS1 = 0
             offsetSlope = 0
-            deadLoadQ = ""
+            deadLoadQ = 0
             ReadReco = True
 
             ' clsJExcel reads the workbook for station nn; this method only clears the shared
@@ -640,7 +638,7 @@ Public Class clsReadFile
             dWallSlope1 = 0
             dWallS1 = 0
             offsetSlope = 0
-            deadLoadQ = ""
+            deadLoadQ = 0
             offsetWall = 0
             Err.Clear()
             ReadStrip = True
@@ -828,8 +826,7 @@ Public Class clsReadFile
             deadLoadQ = 0
             Err.Clear()
             ReadRTF = True
-            f_MagNo = LTrim(mg) + ".RTF"
-            fName = OptDir & "\" & f_MagNo
+            fName = mg
             '파일의 유무를 점검
             If Not IO.File.Exists(fName) Then
                 MsgBox(fName & "파일이 없습니다")
@@ -838,6 +835,7 @@ Public Class clsReadFile
             End If
 
             '줄 단위로 읽기
+            lines = ConvertRTF.ConvertRTF.RTF2Text(fName)
             If lines = "" Then ReadRTF = False : Exit Function
 
             Dim lineO As Integer

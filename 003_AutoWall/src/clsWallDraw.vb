@@ -543,9 +543,9 @@ end_routine:
                         PCen = New Point3d((PStrt.X + PEnd.X) / 2, el, 0)
                         mid_p = WallOutLinePL.GetClosestPointTo(PCen, kYAxis, False)
                         ' Spans whose midpoint lies within 10 of the outline are skipped. Only
-                        ' midpoints whose ray test returns 4 are kept.
+                        ' midpoints inside the outline (ray test 1) are kept.
                         If mid_p.DistanceTo(PCen) > 10 Then
-                            If isPointInsideRay(PCen, WallOutLinePL) <> 4 Then
+                            If isPointInsideRay(PCen, WallOutLinePL) <> 1 Then
                             Else
                                 DCL2.Add(PStrt)
                                 DCL2.Add(PEnd)
