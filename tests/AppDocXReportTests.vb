@@ -25,7 +25,7 @@ Public Class AppDocXReportTests
     End Function
 
     ''' <summary>Answers the save dialog that the report button opens with the given file name.</summary>
-    Private NotInheritable Class SaveDialogAnswer
+    Friend NotInheritable Class SaveDialogAnswer
         Implements IDisposable
         Private ReadOnly timer As New Timer() With {.Interval = 200}
         Public Sub New(file As String)
