@@ -37,17 +37,19 @@ Partial Public Class clsWallDraw
             Call DrawPLine(pts, "블럭", 0, True, kp)
         Next
 
-        '보강재: 벽면에서 길이 bl만큼
+        '보강재: 벽면에서 길이 bl만큼. 보강토 구간의 뒷면은 벽체 바닥에서 첫 보강재 끝 아래로 시작한다.
         Dim xEnd As Double = baseX + BRL
-        pointCollection.Add(New Point2d(xEnd, baseY))
+        Dim first As Integer = pointCollection.Count
         For i As Integer = 1 To CInt(mx(g))
             y = StartY + Val(Bel(g, i))
             If y < baseY OrElse y > topY Then Continue For
             x = baseX + Math.Floor((y - baseY) / BRH) * stepX
             xEnd = x + Val(bl(g, i))
             Call DrawLine(x, y, xEnd, y, 256, "T" & Val(Typ(g, i)))
+            If pointCollection.Count = first Then pointCollection.Add(New Point2d(xEnd, baseY))
             pointCollection.Add(New Point2d(xEnd, y))
         Next
+        If pointCollection.Count = first Then pointCollection.Add(New Point2d(xEnd, baseY))
         pointCollection.Add(New Point2d(xEnd, topY))
 
         StartWallX = baseX + Math.Max(courses - 1, 0) * stepX
