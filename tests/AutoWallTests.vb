@@ -368,11 +368,19 @@ Public Class AutoWallTests
                 f.spWallHeight_Sheet1.SetText(r, 6, "stc" & r)
                 WriteCalc(format, "stc" & r)
             Next
+            ' the section symbols come with the user's drawing (BlockExistInsert draws only blocks the drawing defines)
+            Dim symbols = Path.Combine(folder, "symbols.dwg")
+            File.WriteAllLines(symbols, {"STANDIN-DRAWING 1"}.Concat({"성토지반", "보강토구간", "fl", "등분포하중", "콘크리트기초", "GL", "NOGL"}.
+                SelectMany(Function(b) {$"BLOCK{vbTab}{b}{vbTab}0,0,0", $"CIRCLE{vbTab}0{vbTab}256{vbTab}0,0,0{vbTab}100", "ENDBLOCK"})))
+            Acad_Draw.CreateEntities.MakeEntities.BlockDBInsert(symbols, "symbols")
             f.Button2.PerformClick()
             Assert.Equal({"완료"}, box.Texts)
             ' each section 35 m further: 24 courses of 0.2 m blocks, the layers at their heights and lengths on T1/T2
             Assert.Equal({0, 35000}.SelectMany(Function(x) Layers.Select(Function(a) $"{x},{a.El * 1000} {x + a.L * 1000},{a.El * 1000}")), Lines(Ents("T1", "T2")))
             Assert.Equal(48, Ents("블럭").Count)
+            ' fill beside the reinforced zone at its mid layers, its label, ground level and its end past the backfill
+            Assert.Equal({"성토지반 5000,2400", "보강토구간 2000,2400", "GL -1560,600", "NOGL 4300,600"},
+                         Ents().OfType(Of BlockReference)().Take(4).Select(Function(b) $"{b.Name} {Math.Round(b.Position.X)},{Math.Round(b.Position.Y)}"))
             Using tr = HostApplicationServices.WorkingDatabase.TransactionManager.StartTransaction()
                 Dim bt As BlockTable = tr.GetObject(HostApplicationServices.WorkingDatabase.BlockTableId, OpenMode.ForRead)
                 Assert.All({"grass", "grassup", "Tree", "unit", "pin"}, Sub(b) Assert.True(bt.Has(b)))
