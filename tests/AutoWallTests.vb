@@ -389,6 +389,18 @@ Public Class AutoWallTests
     End Sub
 
     <Fact>
+    Public Sub W3_MissingCalculationFileStopsTheSections()
+        Using f = WallMain(), box As New MessageBoxCloser
+            Module1.OptDir = folder
+            f.spWallHeight_Sheet1.SetText(0, 0, "1")
+            f.spWallHeight_Sheet1.SetText(0, 6, "none")
+            f.Button2.PerformClick()
+            Assert.Equal({Path.Combine(folder, "none.txt").Replace("/", "\") & "파일이 없습니다", "완료"}, box.Texts.Select(Function(t) t.Replace("/", "\")))
+            Assert.Empty(Ents())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub W4_GridLayoutOnTheDrawnWall()
         Using f = WallMain(), box As New MessageBoxCloser
             Module1.WallDrawing(1)
