@@ -8,11 +8,18 @@ Imports FarPoint.Win.Spread
 Imports Xunit
 
 Public Class AutoWallTests
+    Implements IDisposable
 
     Private ReadOnly folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+    Private ReadOnly other As Document = Core.Application.DocumentManager.MdiActiveDocument
 
     Public Sub New()
         StandIn.Host.Load(GetType(frmMainX).Assembly)
+    End Sub
+
+    ''' <summary>The drawing jobs draw in a new drawing (WallMain); the other one is put back after.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Core.Application.DocumentManager.MdiActiveDocument = other
     End Sub
 
     ''' <summary>A main window as atwmain makes it, shown so that its sheets take typing.</summary>
@@ -541,7 +548,7 @@ Public Class AutoWallTests
             Assert.Equal({"구조계산완료", "구조계산완료"}, Column(f.spWallHeight_Sheet1, 6, 2))
             Assert.Equal({4.8D, 4.8D}, Module1.AutoWallXML.Designs.Select(Function(d) d.InputData.H1))
             Assert.All(Module1.AutoWallXML.Designs, Sub(d) Assert.NotEmpty(d.Result.Internal))
-            Assert.Equal(6, Ents("DTXT").OfType(Of Circle)().Count())
+            Assert.Equal({10000.0, 30000.0, 50000.0}, Ents("DTXT").OfType(Of Circle)().Select(Function(c) Math.Round(c.Center.X)).Distinct())
             Assert.True(f.btnReport.Visible)
         End Using
     End Sub
