@@ -64,14 +64,6 @@ Public Class AutoWallTests
         Return text.ToString()
     End Function
 
-    Private Shared Function EntityCount() As Integer
-        Dim db = HostApplicationServices.WorkingDatabase
-        Using tr = db.TransactionManager.StartTransaction()
-            Dim bt As BlockTable = tr.GetObject(db.BlockTableId, OpenMode.ForRead)
-            Return DirectCast(tr.GetObject(bt(BlockTableRecord.ModelSpace), OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId)().Count()
-        End Using
-    End Function
-
     <Fact>
     Public Sub W0_AtwmainOpensTheMainWindow()
         Module1.frmMain = Nothing
@@ -231,9 +223,9 @@ Public Class AutoWallTests
             f.spWall_Sheet1.SetText(1, 0, "STA.1+0.00")
             f.spWall_Sheet1.SetText(1, 2, "12")
             f.spWall_Sheet1.SetText(1, 5, "20")
-            Dim before = EntityCount()
+            Dim before = Ents().Count
             f.cmdJunGaeDraw.PerformClick()
-            Assert.Equal(before, EntityCount())
+            Assert.Equal(before, Ents().Count)
             Assert.Equal({"인터넷에 연결되어 있지 않습니다."}, box.Texts)
         End Using
     End Sub
