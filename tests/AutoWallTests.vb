@@ -92,7 +92,6 @@ Public Class AutoWallTests
             ClickCell(f.spWall, 1, 0, MouseButtons.Left)
             f.Button7.PerformClick()
             Assert.Equal({"NO.0+0.00", "", "NO.1+0.00"}, Column(s, 0, 3))
-            ClickCell(f.spWall, 1, 0, MouseButtons.Left)
             f.Button4.PerformClick()
             Assert.Equal({"NO.0+0.00", "NO.1+0.00"}, Column(s, 0, 2))
             f.btnCopy.PerformClick()

@@ -124,6 +124,7 @@ Namespace FarPoint.Win.Spread
         Private Sub Rebuild()
             If shown Is Nothing OrElse initCount > 0 Then Return
             If dgv.IsCurrentCellInEditMode Then dgv.CancelEdit()
+            Dim activeRow As Integer = shown.ActiveRowIndex, activeColumn As Integer = shown.ActiveColumnIndex
             dgv.RowCount = 0
             dgv.Columns.Clear()
             For c As Integer = 0 To shown.ColumnCount - 1
@@ -145,6 +146,8 @@ Namespace FarPoint.Win.Spread
             Dim rowHeader As Column = shown.RowHeader.Columns.Find(0)
             If rowHeader IsNot Nothing Then dgv.RowHeadersWidth = CInt(Math.Max(rowHeader.Width, 4))
             If shown.ColumnCount > 0 Then dgv.RowCount = shown.RowCount
+            ' The active cell stays where it was, as the sheet keeps it.
+            If activeRow < dgv.RowCount AndAlso activeColumn < dgv.ColumnCount Then dgv.CurrentCell = dgv(activeColumn, activeRow)
         End Sub
 
         Private Sub grid_CellValueNeeded(ByVal sender As Object, ByVal e As DataGridViewCellValueEventArgs) Handles dgv.CellValueNeeded
