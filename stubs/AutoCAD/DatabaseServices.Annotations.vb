@@ -493,29 +493,19 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Sub
     End Class
 
-    Partial Public Class AlignedDimension
+    ''' <summary>What aligned and rotated dimensions share: two extension points and a point on the dimension line.</summary>
+    Public MustInherit Class TwoPointDimension
         Inherits Dimension
         Public Property XLine1Point As Point3d
         Public Property XLine2Point As Point3d
         Public Property DimLinePoint As Point3d
 
-        Public Sub New()
-            MyBase.New("", ObjectId.Null)
-        End Sub
-
-        Public Sub New(xLine1Point As Point3d, xLine2Point As Point3d, dimLinePoint As Point3d, dimText As String, dimStyle As ObjectId)
+        Protected Sub New(dimText As String, dimStyle As ObjectId)
             MyBase.New(dimText, dimStyle)
-            Me.XLine1Point = xLine1Point : Me.XLine2Point = xLine2Point : Me.DimLinePoint = dimLinePoint
         End Sub
 
-        ''' <summary>The ends of the dimension line: the extension points moved to the line through DimLinePoint.</summary>
-        Private Function DimLine() As Point3d()
-            Dim dx = XLine2Point.X - XLine1Point.X, dy = XLine2Point.Y - XLine1Point.Y, l = Math.Sqrt(dx * dx + dy * dy)
-            If l = 0 Then Return {XLine1Point, XLine2Point}
-            Dim nx = -dy / l, ny = dx / l
-            Dim off = (DimLinePoint.X - XLine1Point.X) * nx + (DimLinePoint.Y - XLine1Point.Y) * ny
-            Return {New Point3d(XLine1Point.X + nx * off, XLine1Point.Y + ny * off, XLine1Point.Z), New Point3d(XLine2Point.X + nx * off, XLine2Point.Y + ny * off, XLine2Point.Z)}
-        End Function
+        ''' <summary>The two ends of the dimension line.</summary>
+        Friend MustOverride Function DimLine() As Point3d()
 
         Public Overrides ReadOnly Property Measurement As Double
             Get
@@ -545,11 +535,30 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Function
     End Class
 
+    Partial Public Class AlignedDimension
+        Inherits TwoPointDimension
+
+        Public Sub New()
+            MyBase.New("", ObjectId.Null)
+        End Sub
+
+        Public Sub New(xLine1Point As Point3d, xLine2Point As Point3d, dimLinePoint As Point3d, dimText As String, dimStyle As ObjectId)
+            MyBase.New(dimText, dimStyle)
+            Me.XLine1Point = xLine1Point : Me.XLine2Point = xLine2Point : Me.DimLinePoint = dimLinePoint
+        End Sub
+
+        ''' <summary>The ends of the dimension line: the extension points moved to the line through DimLinePoint.</summary>
+        Friend Overrides Function DimLine() As Point3d()
+            Dim dx = XLine2Point.X - XLine1Point.X, dy = XLine2Point.Y - XLine1Point.Y, l = Math.Sqrt(dx * dx + dy * dy)
+            If l = 0 Then Return {XLine1Point, XLine2Point}
+            Dim nx = -dy / l, ny = dx / l
+            Dim off = (DimLinePoint.X - XLine1Point.X) * nx + (DimLinePoint.Y - XLine1Point.Y) * ny
+            Return {New Point3d(XLine1Point.X + nx * off, XLine1Point.Y + ny * off, XLine1Point.Z), New Point3d(XLine2Point.X + nx * off, XLine2Point.Y + ny * off, XLine2Point.Z)}
+        End Function
+    End Class
+
     Partial Public Class RotatedDimension
-        Inherits Dimension
-        Public Property XLine1Point As Point3d
-        Public Property XLine2Point As Point3d
-        Public Property DimLinePoint As Point3d
+        Inherits TwoPointDimension
         Public Property Rotation As Double
 
         Public Sub New()
@@ -562,40 +571,13 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Sub
 
         ''' <summary>The dimension line runs at Rotation through DimLinePoint.</summary>
-        Private Function DimLine() As Point3d()
+        Friend Overrides Function DimLine() As Point3d()
             Dim ux = Math.Cos(Rotation), uy = Math.Sin(Rotation)
             Dim foot = Function(p As Point3d)
                            Dim t = (p.X - DimLinePoint.X) * ux + (p.Y - DimLinePoint.Y) * uy
                            Return New Point3d(DimLinePoint.X + t * ux, DimLinePoint.Y + t * uy, DimLinePoint.Z)
                        End Function
             Return {foot(XLine1Point), foot(XLine2Point)}
-        End Function
-
-        Public Overrides ReadOnly Property Measurement As Double
-            Get
-                Dim d = DimLine()
-                Return d(0).DistanceTo(d(1))
-            End Get
-        End Property
-
-        Friend Overrides ReadOnly Property DefaultTextPosition As Point3d
-            Get
-                Dim d = DimLine()
-                Return New Point3d((d(0).X + d(1).X) / 2, (d(0).Y + d(1).Y) / 2, d(0).Z)
-            End Get
-        End Property
-
-        Friend Overrides Function DefPoints() As Point3d()
-            Return {XLine1Point, XLine2Point, DimLinePoint}
-        End Function
-
-        Friend Overrides Sub SetDefPoints(pts As Point3d())
-            XLine1Point = pts(0) : XLine2Point = pts(1) : DimLinePoint = pts(2)
-        End Sub
-
-        Friend Overrides Function Pieces() As List(Of Piece)
-            Dim d = DimLine()
-            Return New List(Of Piece) From {Piece.Straight(XLine1Point, d(0)), Piece.Straight(d(0), d(1)), Piece.Straight(d(1), XLine2Point)}
         End Function
     End Class
 
