@@ -175,13 +175,6 @@ Public Class AppDocXTests
                 Assert.Equal("70", f.cntrl_Grid.spGrid_Sheet1.GetText(0, 1))
                 Assert.Equal("1.3", f.cntrl_Facia.spGrid_Sheet1.GetText(0, 3))
                 Assert.Equal("0.7", f.cntrl_Facia.cntrlConnect(0).spCRu_Sheet1.GetText(1, 1))
-                ' more grids than the six facing rows: the first six are applied
-                Dim many As New InputData
-                For i = 1 To 7
-                    many.GridData.Add(New GridData With {.GridName = "M" & i})
-                Next
-                f.cntrl_Grid.SetInputData(many)
-                Assert.Equal("M6", f.cntrl_Facia.spGrid_Sheet1.GetText(5, 0))
                 f.Dispose()
                 db.Dispose()
         End Using

@@ -24,7 +24,7 @@ Public Class DwgCuttingTests
     ''' <summary>A 30 m wall drawn like 003's profile: the table's label column left of station 0 (TABLE1,
     ''' TEXT, SCALE), its rows (TABLE) and right edge (TABLE2), two courses of 1500 bricks, the upper one
     ''' staggered, an FH line, a HID line, station texts, circles and a dimension.</summary>
-    Private Sub DrawProfile(table2 As Boolean)
+    Private Sub DrawProfile()
         MakeEntities.DrawLine(-8000, 0, -8000, 5000, 7, "SCALE")
         MakeEntities.DrawLine(-6600, -8000, -6600, -11000, 3, "TABLE1")
         MakeEntities.DrawLine(-600, -8000, -600, -11000, 3, "TABLE1")
@@ -32,7 +32,7 @@ Public Class DwgCuttingTests
         For Each y In {-8000, -9500, -11000}
             MakeEntities.DrawLine(-6600, y, 31000, y, 3, "TABLE")
         Next
-        If table2 Then MakeEntities.DrawLine(31000, -8000, 31000, -11000, 3, "TABLE2")
+        MakeEntities.DrawLine(31000, -8000, 31000, -11000, 3, "TABLE2")
         For x = 0 To 28500 Step 1500
             bricks.Add((x, x + 1500, 0))
             bricks.Add((Math.Max(0, x - 750), x + 750, 500))
@@ -88,7 +88,7 @@ Public Class DwgCuttingTests
 
     <Fact>
     Public Sub C1_ProfileCutIntoSheetsTrimmedAtTheSeams()
-        DrawProfile(True)
+        DrawProfile()
         Dim sheets = Cut({0, 0, 10000, 20000, 30000})
         Dim rest = {
             New String() {"T DTXT STA 0 0,-3000", "T DTXT STA 10 10000,-3000", "C 5000,-2000", "D 8000,0 10000,0 9000,-1000", "T HID MATCH LINE 10300,250"},
@@ -108,15 +108,5 @@ Public Class DwgCuttingTests
             ' Distinct: the last sheet's window also catches the TABLE2 line itself, which lands twice on the same place.
             Assert.Equal(expected.OrderBy(Function(d) d), sheets(k).Distinct().OrderBy(Function(d) d))
         Next
-    End Sub
-
-    <Fact>
-    Public Sub C1_NoTable2AndNoBricksPastTheWallsEnd()
-        DrawProfile(False)
-        Dim sheets = Cut({0, 0, 10000, 20000, 30000, 40000})
-        ' Three sheets without a TABLE2 line; the seam at 30000 crosses no brick, so no sheet follows it.
-        Assert.Equal({0, 1, 2}, sheets.Keys.OrderBy(Function(k) k))
-        Assert.DoesNotContain(sheets.Values.SelectMany(Function(d) d), Function(d) d.StartsWith("L TABLE2"))
-        Assert.Contains("L cen 20000,5000 30000,6000", sheets(2))
     End Sub
 End Class

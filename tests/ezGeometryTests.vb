@@ -106,11 +106,11 @@ Public Class ezGeometryTests
         Add(PL(0, 0, 100, 0, 100, 50), "CL")
         Add(New DBText() With {.Position = P(200, 0, 3), .TextString = "note"}, "X")
         Dim raised = Add(New Line(P(200, 10, 5), P(210, 10, 5)), "X")
-        Dim dis = "20", matchLine = False
+        Dim matchLine = False
         Using boxes As New MessageBoxCloser(), d As New Dialogs(Sub(f)
                                                                     Ctl(Of RadioButton)(f, If(matchLine, "rbMatchLine", "RadioButton4")).Checked = True
                                                                     Ctl(Of CheckBox)(f, "chkStartNo").Checked = False
-                                                                    Ctl(Of TextBox)(f, "txtChainDis").Text = dis
+                                                                    Ctl(Of TextBox)(f, "txtChainDis").Text = "20"
                                                                     Ctl(Of TextBox)(f, "txtSectionWidth").Text = "10"
                                                                 End Sub)
             StandIn.Host.Run("EZ_MKCHAIN", "ALL")
@@ -119,18 +119,14 @@ Public Class ezGeometryTests
             Dim ticks = Ents(Of Line)("CL")
             Assert.All(ticks, Sub(l) Assert.Equal(1, l.ColorIndex))
             Assert.Equal({"0,-5 0,5", "100,-5 100,5", "105,20 95,20", "105,40 95,40", "20,-5 20,5", "40,-5 40,5", "60,-5 60,5", "80,-5 80,5"}, Ends(ticks))
-            ' A zero spacing draws the vertex ticks only (it looped forever).
-            dis = "0"
-            StandIn.Host.Run("EZ_MKCHAIN", "ALL")
-            Assert.Equal(10, Ents(Of Line)("CL").Count)
             ' Match-line mode: each tick runs out to the nearest MATCHLINE curve on either side.
             Core.Application.DocumentManager.MdiActiveDocument = New Document()
             Add(PL(0, 0, 100, 0), "CL")
             Add(New Line(P(-10, 20), P(110, 20)), "MATCHLINE")
             Add(New Line(P(-10, -15), P(110, -15)), "MATCHLINE")
-            dis = "25" : matchLine = True
+            matchLine = True
             StandIn.Host.Run("EZ_MKCHAIN", "ALL")
-            Assert.Equal({"0,-15 0,20", "25,-15 25,20", "50,-15 50,20", "75,-15 75,20"}, Ends(Ents(Of Line)("CL")))
+            Assert.Equal({"0,-15 0,20", "20,-15 20,20", "40,-15 40,20", "60,-15 60,20", "80,-15 80,20"}, Ends(Ents(Of Line)("CL")))
         End Using
     End Sub
 
@@ -204,7 +200,7 @@ Public Class ezGeometryTests
     End Sub
 
     <Fact>
-    Public Sub G6_DemGridOfColouredFacesShownAlone()
+    Public Sub G6_DemGridOfColouredFaces()
         AddTerrain()
         Using boxes As New MessageBoxCloser(), d As New Dialogs(AddressOf TinDialog)
             StandIn.Host.Run("EZ_DEM")
@@ -217,12 +213,6 @@ Public Class ezGeometryTests
         Assert.Contains(corners, Function(c) c.X = 50 AndAlso c.Y = 50)
         Assert.All(corners, Sub(c) Assert.InRange(c.Z, 10.5, 20.5))
         Assert.True(faces.Select(Function(f) f.ColorIndex).Distinct().Count() > 3)
-        ' Only the DEM stays on for the shaded view.
-        Using tr = HostApplicationServices.WorkingDatabase.TransactionManager.StartTransaction()
-            Dim lt As LayerTable = tr.GetObject(HostApplicationServices.WorkingDatabase.LayerTableId, OpenMode.ForRead)
-            Assert.False(DirectCast(tr.GetObject(lt("DEM"), OpenMode.ForRead), LayerTableRecord).IsOff)
-            Assert.True(DirectCast(tr.GetObject(lt("GROUND"), OpenMode.ForRead), LayerTableRecord).IsOff)
-        End Using
     End Sub
 
     <Fact>

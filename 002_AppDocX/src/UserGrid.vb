@@ -144,7 +144,7 @@ Public Class UserGrid
         ' other form.
         Dim frm As frmInPut = CType(Me.ParentForm.FindForm(), frmInPut)
 
-        For n As Integer = 0 To Math.Min(inputData.GridData.Count, frm.cntrl_Facia.cntrlConnect.Length) - 1
+        For n As Integer = 0 To inputData.GridData.Count - 1
 
             Dim GridData As GridData = inputData.GridData(n)
 

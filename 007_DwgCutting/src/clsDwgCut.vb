@@ -36,7 +36,7 @@ Public Class clsDwgCut
         Dim objIDs() As ObjectId = selection.Value.GetObjectIds()
 
         Dim selection2 As PromptSelectionResult = ezLib.SelectSet.GetEntitysAll("LWPOLYLINE,POLYLINE,LINE,TEXT,MTEXT", "TABLE2", -1) '기존 TABLE2
-        Dim objIDs2() As ObjectId = If(selection2.Status = PromptStatus.OK, selection2.Value.GetObjectIds(), New ObjectId() {})
+        Dim objIDs2() As ObjectId = selection2.Value.GetObjectIds()
 
 
         Dim distX As Double = extmax.X - extmin.X

@@ -92,15 +92,12 @@ Public Class chain
                             ' Both loops include dst itself. Because dst is a vertex distance,
                             ' DrawChain with -1 skips it there, and the vertex loop below draws
                             ' it.
-                            ' A zero spacing would never advance, so only the vertex marks are drawn.
-                            If ChainDis <> 0 Then
                             For dist = dst To 0 Step -ChainDis
                                 DrawChain(Obj, dist, L, R, -1)
                             Next
                             For dist = dst To Obj.GetDistanceAtParameter(Obj.EndParam) Step +ChainDis
                                 DrawChain(Obj, dist, L, R, -1)
                             Next
-                            End If
 
                             ' Covers vertices 0 to EndParam - 1, so the vertex at EndParam gets no
                             ' vertex mark. With EndParam 4, vertices 0 to 3 are marked.
