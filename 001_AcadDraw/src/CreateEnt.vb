@@ -370,6 +370,12 @@ Public Class CreateEnt
 
                     ids.Add(idRegion)
                 Next
+            Else
+                For index As Integer = 0 To regions.Count - 1 Step 1
+                    regions(index) = Nothing
+                Next
+
+                regions.Clear()
             End If
         End Using
 

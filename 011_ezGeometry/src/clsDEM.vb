@@ -257,8 +257,8 @@ Public Class clsDEM
         Dim CC4 As String
         AnlayElve_PL(C0)
 
-        Call AllLayersOnOff(False)
-        Call LayerOnOff("DEM", True)
+        Call AllLayersOnOff(True)
+        Call LayerOnOff("DEM", False)
 
         Dim vv1 As String = ""
         System.Windows.Forms.Application.DoEvents()
