@@ -55,7 +55,7 @@ Public Class clsCalc
     ''' Coulomb's active coefficient; the wall back leans by omega from the vertical, the backfill
     ''' rises at beta and the wall friction is delta. With omega = delta = 0 this is Rankine's.
     ''' </summary>
-    Public Shared Function Ka(ByVal phi As Double, ByVal beta As Double, ByVal omega As Double, ByVal delta As Double) As Double
+    Private Shared Function Ka(ByVal phi As Double, ByVal beta As Double, ByVal omega As Double, ByVal delta As Double) As Double
         Dim p As Double = Rad(phi), b As Double = Rad(beta), th As Double = Rad(90 + omega), dl As Double = Rad(delta)
         If beta >= phi Then b = p
         Dim root As Double = Sqrt(Max(0, Sin(p + dl) * Sin(p - b) / (Sin(th - dl) * Sin(th + b))))
@@ -81,7 +81,9 @@ Public Class clsCalc
         End While
         If d.GridLastSpecify AndAlso d.GridLast > 0 Then
             Dim top As Double = Round(H - d.GridLast * hu, 3)
-            heights.RemoveAll(Function(v) v > top - hu / 2)
+            For i As Integer = heights.Count - 1 To 0 Step -1
+                If heights(i) > top - hu / 2 Then heights.RemoveAt(i)
+            Next
             heights.Add(top)
         End If
         Dim L As Double = Ceiling(Max(d.StartGridLenth * H, 2.4) * 10 - 0.000001) / 10
@@ -89,7 +91,12 @@ Public Class clsCalc
         For n As Integer = 0 To 60
             layers.Clear()
             For i As Integer = 0 To heights.Count - 1
-                layers.Add(New Internal With {.No = i + 1, .GridH = CDec(heights(i)), .Length = CDec(L), .GridNo = 1})
+                Dim a As New Internal
+                a.No = i + 1
+                a.GridH = CDec(heights(i))
+                a.Length = CDec(L)
+                a.GridNo = 1
+                layers.Add(a)
             Next
             If Check(layers) Then Exit For
             L = Round(L + 0.1, 1)
@@ -107,14 +114,28 @@ Public Class clsCalc
     Private Function Check(ByVal layers As List(Of Internal)) As Boolean
         Dim ok As Boolean = True
         If layers.Count = 0 Then Return False
-        Dim L As Double = layers.Min(Function(a) CDbl(a.Length))
+        Dim L As Double = layers(0).Length
+        For Each a As Internal In layers
+            L = Min(L, a.Length)
+        Next
         Design.Result.External = New DesignResultExternal
         Dim extOk As Boolean = External(Design.Result.External, L, False)
         Design.Result.SeismicExternal = New External
         If d.seismic > 0 Then extOk = External(Design.Result.SeismicExternal, L, True) And extOk
 
-        Dim sorted As List(Of Internal) = layers.OrderBy(Function(a) a.GridH).ToList()
-        heights = sorted.Select(Function(a) CDbl(a.GridH)).ToList()
+        ' The layers from the bottom up (layers of the same height keep their order).
+        Dim sorted As New List(Of Internal)
+        For Each a As Internal In layers
+            Dim k As Integer = sorted.Count
+            While k > 0 AndAlso sorted(k - 1).GridH > a.GridH
+                k -= 1
+            End While
+            sorted.Insert(k, a)
+        Next
+        heights = New List(Of Double)
+        For Each a As Internal In sorted
+            heights.Add(a.GridH)
+        Next
         lengthOk = True
         Design.Result.SeismicInternal = New List(Of Internal)
         Dim area As Double = If(d.ExtensibleType = TYPE_Extend, 0.5 * H * H * Tan(Rad(45 - d.oPir / 2)), 0.225 * H * H)
@@ -127,7 +148,14 @@ Public Class clsCalc
             Dim svi As Double = If(i = 0, a.GridH, (a.GridH - below) / 2) + If(i = sorted.Count - 1, above - a.GridH, (above - a.GridH) / 2)
             If gDesignType = NumCalculate.AUTO Then
                 ' The weakest grid (by design strength) that passes; else the strongest.
-                Dim order As List(Of Integer) = Enumerable.Range(1, d.GridData.Count).OrderBy(Function(k) Td(d.GridData(k - 1))).ToList()
+                Dim order As New List(Of Integer)
+                For k As Integer = 1 To d.GridData.Count
+                    Dim j As Integer = order.Count
+                    While j > 0 AndAlso Td(d.GridData(order(j - 1) - 1)) > Td(d.GridData(k - 1))
+                        j -= 1
+                    End While
+                    order.Insert(j, k)
+                Next
                 For Each k As Integer In order
                     a.GridNo = k
                     If Layer(a, svi, False) Then Exit For
@@ -139,7 +167,11 @@ Public Class clsCalc
         If d.seismic > 0 Then
             For i As Integer = 0 To sorted.Count - 1
                 Dim a As Internal = sorted(i)
-                Dim s As New Internal With {.No = a.No, .GridH = a.GridH, .Length = a.Length, .GridNo = a.GridNo}
+                Dim s As New Internal
+                s.No = a.No
+                s.GridH = a.GridH
+                s.Length = a.Length
+                s.GridNo = a.GridNo
                 Dim below As Double = If(i = 0, 0, CDbl(sorted(i - 1).GridH))
                 Dim above As Double = If(i = sorted.Count - 1, H, CDbl(sorted(i + 1).GridH))
                 Dim svi As Double = If(i = 0, a.GridH, (a.GridH - below) / 2) + If(i = sorted.Count - 1, above - a.GridH, (above - a.GridH) / 2)
@@ -147,8 +179,14 @@ Public Class clsCalc
                 ok = Layer(s, svi, True) And ok
                 Design.Result.SeismicInternal.Add(s)
             Next
-            Dim byNo As Dictionary(Of Integer, Internal) = Design.Result.SeismicInternal.ToDictionary(Function(s) s.No)
-            Design.Result.SeismicInternal = layers.Select(Function(a) byNo(a.No)).ToList()
+            ' In the order of the given layers.
+            Dim inOrder As New List(Of Internal)
+            For Each a As Internal In layers
+                For Each s As Internal In Design.Result.SeismicInternal
+                    If s.No = a.No Then inOrder.Add(s)
+                Next
+            Next
+            Design.Result.SeismicInternal = inOrder
         End If
         Return extOk AndAlso lengthOk
     End Function
@@ -276,7 +314,11 @@ Public Class clsCalc
 
     ''' <summary>How many layers lie above the height y (0 = the top layer).</summary>
     Private Function TopRank(ByVal y As Double) As Integer
-        Return heights.Where(Function(v) v > y + 0.0001).Count()
+        Dim n As Integer = 0
+        For Each v As Double In heights
+            If v > y + 0.0001 Then n += 1
+        Next
+        Return n
     End Function
 
     ''' <summary>Vertical stress from a strip or footing load at depth z, spread 2:1.</summary>

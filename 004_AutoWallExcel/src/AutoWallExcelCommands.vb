@@ -9,7 +9,9 @@ Public Class AutoWallExcelCommands
     <CommandMethod("atwexcel")>
     Public Sub AutoWallExcel()
         If New Dialog1().ShowDialog() <> DialogResult.OK Then Exit Sub
-        Dim sdlg As New SaveFileDialog With {.Filter = "Excel (*.xls)|*.xls", .InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments}
+        Dim sdlg As New SaveFileDialog
+        sdlg.Filter = "Excel (*.xls)|*.xls"
+        sdlg.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
         If sdlg.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         Dim wa As New WallArea

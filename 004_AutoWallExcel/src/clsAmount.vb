@@ -596,20 +596,34 @@ Partial Public Class clsAmount
     Public Sub Read_BrickSize(ByVal sLayerName As String, ByRef W As Double, ByRef H As Double)
         Dim ss As PromptSelectionResult = ezLib.SelectSet.GetEntitysAll("LWPOLYLINE,POLYLINE", sLayerName, -1)
         If ss Is Nothing OrElse ss.Status <> PromptStatus.OK Then Exit Sub
-        Dim sizes As New Dictionary(Of (W As Double, H As Double), Integer)
+        ' Each size found (width, height) and how many bricks have it.
+        Dim ws As New List(Of Double), hs As New List(Of Double), counts As New List(Of Integer)
         Dim tr As Transaction = Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction()
         Try
             For Each objID As ObjectId In ss.Value.GetObjectIds()
                 Dim ext As Extents3d = CType(tr.GetObject(objID, OpenMode.ForRead), Entity).GeometricExtents
-                Dim size = (Math.Round(ext.MaxPoint.X - ext.MinPoint.X, 1), Math.Round(ext.MaxPoint.Y - ext.MinPoint.Y, 1))
-                If sizes.ContainsKey(size) Then sizes(size) += 1 Else sizes.Add(size, 1)
+                Dim bw As Double = Math.Round(ext.MaxPoint.X - ext.MinPoint.X, 1)
+                Dim bh As Double = Math.Round(ext.MaxPoint.Y - ext.MinPoint.Y, 1)
+                Dim k As Integer = 0
+                While k < ws.Count AndAlso Not (ws(k) = bw AndAlso hs(k) = bh)
+                    k += 1
+                End While
+                If k = ws.Count Then
+                    ws.Add(bw)
+                    hs.Add(bh)
+                    counts.Add(0)
+                End If
+                counts(k) += 1
             Next
         Finally
             tr.Dispose()
         End Try
-        If sizes.Count = 0 Then Exit Sub
-        Dim most = sizes.OrderByDescending(Function(s) s.Value).First().Key
-        W = most.W
-        H = most.H
+        If ws.Count = 0 Then Exit Sub
+        Dim most As Integer = 0
+        For k As Integer = 1 To counts.Count - 1
+            If counts(k) > counts(most) Then most = k
+        Next
+        W = ws(most)
+        H = hs(most)
     End Sub
 End Class

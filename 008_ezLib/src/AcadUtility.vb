@@ -1190,7 +1190,9 @@ Partial Public Module AcadUtility
             Next
             Dim btr As BlockTableRecord = tr.GetObject(db.CurrentSpaceId, OpenMode.ForWrite)
             Do While lines.Count > 0
-                Dim pts As New List(Of Point3d) From {lines(0).StartPoint, lines(0).EndPoint}
+                Dim pts As New List(Of Point3d)
+                pts.Add(lines(0).StartPoint)
+                pts.Add(lines(0).EndPoint)
                 lines(0).Erase()
                 lines.RemoveAt(0)
                 Dim found As Boolean = True
