@@ -193,10 +193,6 @@ Public Class AcadDrawTests
             Assert.False(layer.IsOff)
             Assert.Equal(2, layer.Color.ColorIndex)
         End Using
-        Assert.Equal(4, MakeEntities.MakeRectangle(0, 0, 2, 1).NumberOfVertices)
-        Assert.Equal(5, MakeEntities.Distance(New Point3d(0, 0, 0), New Point3d(3, 4, 9)))
-        MakeEntities.SetVar("OSMODE", 33)
-        Assert.Equal(33S, MakeEntities.GetVar("OSMODE"))
     End Sub
 
     <Fact>

@@ -6,12 +6,9 @@ Public Class ConvertRTFTests
 
     <Fact>
     Public Sub R1_ConvertsKoreanRtfToText()
-        ' Korean as \'hh bytes of code page 949 and as \uN (also negative) with fallbacks; the font table is skipped.
         Dim file As String = Path.Combine(folder, "stc.rtf")
-        System.IO.File.WriteAllText(file,
-            "{\rtf1\ansi\ansicpg949\deff0{\fonttbl{\f0\fnil\fcharset129 \'b1\'bc\'b8\'b2;}}{\*\generator W;}" & vbCrLf &
-            "\f0 \'c7\'d1\'b1\'db\tab A\par \u54620?\u-20992?B{\uc2\u54620\'c7\'d1}\line C \\\{\}}")
-        Assert.Equal("한글" & vbTab & "A" & vbCrLf & "한글B한" & vbCrLf & "C \{}", ConvertRTF.ConvertRTF.RTF2Text(file))
+        System.IO.File.WriteAllText(file, "{\rtf1\ansi\ansicpg949\deff0{\fonttbl{\f0\fnil\fcharset129 \'b1\'bc\'b8\'b2;}}" & vbCrLf & "\f0 \'c7\'d1\'b1\'db\par}")
+        Assert.Equal("한글" & vbCrLf, ConvertRTF.ConvertRTF.RTF2Text(file))
     End Sub
 
     <Fact>

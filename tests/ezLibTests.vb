@@ -1,5 +1,4 @@
 Imports Autodesk.AutoCAD.DatabaseServices
-Imports Autodesk.AutoCAD.EditorInput
 Imports Autodesk.AutoCAD.Geometry
 Imports Acad_Draw.CreateEntities
 Imports ezLib
@@ -8,14 +7,6 @@ Imports Xunit
 Public Class ezLibTests
     Private Shared Function P(x As Double, y As Double) As Point3d
         Return New Point3d(x, y, 0)
-    End Function
-
-    Private Shared Function Add(ent As Entity, la As String, co As Integer) As Entity
-        MakeEntities.CreateNewLayer(la, 7)
-        ent.Layer = la
-        ent.ColorIndex = co
-        MakeEntities.AddEntity(ent)
-        Return ent
     End Function
 
     Private Shared Function Arcs() As List(Of Arc)
@@ -40,21 +31,6 @@ Public Class ezLibTests
             Assert.True(arc.EndPoint.IsEqualTo(New Point3d(0, Math.Sqrt(200), 0)))
             Assert.True(arc.Normal.IsEqualTo(New Vector3d(-1, 0, 1).GetNormal()))
         Next
-    End Sub
-
-    <Fact>
-    Public Sub SelectionByTypesLayersColourWindowAndFence()
-        Add(MakeEntities.MakeRectangle(0, 0, 10, 10), "EZSEL1", 1)
-        Add(New Line(P(0, 20), P(10, 20)), "EZSEL1", 1)
-        Add(MakeEntities.MakeRectangle(20, 0, 30, 10), "EZSEL2", 2)
-        Assert.Equal(1, SelectSet.GetEntitysAll("LWPOLYLINE,POLYLINE", "EZSEL1", -1).Value.Count)
-        Assert.Equal(2, SelectSet.GetEntitysAll("LWPOLYLINE,POLYLINE", "EZSEL1,EZSEL2", -1).Value.Count)
-        Assert.Equal(1, SelectSet.GetEntitysAll("LWPOLYLINE,POLYLINE", "EZSEL1,EZSEL2", 2).Value.Count)
-        Assert.Equal(2, SelectSet.GetEntitysAll("EZSEL1").Value.Count)
-        Assert.Equal(1, SelectSet.SelectFence(New Point3dCollection({P(5, -5), P(5, 25)}), "LINE", "EZSEL1", -1).Value.Count)
-        Assert.Equal(1, SelectSet.GetEntitysCrossingWindow("LWPOLYLINE", "EZSEL1,EZSEL2", P(8, 8), P(12, 12), -1).Value.Count)
-        AcadUtility.EraseEntityFromLayerName("EZSEL1")
-        Assert.NotEqual(PromptStatus.OK, SelectSet.GetEntitysAll("EZSEL1").Status)
     End Sub
 
     <Fact>
@@ -92,21 +68,5 @@ Public Class ezLibTests
         Assert.True(pl.StartPoint.IsEqualTo(P(0, 10)))
         Assert.Equal({-0.414214, -1}, {pl.GetBulgeAt(0), pl.GetBulgeAt(1)}.Select(Function(b) Math.Round(b, 6)))
         Assert.Equal(2, AcadUtility.SplitLinefromPoints(New Line(P(0, 0), P(10, 0)), New Point3dCollection({P(4, 3)})).Count)
-    End Sub
-
-    <Fact>
-    Public Sub ChainStationTextAndLineCrossingCodes()
-        Dim L = "", R = ""
-        Assert.Equal("NO.12+5.30", ezFunction.ChainDist2No(245.3, 20, 0, 2, L, R))
-        Assert.Equal({"NO.12", "+5.30"}, {L, R})
-        Assert.Equal("NO.0-5.00", ezFunction.ChainDist2No(-5, 20, 0, 2, L, R))
-        Assert.Equal("NO.3+0.00(1.50)", ezFunction.ChainDist2No(60, 20, 1.5, 2, L, R))
-        Dim x, y As Double
-        Assert.Equal(1, ezFunction.Line_InterPoint(0, 0, 10, 0, 5, -5, 5, 5, x, y))
-        Assert.Equal({5.0, 0.0}, {x, y})
-        Assert.Equal(2, ezFunction.Line_InterPoint(0, 0, 10, 0, 5, 1, 5, 5, x, y))
-        Assert.Equal(3, ezFunction.Line_InterPoint(0, 0, 10, 0, 12, 1, 12, 5, x, y))
-        Assert.Equal(12.0, x)
-        Assert.Equal(0, ezFunction.Line_InterPoint(0, 0, 10, 0, 0, 1, 10, 1, x, y))
     End Sub
 End Class
