@@ -186,16 +186,20 @@ Public Class AutoWallTests
             "STA.1+0.00" & vbLf & "END" & vbLf & "1,STA.0+0.00,STA.1+0.00,12.5,9,3.5,file1,2" & vbLf & "END" & vbLf)
         Dim expected = "STA.0+0.00,10,12,11,9,0,,|STA.1+0.00,10.5,12.5,11,9,20,,|END|STA.0+0.00,,,,,,,|END|STA.1+0.00,,,,,,,|END|1,STA.0+0.00,STA.1+0.00,12.5,9,3.5,file1,2|END|".Replace("|", Environment.NewLine)
         Using f = NewMain()
-            f.OpenProject(csv)
+            Using answer As New AppDocXReportTests.SaveDialogAnswer(csv)
+                f.open.PerformClick()
+            End Using
             Assert.Equal(expected, Tables(f))
             Assert.Equal({0.4, 0.1, 2, 1000}, {Module1.oBRW, Module1.oCBRH, Module1.iConWall, Module1.Hscl})
             Assert.Equal({"GG5", "옹벽 설명", folder}, {Module1.GridProName(5), Module1.Desc, f.lbLocation.Text})
-            f.SaveProject(xml)
+            Using answer As New AppDocXReportTests.SaveDialogAnswer(xml)
+                f.save.PerformClick()
+            End Using
         End Using
         Module1.Desc = "" : Module1.oBRW = 0
-        Using f = NewMain()
+        Using f = NewMain(), answer As New AppDocXReportTests.SaveDialogAnswer(xml)
             f.spWall_Sheet1.SetText(5, 0, "STA.9+0.00")
-            f.OpenProject(xml)
+            f.open.PerformClick()
             Assert.Equal(expected, Tables(f))
             Assert.Equal({"옹벽 설명", "0.4"}, {Module1.Desc, CStr(Module1.oBRW)})
         End Using
@@ -203,8 +207,8 @@ Public Class AutoWallTests
         File.WriteAllText(dws, "옛 설명" & vbLf & "0.45,0.2,0.35" & vbLf & "0.45,0.1,0.35" & vbLf & "1200,250,400" & vbLf & "250,250,250" & vbLf & "10,0.5,1" & vbLf &
             "0,1,0,1,0.3" & vbLf & "True" & vbLf & folder & vbLf & "1" & vbLf & "0.15" & vbLf & "0.2" & vbLf & "True" & vbLf & "False" & vbLf &
             rows & "1,STA.0+0.00,STA.1+0.00,12.5,9,3.5,file1" & vbLf & "END" & vbLf & "STA.1+0.00" & vbLf & "END" & vbLf)
-        Using f = NewMain(), box As New MessageBoxCloser
-            f.OpenProject(dws)
+        Using f = NewMain(), box As New MessageBoxCloser, answer As New AppDocXReportTests.SaveDialogAnswer(dws)
+            f.open.PerformClick()
             Assert.Equal(expected.Replace("file1,2", "file1,"), Tables(f))
             Assert.Equal({0.45, 1, 1, 1}, {Module1.oBRW, Module1.iBase, Module1.EmbedType, Module1.DeepSlope})
             f.Button3.PerformClick()

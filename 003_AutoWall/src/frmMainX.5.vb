@@ -3,17 +3,13 @@ Imports AutoWall.Module1
 Partial Public Class frmMainX
     Inherits System.Windows.Forms.Form
 
-    Private Sub open_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles open.Click
-        If OpenFileDialog1.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            OpenProject(OpenFileDialog1.FileName)
-        End If
-    End Sub
-
     ''' <summary>
     ''' Opens a project into the globals and the four sheets: .xml by Read_XML, the old .dws by
     ''' Read_DwsFile, any other by the comma-separated Read_data. The sheets are emptied first.
     ''' </summary>
-    Friend Sub OpenProject(ByVal FileName As String)
+    Private Sub open_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles open.Click
+        If OpenFileDialog1.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
+        Dim FileName As String = OpenFileDialog1.FileName
         spWall_Sheet1.ClearRange(0, 0, spWall_Sheet1.RowCount, 8, True)
         spGrid_Sheet1.ClearRange(0, 0, spGrid_Sheet1.RowCount, 8, True)
         spCut_Sheet1.ClearRange(0, 0, spCut_Sheet1.RowCount, 8, True)
@@ -29,20 +25,16 @@ Partial Public Class frmMainX
         lbLocation.Text = OptDir
     End Sub
 
-    Private Sub save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles save.Click
-        Dim sdlg As New System.Windows.Forms.SaveFileDialog
-        sdlg.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
-        sdlg.Filter = "AutoWall 파일 (*.xml)|*.xml"
-        If sdlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            SaveProject(sdlg.FileName)
-        End If
-    End Sub
-
     ''' <summary>
     ''' Writes the globals and the four sheets as the XML project that Read_XML reads back. The
     ''' designs of AutoWallXML go with them.
     ''' </summary>
-    Friend Sub SaveProject(ByVal FileName As String)
+    Private Sub save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles save.Click
+        Dim sdlg As New System.Windows.Forms.SaveFileDialog
+        sdlg.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
+        sdlg.Filter = "AutoWall 파일 (*.xml)|*.xml"
+        If sdlg.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
+        Dim FileName As String = sdlg.FileName
         Dim view As FarPoint.Win.Spread.SheetView
         Dim i As Integer
         With AutoWallXML
