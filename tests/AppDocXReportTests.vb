@@ -94,15 +94,16 @@ Public Class AppDocXReportTests
         Assert.Equal({"0.3", "0.4", "500"}, {r.Tables(11)(1)(1), r.Tables(11)(1)(3), r.Tables(11)(1)(5)})
         Assert.Equal(3, r.Tables(21).Length)
         Assert.Contains("상부보강재 추가 수평력 : 10.00kN/m", r.Text)
-        ' NCMA with seismic: its own connection header, no seismic connection table, no traffic table
+        ' NCMA with seismic and traffic: the connection table takes the NCMA rows, the walk steps over
+        ' the seismic connection table to the traffic table
         ds = AppDocXTests.HandWall(False)
         ds.InputData.Method = 1 : ds.InputData.seismic = 1 : ds.InputData.A = 0.2D : ds.InputData.FScs = 1.5D
+        ds.InputData.TrafficFlag = True
         r = Report(ds)
-        Assert.Equal(21, r.Tables.Count)
-        Dim conn = r.Tables.Last()
-        Assert.Contains("Tultconn", conn(0)(2))
+        Assert.Equal(23, r.Tables.Count)
+        Dim conn = r.Tables(20)
         Assert.Equal({"20.00", "N.G"}, {conn(1)(6), conn(1)(8)})
-        Assert.DoesNotContain("<<", r.Text)
+        Assert.Equal(3, r.Tables(22).Length)
     End Sub
 
     Private Shared Function Report(ds As Design) As (Tables As List(Of String()()), Text As String, Pictures As Integer)

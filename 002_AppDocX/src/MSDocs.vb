@@ -214,7 +214,7 @@ Public Class MSDocs
 
             'Table53
             Dim table53 As Table = document.Tables(tableNum)
-            If Design.InputData.seismic <> 1 Then
+            If Design.InputData.seismic = 0 Then
                 ' The page break is inserted before the table is removed, so the break stays where
                 ' the seismic table used to be.
                 table53.InsertPageBreakAfterSelf()
@@ -760,18 +760,9 @@ Public Class MSDocs
 
             ' Method 1 fills one connection table from the connection strength results. Any other
             ' method fills connection tables from the facing factors of the first grid type only.
-            If Design.InputData.LiveLoadMethod = 1 Then
-                FailureMode = "Tmax에 활하중 미포함"
-            Else
-                FailureMode = "Tmax에 활하중 포함"
-            End If
-            document.ReplaceText("<<연결부 Tmax에 활하중 포함1>>", FailureMode)
             If Design.InputData.Method = 1 Then
                 Dim tableInternal7 As Table = document.Tables(tableNum)
                 tableNum += 1
-                ' The template heads the connection table with an FHWA row (0) and an NCMA row (1).
-                tableInternal7.RemoveRow(0)
-                document.ReplaceText("<<연결부 평상시 설계 안전율 : 파단 2.500 , 인발 2.500>>", "연결부 설계 안전율 : FScs " & Design.InputData.FScs.ToString)
                 'Table
                 '////////////////////////////////////////////////////////////////////////////////////////////////////////////////
                 For Each b As Internal In Design.Result.Internal
@@ -787,15 +778,17 @@ Public Class MSDocs
                     row1.Cells(7).Paragraphs(0).InsertText(String.Format("{0:0.00}", b.Tmax), True)
                     row1.Cells(8).Paragraphs(0).InsertText(b.ConnFg, True)
                 Next
-                ' NCMA has no seismic connection check: that table and its heading go.
-                document.ReplaceText("<<연결부 지진시 설계 안전율 : 파단 2.500 , 인발 2.500>>", "")
-                document.Tables(tableNum).Remove()
             Else
+                If Design.InputData.LiveLoadMethod = 1 Then
+                    FailureMode = "Tmax에 활하중 미포함"
+                Else
+                    FailureMode = "Tmax에 활하중 포함"
+                End If
+                document.ReplaceText("<<연결부 Tmax에 활하중 포함1>>", FailureMode)
                 ' GridData must have at least one entry, or this throws.
                 Dim firstGrid As GridData = Design.InputData.GridData(0)
                 document.ReplaceText("<<연결부 평상시 설계 안전율 : 파단 2.500 , 인발 2.500>>", "연결부 평상시 설계 안전율 : 파단 " & Round(firstGrid.FACIABreak, 3).ToString & ",   인발 " & Round(firstGrid.FACIAPullout, 3).ToString)
                 Dim tableinternal = document.Tables(tableNum)
-                tableinternal.RemoveRow(1)
 
                 '////////////////////////////////////////////////////////////////////////////////////////////////////////////////
                 For Each b As Internal In Design.Result.Internal
@@ -847,8 +840,6 @@ Public Class MSDocs
                         row1.Cells(10).Paragraphs(0).InsertText(String.Format("{0:0.00}", b.cnnStrength), True)
                         col = col + 1
                     Next
-                    ' The index moves on only when a seismic connection table remained.
-                    tableNum += 1
                 Else
                     document.ReplaceText("<<연결부 지진시 설계 안전율 : 파단 2.500 , 인발 2.500>>", "")
                     ' The seismic connection table is removed when not needed. tableNum is then
@@ -858,6 +849,8 @@ Public Class MSDocs
 
             End If
 
+            ' The index moves on only when a seismic connection table remained.
+            If Design.InputData.seismic = 1 Then tableNum += 1
             Dim trafficTable = document.Tables(tableNum)
             If Design.InputData.TrafficFlag = True Then
                 If Design.InputData.TrafficSurchargeType = 1 Then

@@ -190,10 +190,6 @@ Namespace Novacode
             Return New Row(owner, row)
         End Function
 
-        Public Sub RemoveRow(ByVal index As Integer)
-            Element.Elements(Of W.TableRow)().ElementAt(index).Remove()
-        End Sub
-
         Public Sub InsertPageBreakAfterSelf()
             Element.InsertAfterSelf(New W.Paragraph(New W.Run(New W.Break With {.Type = W.BreakValues.Page})))
         End Sub
