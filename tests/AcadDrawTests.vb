@@ -130,7 +130,7 @@ Public Class AcadDrawTests
             Dim dst As DimStyleTable = tr.GetObject(db.DimStyleTableId, OpenMode.ForRead)
             Assert.True(dst.Has("Style 1 copied from a dim") AndAlso dst.Has("Style 2 copied from Style 1") AndAlso dst.Has("Style 3 copied from the running drawing values"))
         End Using
-        Using boxes As New MessageBoxCloser()
+        Using boxes As New DialogAnswer()
             StandIn.Host.Run("GetDimStlye")
             Assert.Equal({"First method: Standard", "Second method: Standard"}, boxes.Texts)
         End Using

@@ -50,7 +50,7 @@ Public Class AppDocXReportTests
     <Fact>
     Public Sub D8_ReportButtonWritesTheCalculatedDesign()
         Dim file = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".docx")
-        Using closer As New MessageBoxCloser, answer As New SaveDialogAnswer(file)
+        Using closer As New DialogAnswer(file:=file)
             Dim ds = Design.LoadFromFile(Path.Combine(AppDocXTests.DataDir, "기본값지오그리드.xml"))
             ds.InputData.ProjectName = "P-8"
             Dim f = AppDocXTests.OpenForm(ds)

@@ -47,7 +47,7 @@ Public Class BrickDrawTests
         w.WallDatas = New Collection From {New Object() {"No.0", 0, 3, 0, 0, 0, 0.2}, New Object() {"No.1", 0, 4, 0, 0, 10, 0.6}, New Object() {"No.2", 0, 2, 0, 0, 10, 0.2}}
         w.GridStns = New Collection From {"No.0", "No.2"}
         w.FACIA_TYPE = facia
-        Using boxes As New MessageBoxCloser()
+        Using boxes As New DialogAnswer()
             w.Do_WallDraw(1)
             Assert.Empty(boxes.Texts)
         End Using

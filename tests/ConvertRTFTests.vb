@@ -13,7 +13,7 @@ Public Class ConvertRTFTests
 
     <Fact>
     Public Sub R1_MissingFileShowsMessageAndGivesNothing()
-        Using closer As New MessageBoxCloser()
+        Using closer As New DialogAnswer()
             Assert.Null(ConvertRTF.ConvertRTF.RTF2Text(Path.Combine(folder, "none.rtf")))
             Assert.NotEmpty(closer.Texts)
         End Using

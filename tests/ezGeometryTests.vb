@@ -8,36 +8,22 @@ Imports Xunit
 
 Public Class ezGeometryTests
 
+    Private preview As Image
+    Private waited As Integer
+
     ''' <summary>Fills and confirms each dialog of a job as it opens, and closes the TIN preview (keeping its picture).</summary>
-    Private Class Dialogs
-        Implements IDisposable
-        Private ReadOnly timer As New Timer() With {.Interval = 100}
-        Private ReadOnly fill As Action(Of Form)
-        Public Preview As Image
-        Private waited As Integer
-
-        Public Sub New(fill As Action(Of Form))
-            Me.fill = fill
-            AddHandler timer.Tick, AddressOf Tick
-            timer.Start()
-        End Sub
-
-        Private Sub Tick(sender As Object, e As EventArgs)
-            For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().ToList()
-                If TypeOf f Is ezGeometry.frmSurface Then
-                    Preview = Ctl(Of PictureBox)(f, "Picture1").Image
-                    waited += 1
-                    If Preview IsNot Nothing OrElse waited > 50 Then f.Close()
-                ElseIf (TypeOf f Is ezGeometry.frmTri OrElse TypeOf f Is ezGeometry.frmChain) AndAlso f.Visible AndAlso f.Tag Is Nothing Then
-                    f.Tag = "filled" : fill(f) : Ctl(Of Button)(f, "OK_Button").PerformClick()
-                End If
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            timer.Dispose()
-        End Sub
-    End Class
+    Private Function Answer(fill As Action(Of Form)) As Action(Of Form)
+        Return Sub(f As Form)
+                   If TypeOf f Is ezGeometry.frmSurface Then
+                       preview = Ctl(Of PictureBox)(f, "Picture1").Image
+                       waited += 1
+                       If preview IsNot Nothing OrElse waited > 50 Then f.Close()
+                   ElseIf TypeOf f Is ezGeometry.frmTri OrElse TypeOf f Is ezGeometry.frmChain Then
+                       fill(f)
+                       Ctl(Of Button)(f, "OK_Button").PerformClick()
+                   End If
+               End Sub
+    End Function
 
     Private Shared Function Ctl(Of T As Control)(f As Form, name As String) As T
         Return DirectCast(f.Controls.Find(name, True)(0), T)
@@ -107,12 +93,12 @@ Public Class ezGeometryTests
         Add(New DBText() With {.Position = P(200, 0, 3), .TextString = "note"}, "X")
         Dim raised = Add(New Line(P(200, 10, 5), P(210, 10, 5)), "X")
         Dim matchLine = False
-        Using boxes As New MessageBoxCloser(), d As New Dialogs(Sub(f)
-                                                                    Ctl(Of RadioButton)(f, If(matchLine, "rbMatchLine", "RadioButton4")).Checked = True
-                                                                    Ctl(Of CheckBox)(f, "chkStartNo").Checked = False
-                                                                    Ctl(Of TextBox)(f, "txtChainDis").Text = "20"
-                                                                    Ctl(Of TextBox)(f, "txtSectionWidth").Text = "10"
-                                                                End Sub)
+        Using boxes As New DialogAnswer(Answer(Sub(f)
+                                                   Ctl(Of RadioButton)(f, If(matchLine, "rbMatchLine", "RadioButton4")).Checked = True
+                                                   Ctl(Of CheckBox)(f, "chkStartNo").Checked = False
+                                                   Ctl(Of TextBox)(f, "txtChainDis").Text = "20"
+                                                   Ctl(Of TextBox)(f, "txtSectionWidth").Text = "10"
+                                               End Sub))
             StandIn.Host.Run("EZ_MKCHAIN", "ALL")
             Assert.Equal(0, raised.StartPoint.Z)
             ' Every 20 from vertex 0 (vertices skipped), then one at vertices 0 and 1, 10 wide across the segment.
@@ -133,7 +119,7 @@ Public Class ezGeometryTests
     <Fact>
     Public Sub G2_ChainTicksFromBasePointInPickedDirection()
         Add(New Line(P(0, 0), P(100, 0)), "CL2")
-        Using New MessageBoxCloser()
+        Using New DialogAnswer()
             StandIn.Host.Run("EZAG_XCHAIN", "45,0", "30,0", "80,0")
             Assert.Equal({"30,-5 30,5", "50,-5 50,5", "70,-5 70,5", "90,-5 90,5"}, Ends(Ents(Of Line)("CL2").Skip(1)))
             ' Backwards the curve is reversed: from 30 towards 0.
@@ -147,7 +133,7 @@ Public Class ezGeometryTests
         Add(PL(0, 0, 20, 0, 120, 0), "CL3")
         Add(New Line(P(65, -10), P(65, 10)), "CL3")
         Add(New Line(P(40, -10), P(40, 10)), "CL3")
-        Using New MessageBoxCloser()
+        Using New DialogAnswer()
             StandIn.Host.Run("EZAG_ChnNo", "100,0")
         End Using
         ' Stations from vertex 1 (20): 40 is NO.1+0.00 and 65 is NO.2+5.00, in station order, beside the crossing.
@@ -179,10 +165,10 @@ Public Class ezGeometryTests
         Dim prefix = Core.Application.GetSystemVariable("DWGPREFIX")
         Core.Application.SetSystemVariable("DWGPREFIX", dir & Path.DirectorySeparatorChar)
         Try
-            Using boxes As New MessageBoxCloser(), d As New Dialogs(AddressOf TinDialog)
+            Using boxes As New DialogAnswer(Answer(AddressOf TinDialog))
                 StandIn.Host.Run("EZ_TIN")
                 Assert.Contains("완료", boxes.Texts)
-                Assert.NotNull(d.Preview)
+                Assert.NotNull(preview)
             End Using
             Dim rows = File.ReadAllLines(Path.Combine(dir, "Drawing1.tri"))
             Assert.Equal("V1.4", rows(0))
@@ -202,7 +188,7 @@ Public Class ezGeometryTests
     <Fact>
     Public Sub G6_DemGridOfColouredFaces()
         AddTerrain()
-        Using boxes As New MessageBoxCloser(), d As New Dialogs(AddressOf TinDialog)
+        Using boxes As New DialogAnswer(Answer(AddressOf TinDialog))
             StandIn.Host.Run("EZ_DEM")
         End Using
         Dim faces = Ents(Of Face)("DEM")
@@ -218,7 +204,7 @@ Public Class ezGeometryTests
     <Fact>
     Public Sub G7_ContourLinesAtWholeLevelsWithXData()
         AddTerrain()
-        Using boxes As New MessageBoxCloser(), d As New Dialogs(AddressOf TinDialog)
+        Using boxes As New DialogAnswer(Answer(AddressOf TinDialog))
             StandIn.Host.Run("EZ_CONTOUR", "CMAIN", "CSUB")
         End Using
         Dim main = Ents(Of Line)("CMAIN"), subs = Ents(Of Line)("CSUB")
@@ -238,7 +224,7 @@ Public Class ezGeometryTests
     <Fact>
     Public Sub G8_TinFacesKeepNodesHeightsAndBreakLine()
         AddTerrain()
-        Using boxes As New MessageBoxCloser(), d As New Dialogs(AddressOf TinDialog)
+        Using boxes As New DialogAnswer(Answer(AddressOf TinDialog))
             StandIn.Host.Run("EZ_TINFACE")
         End Using
         Dim faces = Ents(Of Face)("TIN")
@@ -270,7 +256,7 @@ Public Class ezGeometryTests
         Dim ch2 = Add(New DBText() With {.Position = P(80, 20), .TextString = "NO.2"}, "CHAIN")
         Dim l1 = Add(New Line(P(5, 30), P(20, 30)), "L0")
         Dim l2 = Add(New Line(P(60, 0), P(70, 0)), "L0")
-        Using New MessageBoxCloser()
+        Using New DialogAnswer()
             StandIn.Host.Run("EZ_LAYTXTINPL", "0,25", "25,40")
             Assert.Equal({"NEWLAY", "NEWLAY", "TXT", "LABEL"}, {t1.Layer, m1.Layer, t2.Layer, label.Layer})
             StandIn.Host.Run("EZ_LAYCRVINPL", "0,25", "25,40")
@@ -299,7 +285,7 @@ Public Class ezGeometryTests
     Public Sub G11_CrossSectionAreaTextsAndPlainContours()
         ' Ground crosses the flat design line at x 5 and 15: fill 5 + cut 10 + fill 5, and the ground's length.
         Dim area As Double, length As Double
-        Using boxes As New MessageBoxCloser()
+        Using boxes As New DialogAnswer()
             ezGeometry.clsVolumes.XsecAr(PL(0, 10, 20, 10), PL(0, 8, 10, 12, 20, 8), 0, 20, 1, 1, area, length)
             Assert.Equal(20, area, 6)
             Assert.Equal(2 * Math.Sqrt(116), length, 6)
