@@ -7,7 +7,9 @@
 '   LWPOLYLINE layer colour closed x,y,bulge;...    TEXT layer colour position height rotation text
 '   MTEXT layer colour position height text         POINT layer colour position
 '   INSERT layer colour block position sx,sy,sz rotation    ATTDEF layer colour position height tag prompt text
-' Entities outside a BLOCK belong to model space.
+'   POLYLINE3D layer colour closed x,y,z;...    LAYOUT name [device media]    PLOTSETTINGS name [device media]
+' Entities outside a BLOCK belong to model space. A LAYOUT is a paper-space layout (with its own block) in
+' ACAD_LAYOUT, a PLOTSETTINGS a named page setup in ACAD_PLOTSETTINGS; device and media are its plot settings.
 Imports System.Globalization
 Imports Autodesk.AutoCAD.Colors
 Imports Autodesk.AutoCAD.Geometry
@@ -262,6 +264,22 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                         Table("Block").Add(target)
                     Case "ENDBLOCK"
                         target = ModelSpace
+                    Case "LAYOUT"
+                        Dim lay As Layout
+                        If dicts("ACAD_LAYOUT").Contains(f(1)) Then
+                            lay = DirectCast(dicts("ACAD_LAYOUT").GetAt(f(1)).Obj, Layout)
+                        Else
+                            Dim n = 0
+                            Do While Table("Block").Has(BlockTableRecord.PaperSpace & n)
+                                n += 1
+                            Loop
+                            lay = AddLayout(f(1), BlockTableRecord.PaperSpace & n, dicts("ACAD_LAYOUT").Count)
+                        End If
+                        ReadPlotSettings(lay, f)
+                    Case "PLOTSETTINGS"
+                        Dim ps As New PlotSettings(False) With {.PlotSettingsName = f(1)}
+                        dicts("ACAD_PLOTSETTINGS").SetAt(f(1), ps)
+                        ReadPlotSettings(ps, f)
                     Case Else
                         Dim e = ReadEntity(f)
                         If e Is Nothing Then Continue For
@@ -270,6 +288,12 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                         e.ColorIndex = CInt(f(2))
                 End Select
             Next
+        End Sub
+
+        Private Shared Sub ReadPlotSettings(ps As PlotSettings, f As String())
+            If f.Length < 4 Then Exit Sub
+            ps.PlotConfigurationName = f(2)
+            ps.CanonicalMediaName = f(3)
         End Sub
 
         Private Function ReadEntity(f As String()) As Entity
@@ -285,6 +309,12 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                     Next
                     pl.Closed = f(3) = "1"
                     Return pl
+                Case "POLYLINE3D"
+                    Dim pts As New Point3dCollection()
+                    For Each v In f(4).Split(";"c)
+                        pts.Add(P3(v))
+                    Next
+                    Return New Polyline3d(Poly3dType.SimplePoly, pts, f(3) = "1")
                 Case "TEXT" : Return New DBText() With {.Position = P3(f(3)), .Height = D(f(4)), .Rotation = D(f(5)), .TextString = f(6)}
                 Case "MTEXT" : Return New MText() With {.Location = P3(f(3)), .TextHeight = D(f(4)), .Contents = f(5)}
                 Case "POINT" : Return New DBPoint(P3(f(3)))
@@ -296,7 +326,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Return Nothing
         End Function
 
-        ''' <summary>Writes the layers, the named blocks and model space in the stand-in's text format.</summary>
+        ''' <summary>Writes the layers, the named blocks, the layouts, the page setups and model space in the stand-in's text format.</summary>
         Public Sub SaveAs(fileName As String, version As DwgVersion)
             Dim lines As New List(Of String) From {"STANDIN-DRAWING 1"}
             For Each r As LayerTableRecord In Table("Layer").Records.Where(Function(x) Not x.IsErased)
@@ -306,6 +336,14 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 lines.Add(String.Join(vbTab, "BLOCK", b.Name, S(b.Origin)))
                 lines.AddRange(b.Entities.Where(Function(x) Not x.IsErased).Select(AddressOf WriteEntity).Where(Function(x) x IsNot Nothing))
                 lines.Add("ENDBLOCK")
+            Next
+            For Each e In dicts("ACAD_LAYOUT")
+                Dim lay = DirectCast(e.Value.Obj, Layout)
+                If Not lay.ModelType Then lines.Add(String.Join(vbTab, "LAYOUT", e.Key, lay.PlotConfigurationName, lay.CanonicalMediaName))
+            Next
+            For Each e In dicts("ACAD_PLOTSETTINGS")
+                Dim ps = DirectCast(e.Value.Obj, PlotSettings)
+                lines.Add(String.Join(vbTab, "PLOTSETTINGS", e.Key, ps.PlotConfigurationName, ps.CanonicalMediaName))
             Next
             lines.AddRange(ModelSpace.Entities.Where(Function(x) Not x.IsErased).Select(AddressOf WriteEntity).Where(Function(x) x IsNot Nothing))
             IO.File.WriteAllLines(fileName, lines)
@@ -329,6 +367,9 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                     Dim p = DirectCast(e, Polyline)
                     Return "LWPOLYLINE" & vbTab & head & If(p.Closed, "1", "0") & vbTab &
                         String.Join(";", Enumerable.Range(0, p.NumberOfVertices).Select(Function(i) S(p.GetPoint2dAt(i).X) & "," & S(p.GetPoint2dAt(i).Y) & "," & S(p.GetBulgeAt(i))))
+                Case TypeOf e Is Polyline3d
+                    Dim p = DirectCast(e, Polyline3d)
+                    Return "POLYLINE3D" & vbTab & head & If(p.Closed, "1", "0") & vbTab & String.Join(";", p.Points.Select(AddressOf S))
                 Case TypeOf e Is AttributeDefinition
                     Dim a = DirectCast(e, AttributeDefinition) : Return "ATTDEF" & vbTab & head & S(a.Position) & vbTab & S(a.Height) & vbTab & a.Tag & vbTab & a.Prompt & vbTab & a.TextString
                 Case TypeOf e Is DBText

@@ -44,7 +44,7 @@ Namespace StandIn
                     Dim pl = DirectCast(e, Polyline)
                     Return If(pl.Closed, "closed ", "") & String.Join(" ", Enumerable.Range(0, pl.NumberOfVertices).Select(Function(i) P(pl.GetPoint3dAt(i)) & If(pl.GetBulgeAt(i) = 0, "", " bulge=" & N(pl.GetBulgeAt(i)))))
                 Case TypeOf e Is Polyline3d
-                    Dim pl = DirectCast(e, Polyline3d) : Return If(pl.Closed, "closed ", "") & pl.Points.Count & " vertices " & P(pl.Points.First()) & " .. " & P(pl.Points.Last())
+                    Dim pl = DirectCast(e, Polyline3d) : Return If(pl.Closed, "closed ", "") & String.Join(" ", pl.Points.Select(AddressOf P))
                 Case TypeOf e Is Ellipse
                     Dim el = DirectCast(e, Ellipse) : Return "center=" & P(el.Center) & " major=" & N(el.MajorAxis.Length) & " ratio=" & N(el.RadiusRatio)
                 Case TypeOf e Is Spline
