@@ -135,6 +135,10 @@ Namespace StandIn
             Catch ex As TargetInvocationException
                 Write(vbLf & "Command " & name & " failed: " & ex.InnerException.ToString())
                 cancelled = True
+            Catch ex As System.Exception
+                ' A host command or system variable refused its value: the error is shown, the host reads on.
+                Write(vbLf & name.ToUpperInvariant() & ": " & ex.Message)
+                cancelled = True
             End Try
             Doc.RaiseCommandEnded(name.ToUpperInvariant(), cancelled)
             running = False
@@ -187,6 +191,12 @@ Namespace StandIn
                                                         String.Equals(IO.Path.GetFileNameWithoutExtension(p.Replace("\"c, "/"c)), group, StringComparison.OrdinalIgnoreCase))
                     main.Save()
                     Write(vbLf & "Menu unloaded: " & group)
+                Case "OPEN"
+                    Dim file = IO.Path.GetFullPath(NextLine())
+                    Core.Application.DocumentManager.Open(file, False)
+                    Core.Application.SetSystemVariable("DWGPREFIX", IO.Path.GetDirectoryName(file) & IO.Path.DirectorySeparatorChar)
+                    Core.Application.SetSystemVariable("DWGNAME", IO.Path.GetFileName(file))
+                    Write(vbLf & "Opened " & file)
                 Case "LISTALL"
                     Write(vbLf & Drawing.List())
                 Case "PNGOUT"
