@@ -8,7 +8,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices.Core
         Private Shared ReadOnly sysVars As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
             {"FILEDIA", CShort(1)}, {"CMDECHO", CShort(1)}, {"OSMODE", CShort(0)}, {"CLAYER", "0"}, {"DIMSTYLE", "Standard"}, {"BACKGROUNDPLOT", CShort(2)}, {"TILEMODE", CShort(1)},
             {"DIMBLK", ""}, {"VIEWTWIST", 0.0}, {"DWGNAME", "Drawing1.dwg"}, {"DWGPREFIX", IO.Path.GetTempPath()},
-            {"MENUNAME", IO.Path.Combine(IO.Path.GetTempPath(), "standin-cad", "acad")}}
+            {"MENUNAME", IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "standin-cad", "acad")}}
 
         Public Shared ReadOnly Property Version As New Version(24, 0)
         Public Shared ReadOnly Property DocumentManager As New DocumentCollection()
