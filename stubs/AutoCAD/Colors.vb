@@ -29,28 +29,6 @@ Namespace Autodesk.AutoCAD.Colors
             Return New Color(colorMethod, colorIndex, c.R, c.G, c.B)
         End Function
 
-        Public Shared Function FromRgb(red As Byte, green As Byte, blue As Byte) As Color
-            Return New Color(ColorMethod.ByColor, NearestIndex(red, green, blue), red, green, blue)
-        End Function
-
-        Public ReadOnly Property IsByLayer As Boolean
-            Get
-                Return ColorIndex = 256
-            End Get
-        End Property
-
-        Public ReadOnly Property IsByBlock As Boolean
-            Get
-                Return ColorIndex = 0
-            End Get
-        End Property
-
-        Public ReadOnly Property ColorValue As System.Drawing.Color
-            Get
-                Return System.Drawing.Color.FromArgb(Red, Green, Blue)
-            End Get
-        End Property
-
         Public Overrides Function ToString() As String
             Return If(ColorMethod = ColorMethod.ByColor, Red & "," & Green & "," & Blue, ColorIndex.ToString())
         End Function
@@ -89,16 +67,6 @@ Namespace Autodesk.AutoCAD.Colors
                 Case 4 : Return {t, p, v}
                 Case Else : Return {v, p, q}
             End Select
-        End Function
-
-        Private Shared Function NearestIndex(r As Byte, g As Byte, b As Byte) As Short
-            Dim best As Short = 7, bestD = Double.MaxValue
-            For i As Short = 1 To 255
-                Dim c = Aci(i)
-                Dim d = (c.R - CInt(r)) ^ 2 + (c.G - CInt(g)) ^ 2 + (c.B - CInt(b)) ^ 2
-                If d < bestD Then best = i : bestD = d
-            Next
-            Return best
         End Function
     End Class
 

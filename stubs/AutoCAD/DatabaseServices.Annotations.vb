@@ -46,7 +46,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Property Height As Double = 2.5
         Public Property Rotation As Double
         Public Property WidthFactor As Double = 1
-        Public Property Oblique As Double
         Public Property Normal As Vector3d = Vector3d.ZAxis
         Public Property TextStyleId As ObjectId
         Public Property HorizontalMode As TextHorizontalMode
@@ -337,14 +336,12 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Property Associative As Boolean
         Public Property PatternScale As Double = 1
         Public Property PatternAngle As Double
-        Public Property PatternSpace As Double = 1
         Public Property HatchStyle As HatchStyle
         Public ReadOnly Property PatternName As String = ""
-        Public ReadOnly Property PatternType As HatchPatternType
         Friend Evaluated As Boolean
 
         Public Sub SetHatchPattern(patType As HatchPatternType, name As String)
-            _PatternType = patType : _PatternName = name
+            _PatternName = name
         End Sub
 
         ''' <summary>A boundary made of the curves the ids name (a single polyline keeps its vertices).</summary>
@@ -411,7 +408,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Property TextLineSpacingStyle As LineSpacingStyle = LineSpacingStyle.AtLeast
         Public Property TextLineSpacingFactor As Double = 1
         Public Property TextAttachment As AttachmentPoint = AttachmentPoint.MiddleCenter
-        Public Property TextRotation As Double
         Private textAt As Point3d?
 
         Friend Sub New(text As String, styleId As ObjectId)
@@ -420,12 +416,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Dim rec = TryCast(DimensionStyle.Obj, DimStyleTableRecord)
             If rec IsNot Nothing Then style.CopyFrom(rec)
         End Sub
-
-        Public ReadOnly Property DimensionStyleName As String
-            Get
-                Return If(TryCast(DimensionStyle.Obj, DimStyleTableRecord)?.Name, "")
-            End Get
-        End Property
 
         Public Overridable ReadOnly Property Measurement As Double
             Get

@@ -477,16 +477,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Me.New(fitPoints, order, fitTolerance)
         End Sub
 
-        Public ReadOnly Property NumFitPoints As Integer
-            Get
-                Return FitPoints.Count
-            End Get
-        End Property
-
-        Public Function GetFitPointAt(index As Integer) As Point3d
-            Return FitPoints(index)
-        End Function
-
         Public Overrides Sub TransformBy(transform As Matrix3d)
             For i = 0 To FitPoints.Count - 1
                 FitPoints(i) = FitPoints(i).TransformBy(transform)
@@ -536,10 +526,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Vertices.Insert(index, (pt, bulge, startWidth, endWidth))
         End Sub
 
-        Public Sub RemoveVertexAt(index As Integer)
-            Vertices.RemoveAt(index)
-        End Sub
-
         Public ReadOnly Property NumberOfVertices As Integer
             Get
                 Return Vertices.Count
@@ -576,14 +562,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Sub SetBulgeAt(index As Integer, bulge As Double)
             Dim v = Vertices(index) : v.Bulge = bulge : Vertices(index) = v
         End Sub
-
-        Public Function GetStartWidthAt(index As Integer) As Double
-            Return Vertices(index).StartWidth
-        End Function
-
-        Public Function GetEndWidthAt(index As Integer) As Double
-            Return Vertices(index).EndWidth
-        End Function
 
         Public ReadOnly Property Length As Double
             Get

@@ -181,10 +181,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             If String.Equals(currentName, name, StringComparison.OrdinalIgnoreCase) Then CurrentLayout = "Model"
         End Sub
 
-        Public Sub RenameLayout(oldName As String, newName As String)
-            DirectCast(GetLayoutId(oldName).Obj, Layout).LayoutName = newName
-        End Sub
-
         Friend Sub Rename(dict As DBDictionary, oldName As String, newName As String, lay As Layout)
             RaiseEvent LayoutToBeRenamed(Me, New LayoutRenamedEventArgs(lay.ObjectId, oldName, newName))
             dict.Remove(oldName)

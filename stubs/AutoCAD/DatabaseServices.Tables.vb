@@ -120,8 +120,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Property IsFrozen As Boolean
         Public Property IsLocked As Boolean
         Public Property IsHidden As Boolean
-        Public Property IsPlottable As Boolean = True
-        Public Property LinetypeObjectId As ObjectId
 
         Public Overrides Sub [Erase](erasing As Boolean)
             If erasing AndAlso Name = "0" Then Throw New Runtime.Exception(ErrorStatus.CannotBeErasedByCaller)
@@ -137,7 +135,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Inherits SymbolTableRecord
         Public Property Font As FontDescriptor
         Public Property FileName As String = "txt"
-        Public Property TextSize As Double
     End Class
 
     Partial Public Class LinetypeTable

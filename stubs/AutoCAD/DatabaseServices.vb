@@ -148,12 +148,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
 
         Public ReadOnly Property IsErased As Boolean
         Public ReadOnly Property IsWriteEnabled As Boolean = True
-        Public ReadOnly Property IsReadEnabled As Boolean = True
 
         Public Sub UpgradeOpen()
-        End Sub
-
-        Public Sub DowngradeOpen()
         End Sub
 
         Public Sub [Erase]()
@@ -249,12 +245,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public ReadOnly Property TopTransaction As Transaction
             Get
                 Return If(open.Count = 0, Nothing, open(open.Count - 1))
-            End Get
-        End Property
-
-        Public ReadOnly Property NumberOfActiveTransactions As Integer
-            Get
-                Return open.Count
             End Get
         End Property
 

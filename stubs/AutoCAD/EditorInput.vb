@@ -52,7 +52,6 @@ Namespace Autodesk.AutoCAD.EditorInput
 
     Public Class PromptStringOptions
         Inherits PromptOptions
-        Public Property AllowSpaces As Boolean
         Public Property DefaultValue As String
         Public Sub New(message As String)
             MyBase.New(message)
@@ -148,7 +147,6 @@ Namespace Autodesk.AutoCAD.EditorInput
     Public Class PromptEntityResult
         Inherits PromptResult
         Public Property ObjectId As ObjectId
-        Public Property PickedPoint As Point3d
         Friend Sub New(status As PromptStatus, Optional text As String = "")
             MyBase.New(status, text)
         End Sub
@@ -444,7 +442,7 @@ Namespace Autodesk.AutoCAD.EditorInput
                     WriteMessage(vbLf & If(options.Allowed.Count > 0 AndAlso options.RejectMessage IsNot Nothing, options.RejectMessage, "Nothing selected."))
                     Continue Do
                 End If
-                Return New PromptEntityResult(PromptStatus.OK) With {.ObjectId = found.ObjectId, .PickedPoint = p}
+                Return New PromptEntityResult(PromptStatus.OK) With {.ObjectId = found.ObjectId}
             Loop
         End Function
 

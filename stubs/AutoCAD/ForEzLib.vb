@@ -250,13 +250,12 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Property Elevation As Double
         Public Property Normal As Vector3d = Vector3d.ZAxis
         Public Property DefaultStartWidth As Double
-        Public Property DefaultEndWidth As Double
 
         Public Sub New()
         End Sub
 
         Public Sub New(type As Poly2dType, vertices As Point3dCollection, elevation As Double, closed As Boolean, startWidth As Double, endWidth As Double, bulges As DoubleCollection)
-            PolyType = type : Me.Elevation = elevation : isClosed = closed : DefaultStartWidth = startWidth : DefaultEndWidth = endWidth
+            PolyType = type : Me.Elevation = elevation : isClosed = closed : DefaultStartWidth = startWidth
             For i = 0 To vertices.Count - 1
                 Verts.Add(New Vertex2d(New Point3d(vertices(i).X, vertices(i).Y, elevation), If(bulges IsNot Nothing AndAlso i < bulges.Count, bulges(i), 0), 0, 0, 0))
             Next
@@ -270,11 +269,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 isClosed = value
             End Set
         End Property
-
-        Public Function AppendVertex(vertexToAppend As Vertex2d) As ObjectId
-            Verts.Add(vertexToAppend)
-            Return ObjectId.Null
-        End Function
 
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Verts.GetEnumerator()
@@ -725,10 +719,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Function GetAngleAtParameter(value As Double) As Double
             Dim a = Math.Atan2(RadiusRatio * Math.Sin(value), Math.Cos(value))
             Return If(a < 0, a + 2 * Math.PI, a)
-        End Function
-        Public Function GetParameterAtAngle(angle As Double) As Double
-            Dim p = Math.Atan2(Math.Sin(angle) / RadiusRatio, Math.Cos(angle))
-            Return If(p < 0, p + 2 * Math.PI, p)
         End Function
     End Class
 

@@ -692,12 +692,6 @@ Namespace Autodesk.AutoCAD.Geometry
             Return New CoordinateSystem3d(_o, _u, _v)
         End Function
 
-
-
-
-
-
-
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class

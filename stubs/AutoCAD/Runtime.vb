@@ -37,24 +37,6 @@ Namespace Autodesk.AutoCAD.Runtime
         End Sub
     End Class
 
-    <AttributeUsage(AttributeTargets.Assembly, AllowMultiple:=True)>
-    Public Class CommandClassAttribute
-        Inherits Attribute
-        Public ReadOnly Property Type As Type
-        Public Sub New(type As Type)
-            Me.Type = type
-        End Sub
-    End Class
-
-    <AttributeUsage(AttributeTargets.Assembly)>
-    Public Class ExtensionApplicationAttribute
-        Inherits Attribute
-        Public ReadOnly Property Type As Type
-        Public Sub New(type As Type)
-            Me.Type = type
-        End Sub
-    End Class
-
     Public Class SystemObjects
         Public Shared ReadOnly Property DynamicLinker As New DynamicLinker()
     End Class
