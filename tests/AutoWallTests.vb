@@ -42,9 +42,12 @@ Public Class AutoWallTests
         g.EndEdit()
     End Sub
 
+    ''' <summary>Clicks a cell (row -1: its column's header) as the mouse does: down, up and click at its middle.</summary>
     Private Shared Sub ClickCell(sp As FpSpread, row As Integer, col As Integer, button As MouseButtons)
-        GetType(DataGridView).GetMethod("OnCellMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Grid(sp),
-            {New DataGridViewCellMouseEventArgs(col, row, 1, 1, New MouseEventArgs(button, 1, 1, 1, 0))})
+        Dim g = Grid(sp), r = g.GetCellDisplayRectangle(col, row, False)
+        For Each m In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+            GetType(DataGridView).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New MouseEventArgs(button, 1, r.X + r.Width \ 2, r.Y + r.Height \ 2, 0)})
+        Next
     End Sub
 
     Private Shared Function Column(s As SheetView, col As Integer, n As Integer) As String()
@@ -477,11 +480,10 @@ Public Class AutoWallTests
                 d.btnOK.PerformClick()
             End Sub)
             TwoSections(f)
-            Dim click = Sub(c As Integer, r As Integer) GetType(FpSpread).GetMethod("grid_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.spWallHeight, {Nothing, New DataGridViewCellEventArgs(c, r)})
-            click(0, -1)
+            ClickCell(f.spWallHeight, -1, 0, MouseButtons.Left)
             Assert.Equal({4.8D, 3.5D}, Module1.AutoWallXML.Designs.Select(Function(d) d.InputData.H1))
             Assert.Equal({"구조설정값입력", "구조설정값입력"}, Column(f.spWallHeight_Sheet1, 6, 2))
-            click(6, 1)
+            ClickCell(f.spWallHeight, 1, 6, MouseButtons.Left)
             Assert.Equal({4.8D, 4D}, Module1.AutoWallXML.Designs.Select(Function(d) d.InputData.H1))
             Assert.Equal("설정값수정", f.spWallHeight_Sheet1.GetText(1, 6))
         End Using

@@ -84,6 +84,11 @@ Namespace FarPoint.Win.Spread
             End If
         End Sub
 
+        ''' <summary>On Mono a click on a column's header raises this rather than CellClick (row -1).</summary>
+        Private Sub grid_ColumnHeaderMouseClick(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles dgv.ColumnHeaderMouseClick
+            grid_CellClick(sender, New DataGridViewCellEventArgs(e.ColumnIndex, e.RowIndex))
+        End Sub
+
         Private Sub Select_(ByVal range As Model.CellRange)
             shown.SetSelection(range)
             RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs(New SpreadView(shown), range))
