@@ -474,19 +474,26 @@ Public Class AutoWallTests
     <Fact>
     Public Sub W8_DesignPerSection()
         DefaultDesigns()
-        Using f = WallMain(), box As New MessageBoxCloser, input As New DialogAnswer(Of AppDocX.frmInPut)(
+        Using f = WallMain(), box As New MessageBoxCloser, kind As New DialogAnswer(Of AppDocX.frmDefault)(
+            Sub(d)
+                d.optStripGrid.Checked = True
+                d.OK_Button.PerformClick()
+            End Sub), input As New DialogAnswer(Of AppDocX.frmInPut)(
             Sub(d)
                 If d.InDesign.InputData.H1 = 3.5D Then d.cntrl_Geometry.txtH1.Text = "4"
                 d.btnOK.PerformClick()
             End Sub)
             TwoSections(f)
             ClickCell(f.spWallHeight, -1, 0, MouseButtons.Left)
+            ' from the default design of the kind chosen first: strips
             Assert.Equal({4.8D, 3.5D}, Module1.AutoWallXML.Designs.Select(Function(d) d.InputData.H1))
+            Assert.All(Module1.AutoWallXML.Designs, Sub(d) Assert.Equal(1, d.InputData.ReinforcementType))
             Assert.Equal({"구조설정값입력", "구조설정값입력"}, Column(f.spWallHeight_Sheet1, 6, 2))
             ClickCell(f.spWallHeight, 1, 6, MouseButtons.Left)
             Assert.Equal({4.8D, 4D}, Module1.AutoWallXML.Designs.Select(Function(d) d.InputData.H1))
             Assert.Equal("설정값수정", f.spWallHeight_Sheet1.GetText(1, 6))
         End Using
+        Global.AppDocX.My.MySettings.Default.GridType = 0 : Global.AppDocX.My.MySettings.Default.Save()
     End Sub
 
     ''' <summary>Designs for the two sections from the default file, H1 4.8 and 3.5 m.</summary>
@@ -534,7 +541,7 @@ Public Class AutoWallTests
     <Fact>
     Public Sub W11_AllInOne()
         DefaultDesigns()
-        Using f = WallMain(), box As New MessageBoxCloser
+        Using f = WallMain(), box As New MessageBoxCloser, kind As New DialogAnswer(Of AppDocX.frmDefault)(Sub(d) d.OK_Button.PerformClick())
             Module1.iConWall = 5 : f.btnAll.Visible = True
             f.btnAll.PerformClick()
             ' the drawing's two sections, a design each with H1 from the section table, calculated, then drawn again

@@ -10,13 +10,6 @@ Public Class frmInPut
     Public InDesign As AutoWallLib.Design
 
     Private Sub frmInPut_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If InDesign Is Nothing Then
-            ' A design started here takes the default design of the chosen reinforcement type.
-            Dim frm As New frmDefault
-            frm.ShowDialog()
-            Dim deffile As String = Settings.getDefaultXml()
-            If System.IO.File.Exists(deffile) Then InDesign = Design.LoadFromFile(deffile) Else InDesign = New Design
-        End If
         SetDesignData(InDesign.InputData)
         If InDesign.Result.Internal.Count > 0 Then
             Result(InDesign)

@@ -145,6 +145,8 @@ Partial Public Class frmMainX
             ' A Row of -1 means a whole column was selected; one dialog's settings are then
             ' applied to every filled row.
             If row = -1 Then
+                Dim frm As New frmDefault
+                frm.ShowDialog()
                 Dim deffile As String = AppDocX.Settings.getDefaultXml()
 
                 If view.GetText(0, 0) = "" Then Exit Sub
@@ -326,6 +328,8 @@ Partial Public Class frmMainX
     ''' the current block sizes, calculates them all and draws again.
     ''' </summary>
     Private Sub btnAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAll.Click
+        Dim frm As New frmDefault
+        frm.ShowDialog()
         Dim deffile As String = AppDocX.Settings.getDefaultXml()
 
         WallDrawing(1)
