@@ -58,6 +58,10 @@ Public Class AppDocXTests
         Calc(ds, 0)
         Assert.Equal(0.2973, ds.Result.External.Ka_external, 4)
         Assert.Equal({"20.00", "N.G"}, {ds.Result.Internal(0).ConnTa, ds.Result.Internal(0).ConnFg})
+        ' CRu tested from 0.5 at σ 0 to 0.9 at σ 50: the top layer (σ 10) reads 0.58, the bottom one (σ 90) past the table 0.9
+        ds.InputData.GridData(0).CRu0 = 0.5D : ds.InputData.GridData(0).CRu1 = 0.9D
+        Calc(ds, 0)
+        Assert.Equal({0.9D, 0.58D}, {ds.Result.Internal(0).CRu, ds.Result.Internal(4).CRu})
     End Sub
 
     <Fact>

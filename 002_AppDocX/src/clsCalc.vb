@@ -164,9 +164,10 @@ Public Class clsCalc
         Return If(d.ReinforcementType = TYPE_STRIP AndAlso d.HorizentalSpace > 0, d.HorizentalSpace, 1)
     End Function
 
-    ''' <summary>Linear interpolation of the two points (s0,c0) and (s1,c1) at s, not below 0.</summary>
+    ''' <summary>Linear interpolation of the two points (s0,c0) and (s1,c1) at s, not below 0; past either point its value holds.</summary>
     Private Shared Function Interpolate(ByVal s As Double, ByVal s0 As Double, ByVal c0 As Double, ByVal s1 As Double, ByVal c1 As Double) As Double
         If s1 = s0 Then Return c0
+        s = Min(Max(s, Min(s0, s1)), Max(s0, s1))
         Return Max(0, c0 + (c1 - c0) * (s - s0) / (s1 - s0))
     End Function
 
