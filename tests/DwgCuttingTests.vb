@@ -23,7 +23,7 @@ Public Class DwgCuttingTests
 
     ''' <summary>A 30 m wall drawn like 003's profile: the table's label column left of station 0 (TABLE1,
     ''' TEXT, SCALE), its rows (TABLE) and right edge (TABLE2), two courses of 1500 bricks, the upper one
-    ''' staggered, an FH line, a HID line, station texts, circles and a dimension.</summary>
+    ''' staggered, a third-course brick ending on the seam at 10 m, an FH line, a HID line, station texts, circles and a dimension.</summary>
     Private Sub DrawProfile(table2 As Boolean)
         MakeEntities.DrawLine(-8000, 0, -8000, 5000, 7, "SCALE")
         MakeEntities.DrawLine(-6600, -8000, -6600, -11000, 3, "TABLE1")
@@ -38,6 +38,7 @@ Public Class DwgCuttingTests
             bricks.Add((Math.Max(0, x - 750), x + 750, 500))
         Next
         bricks.Add((29250, 30000, 500))
+        bricks.Add((8500, 10000, 1000))
         For Each b In bricks
             MakeEntities.DrawPLine(New Point2dCollection From {New Point2d(b.X1, b.Y), New Point2d(b.X1, b.Y + 500), New Point2d(b.X2, b.Y + 500), New Point2d(b.X2, b.Y), New Point2d(b.X1, b.Y)}, "블럭", 0, True)
         Next
@@ -105,8 +106,7 @@ Public Class DwgCuttingTests
             expected.AddRange({-8000, -9500, -11000}.Select(Function(y) $"L TABLE {s - 6600},{y} {e + 1000},{y}"))
             expected.AddRange(bricks.Where(Function(b) b.X1 < e AndAlso b.X2 > s).Select(Function(b) $"P 블럭 {Math.Max(b.X1, s)},{b.Y} {Math.Min(b.X2, e)},{b.Y + 500}"))
             expected.AddRange(rest(k))
-            ' Distinct: the last sheet's window also catches the TABLE2 line itself, which lands twice on the same place.
-            Assert.Equal(expected.OrderBy(Function(d) d), sheets(k).Distinct().OrderBy(Function(d) d))
+            Assert.Equal(expected.OrderBy(Function(d) d), sheets(k).OrderBy(Function(d) d))
         Next
     End Sub
 

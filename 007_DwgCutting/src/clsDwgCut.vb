@@ -49,10 +49,11 @@ Public Class clsDwgCut
         For i As Integer = 1 To dCutDrawSta.Length - 2
             Dim x As Double
             ' The window reaches 300 left and 3000 right of the sheet so rotated DTXT texts up to
-            ' 3000 past the end reach Read_dwg. Read_dwg does the exact clipping.
+            ' 3000 past the end reach Read_dwg. Read_dwg does the exact clipping. TABLE2 stays out:
+            ' its lines come once, from the TABLE2 pass below.
             fence = New Point3d(dCutDrawSta(i) - 300, extmin.Y - 500, 0)
             fence2 = New Point3d(dCutDrawSta(i + 1) + 3000, extmax.Y + 500, 0)
-            Dim sSet As PromptSelectionResult = ezLib.SelectSet.GetEntitysCrossingWindow(fence, fence2)
+            Dim sSet As PromptSelectionResult = ezLib.SelectSet.GetEntitysCrossingWindow("*", "~TABLE2", fence, fence2, -1)
             If sSet.Status <> PromptStatus.OK Then Exit Sub
             Dim objIDs3() As ObjectId = sSet.Value.GetObjectIds() '패치 잡을 영역
             ' Each sheet starts 30000 after the previous sheet's right end, because sta(i) -
@@ -310,7 +311,7 @@ Public Class clsDwgCut
                                     NewPoly = ent2.Clone
                                     NewPoly.SetPointAt(2, New Point2d(end_station, ent2.GetPoint2dAt(2).Y))
                                     NewPoly.SetPointAt(3, New Point2d(end_station, ent2.GetPoint2dAt(3).Y))
-                                ElseIf ent2.GetPoint2dAt(1).X < Start_station And Start_station <= ent2.GetPoint2dAt(2).X Then
+                                ElseIf ent2.GetPoint2dAt(1).X < Start_station And Start_station < ent2.GetPoint2dAt(2).X Then
                                     NewPoly = ent2.Clone
                                     NewPoly.SetPointAt(0, New Point2d(Start_station, ent2.GetPoint2dAt(0).Y))
                                     NewPoly.SetPointAt(1, New Point2d(Start_station, ent2.GetPoint2dAt(1).Y))
