@@ -440,6 +440,9 @@ Partial Public Class frmMainX
         frmOpt = New frmOption
         frmOpt.StartPosition = FormStartPosition.CenterParent
         frmOpt.ShowDialog()
+        ' Disposed here, not by the finalizer: disposing lets go of the message boxes the dialog
+        ' owns, which lays the dialog out again and reads its fonts, finalized by then.
+        frmOpt.Dispose()
         ' The extra buttons and arrows belong only to iConWall 5. With no designs, btnMSEC and
         ' btnReport keep whatever visibility they had.
         If iConWall = 5 Then
