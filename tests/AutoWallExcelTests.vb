@@ -62,10 +62,11 @@ Public Class AutoWallExcelTests
             f.spGrid_Sheet1.SetText(0, 0, "STA.0+0.00")
             f.spGrid_Sheet1.SetText(1, 0, "STA.2+0.00")
             WallDrawing(1)
-            ' The calculation results of grid section 1: two layers of GG-30.
-            Module1.GridProName(1) = "GG-30" : Module1.mx(1) = 2
-            Module1.Typ(1, 1) = 1 : Module1.Bel(1, 1) = 200 : Module1.bl(1, 1) = 3000
-            Module1.Typ(1, 2) = 1 : Module1.Bel(1, 2) = 800 : Module1.bl(1, 2) = 3500
+            ' The grid section's calculation (MSEW): two layers of GG-30, which the grid layout pads every 0.6 m up to the section's top.
+            Module1.GridProName(1) = "GG-30" : Module1.iConWall = 2 : Module1.OptDir = Path.GetDirectoryName(xls)
+            f.spWallHeight_Sheet1.SetText(0, 6, Path.GetFileNameWithoutExtension(xls))
+            File.WriteAllLines(Path.ChangeExtension(xls, ".txt"), {"DIRECT SLIDING for each layer", "", "", "", "", "", "", "", "1 0.2 3 0 0 1", "2 0.8 3.5 0 0 1", ""})
+            f.btnGridDraw.PerformClick()
             AddHandler dlg.Tick, Sub()
                                      For Each d In Application.OpenForms.OfType(Of Dialog1)().ToList()
                                          d.rbStrip.Checked = True
@@ -74,7 +75,7 @@ Public Class AutoWallExcelTests
                                  End Sub
             dlg.Start()
             StandIn.Host.RunCommand("atwexcel")
-            Assert.Empty(box.Texts)
+            Assert.Equal({"완료"}, box.Texts)
             Assert.Equal(2, Module1.iReinforcement)
         End Using
         Dim bricks = BrickAreas()
@@ -91,12 +92,14 @@ Public Class AutoWallExcelTests
             ' 마감: the caps along the top, 0.1 m high over 40 m.
             Assert.Equal(4.0, v("면적", "E5"), 6)
             Assert.Equal(v("면적", "G12") + v("면적", "G13"), v("집계표", "F5"), 6)
-            ' 보강토: the mean grid length of the section (3.25) less 0.6, times the area.
-            Assert.Equal(Math.Round(v("면적", "G12") * 2.65, 2) + Math.Round(v("면적", "G13") * 2.65, 2), v("집계표", "D12"), 6)
-            ' 보강재: a row per layer, length × section width (40 m) / spacing (0.5 m), and its total in 집계표.
+            ' 보강토: the mean grid length of the section (3.4) less 0.6, times the area.
+            Assert.Equal(Math.Round(v("면적", "G12") * 2.8, 2) + Math.Round(v("면적", "G13") * 2.8, 2), v("집계표", "D12"), 6)
+            ' 보강재: a row per layer the grid layout drew, 0.2 to 2.6 m (the padded 3.2 lies above the section's 3 m top),
+            ' length × section width (40 m) / spacing (0.5 m), and its total in 집계표.
             Assert.Equal({"GG-30", 1.0, 0.2, 3.0, 0.5, 40.0, 240.0}, {v("보강재", "A5"), v("보강재", "B5"), v("보강재", "C5"), v("보강재", "D5"), v("보강재", "E5"), v("보강재", "F5"), v("보강재", "G5")})
             Assert.Equal({0.8, 3.5, 280.0}, {v("보강재", "C6"), v("보강재", "D6"), v("보강재", "G6")})
-            Assert.Equal({"GG-30", 520.0}, {v("집계표", "B19"), v("집계표", "D19")})
+            Assert.Equal({1.4, 2.0, 2.6, "전구간 GG-30 총 소요량"}, {v("보강재", "C7"), v("보강재", "C8"), v("보강재", "C9"), v("보강재", "B10")})
+            Assert.Equal({"GG-30", 1360.0}, {v("집계표", "B19"), v("집계표", "D19")})
             ' 토공: embedment GL - BH per strip.
             Assert.Equal({1.0, 1.0}, {v("토공,운반", "F7"), v("토공,운반", "F8")})
         End Using

@@ -228,8 +228,8 @@ Partial Public Class clsWallDraw
                 ' Pads the level table past its last entry until it reaches the top of the
                 ' section, repeating the last spacing and copying the last length and type. For
                 ' example, Bel(mx)=2000 and Bel(mx-1)=1600 add levels 2400, 2800 and so on. This
-                ' writes into the Module1 arrays, so the added levels stay there after this call.
-                ' It needs mx >= 2.
+                ' writes into the Module1 arrays, so the added levels below the top stay there after
+                ' this call. It needs mx >= 2.
                 If topEL > startEL + Module1.Bel(sta, CInt(Module1.mx(sta))) Then
                     gap = Module1.Bel(sta, CInt(Module1.mx(sta))) - Module1.Bel(sta, CInt(Module1.mx(sta) - 1))
                     Do
@@ -244,8 +244,8 @@ Partial Public Class clsWallDraw
                 For lvl As Integer = 1 To CInt(Module1.mx(sta))
                     width2 = 0
                     gridEL = startEL + Module1.Bel(sta, lvl)
-                    ' Stops once a level comes within 10 of the top.
-                    If topEL < gridEL + 10 Then Exit For
+                    ' Stops once a level comes within 10 of the top; the table keeps the levels below.
+                    If topEL < gridEL + 10 Then Module1.mx(sta) = lvl - 1 : Exit For
                     stationPts2 = getGridStation(staL1, staL2, gridEL)
                     If stationPts2.Count > 1 Then
                         For ptIdx2 As Integer = 0 To stationPts2.Count - 1 Step 2

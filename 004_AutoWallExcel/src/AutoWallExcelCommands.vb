@@ -32,7 +32,7 @@ Public Class AutoWallExcelCommands
             wa.GLS.Add(x, Val(row(3)))
             wa.BHS.Add(x, Val(row(4)))
         Next
-        ' Grid sections run between the grid table's stations; section n has the results n (levels 1 to mx(n)).
+        ' Grid sections run between the grid table's stations; section n has the results n (levels 1 to mx(n), those the grid layout laid).
         For n As Integer = 1 To tables.GridStns.Count
             Dim stn As String = tables.GridStns(n)
             If Not chain.ContainsKey(stn) Then Exit For
