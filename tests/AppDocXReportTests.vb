@@ -25,28 +25,6 @@ Public Class AppDocXReportTests
     End Function
 
     ''' <summary>Answers the save dialog that the report button opens with the given file name.</summary>
-    Friend NotInheritable Class SaveDialogAnswer
-        Implements IDisposable
-        Private ReadOnly timer As New Timer() With {.Interval = 200}
-        Public Sub New(file As String)
-            AddHandler timer.Tick, Sub()
-                                       For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Assembly Is GetType(Form).Assembly).ToList()
-                                           Dim name = AllControls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-                                           If name Is Nothing OrElse f.AcceptButton Is Nothing Then Continue For
-                                           name.Text = file
-                                           CType(f.AcceptButton, Button).PerformClick()
-                                       Next
-                                   End Sub
-            timer.Start()
-        End Sub
-        Private Shared Function AllControls(c As Control) As IEnumerable(Of Control)
-            Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
-        End Function
-        Public Sub Dispose() Implements IDisposable.Dispose
-            timer.Dispose()
-        End Sub
-    End Class
-
     <Fact>
     Public Sub D8_ReportButtonWritesTheCalculatedDesign()
         Dim file = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".docx")

@@ -116,7 +116,7 @@ Public Class AppDocXTests
 
     <Fact>
     Public Sub D1_DialogFillsControlsAndReadsThemBack()
-        Using closer As New MessageBoxCloser
+        Using closer As New DialogAnswer
             Dim ds = Design.LoadFromFile(Path.Combine(DataDir, "기본값지오그리드.xml"))
             Dim f = OpenForm(ds)
             Assert.Equal("6", f.cntrl_Geometry.txtH1.Text)
@@ -141,7 +141,7 @@ Public Class AppDocXTests
 
     <Fact>
     Public Sub D1_AutoDesignFillsResultTab_D3_ReRunStaticAndApply()
-        Using closer As New MessageBoxCloser
+        Using closer As New DialogAnswer
             Dim f = OpenForm(Design.LoadFromFile(Path.Combine(DataDir, "기본값지오그리드.xml")))
             f.btnAuto.PerformClick()
             Dim r = f.cntrl_Result
@@ -166,7 +166,7 @@ Public Class AppDocXTests
 
     <Fact>
     Public Sub D4_GridDatabaseAppliesCheckedRows()
-        Using closer As New MessageBoxCloser
+        Using closer As New DialogAnswer
                 Dim db As New frmGridDB
                 db.Show()
                 db.spGrid_Sheet1.SetValue(0, 1, "A") : db.spGrid_Sheet1.SetValue(0, 2, 50)

@@ -51,7 +51,12 @@ Public Class AutoWallExcelTests
     <Fact>
     Public Sub X1_AtwexcelWritesTheQuantitiesOfTheDrawnWall()
         Dim xls = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".xls")
-        Using f = AutoWallTests.NewMain(), box As New MessageBoxCloser, answer As New AppDocXReportTests.SaveDialogAnswer(xls), dlg As New Timer With {.Interval = 200}
+        Using f = AutoWallTests.NewMain(), box As New DialogAnswer(Sub(form)
+                                                                      Dim d = TryCast(form, Dialog1)
+                                                                      If d Is Nothing Then Return
+                                                                      d.rbStrip.Checked = True
+                                                                      d.OK_Button.PerformClick()
+                                                                  End Sub, xls)
             Module1.oBRW = 0.4 : Module1.oBRH = 0.2 : Module1.oBRL = 0.3 : Module1.oCBRW = 0.4 : Module1.oCBRH = 0.1 : Module1.oCBRL = 0.3
             Module1.fgCAP = True : Module1.fgDrawBrick = True : Module1.FACIA_TYPE = 0 : Module1.dHorizentalSpace = 0.5
             For Each r In {"STA.0+0.00,,12,10,9,0", "STA.1+0.00,,13,10,9,20", "STA.2+0.00,,12,10,9,20"}.Select(Function(t, i) (i, t.Split(","c)))
@@ -67,13 +72,6 @@ Public Class AutoWallExcelTests
             f.spWallHeight_Sheet1.SetText(0, 6, Path.GetFileNameWithoutExtension(xls))
             File.WriteAllLines(Path.ChangeExtension(xls, ".txt"), {"DIRECT SLIDING for each layer", "", "", "", "", "", "", "", "1 0.2 3 0 0 1", "2 0.8 3.5 0 0 1", ""})
             f.btnGridDraw.PerformClick()
-            AddHandler dlg.Tick, Sub()
-                                     For Each d In Application.OpenForms.OfType(Of Dialog1)().ToList()
-                                         d.rbStrip.Checked = True
-                                         d.OK_Button.PerformClick()
-                                     Next
-                                 End Sub
-            dlg.Start()
             StandIn.Host.RunCommand("atwexcel")
             Assert.Equal({"완료"}, box.Texts)
             Assert.Equal(2, Module1.iReinforcement)

@@ -71,13 +71,11 @@ Public Class AutoWallTests
     Public Sub W0_AtwmainOpensTheMainWindow()
         Module1.frmMain = Nothing
         Dim shown = False
-        Using t As New Timer With {.Interval = 200}
-            AddHandler t.Tick, Sub()
-                                   If Module1.frmMain Is Nothing OrElse Not Module1.frmMain.Visible Then Return
+        Using New DialogAnswer(Sub(form)
+                                   If form IsNot Module1.frmMain Then Return
                                    shown = True
-                                   Module1.frmMain.Close()
-                               End Sub
-            t.Start()
+                                   form.Close()
+                               End Sub)
             StandIn.Host.Run("atwmain")
         End Using
         Assert.True(shown)
@@ -87,7 +85,7 @@ Public Class AutoWallTests
 
     <Fact>
     Public Sub W12_RowsStationsPrefixesAndTheDemoCap()
-        Using f = NewMain(), box As New MessageBoxCloser
+        Using f = NewMain(), box As New DialogAnswer
             Dim s = f.spWall_Sheet1
             For Each r In {0, 1, 2, 3}
                 s.SetText(r, 0, "NO." & (r Mod 3) & "+0.00")
@@ -154,7 +152,7 @@ Public Class AutoWallTests
             End Using
             Assert.Equal({0.4, 0.5, 0.6}, AutoWallSet.AutoWallOption.LoadFromFile(file).Bricks.Where(Function(k) k.Type).Select(Function(k) {k.Width, k.Height, k.Length}).Single())
 
-            Using o As New frmOption, box As New MessageBoxCloser
+            Using o As New frmOption, box As New DialogAnswer
                 o.Show()
                 o.txtA.Text = ""
                 o.OK_Button.PerformClick()
@@ -188,19 +186,16 @@ Public Class AutoWallTests
             "0" & vbLf & "2" & vbLf & "옹벽 설명" & vbLf & String.Concat(Enumerable.Repeat("0" & vbLf, 7)) & rows &
             "STA.1+0.00" & vbLf & "END" & vbLf & "1,STA.0+0.00,STA.1+0.00,12.5,9,3.5,file1,2" & vbLf & "END" & vbLf)
         Dim expected = "STA.0+0.00,10,12,11,9,0,,|STA.1+0.00,10.5,12.5,11,9,20,,|END|STA.0+0.00,,,,,,,|END|STA.1+0.00,,,,,,,|END|1,STA.0+0.00,STA.1+0.00,12.5,9,3.5,file1,2|END|".Replace("|", Environment.NewLine)
-        Using f = NewMain()
-            Using answer As New AppDocXReportTests.SaveDialogAnswer(csv)
-                f.open.PerformClick()
-            End Using
+        Using f = NewMain(), box As New DialogAnswer(file:=csv)
+            f.open.PerformClick()
             Assert.Equal(expected, Tables(f))
             Assert.Equal({0.4, 0.1, 2, 1000}, {Module1.oBRW, Module1.oCBRH, Module1.iConWall, Module1.Hscl})
             Assert.Equal({"GG5", "옹벽 설명", folder}, {Module1.GridProName(5), Module1.Desc, f.lbLocation.Text})
-            Using answer As New AppDocXReportTests.SaveDialogAnswer(xml)
-                f.save.PerformClick()
-            End Using
+            box.File = xml
+            f.save.PerformClick()
         End Using
         Module1.Desc = "" : Module1.oBRW = 0
-        Using f = NewMain(), answer As New AppDocXReportTests.SaveDialogAnswer(xml)
+        Using f = NewMain(), box As New DialogAnswer(file:=xml)
             f.spWall_Sheet1.SetText(5, 0, "STA.9+0.00")
             f.open.PerformClick()
             Assert.Equal(expected, Tables(f))
@@ -210,7 +205,7 @@ Public Class AutoWallTests
         File.WriteAllText(dws, "옛 설명" & vbLf & "0.45,0.2,0.35" & vbLf & "0.45,0.1,0.35" & vbLf & "1200,250,400" & vbLf & "250,250,250" & vbLf & "10,0.5,1" & vbLf &
             "0,1,0,1,0.3" & vbLf & "True" & vbLf & folder & vbLf & "1" & vbLf & "0.15" & vbLf & "0.2" & vbLf & "True" & vbLf & "False" & vbLf &
             rows & "1,STA.0+0.00,STA.1+0.00,12.5,9,3.5,file1" & vbLf & "END" & vbLf & "STA.1+0.00" & vbLf & "END" & vbLf)
-        Using f = NewMain(), box As New MessageBoxCloser, answer As New AppDocXReportTests.SaveDialogAnswer(dws)
+        Using f = NewMain(), box As New DialogAnswer(file:=dws)
             f.open.PerformClick()
             Assert.Equal(expected.Replace("file1,2", "file1,"), Tables(f))
             Assert.Equal({0.45, 1, 1, 1}, {Module1.oBRW, Module1.iBase, Module1.EmbedType, Module1.DeepSlope})
@@ -222,7 +217,7 @@ Public Class AutoWallTests
 
     <Fact>
     Public Sub W15_LicenceCheckRefusesTheDevelopmentDrawing()
-        Using f = NewMain(), box As New MessageBoxCloser
+        Using f = NewMain(), box As New DialogAnswer
             Module1.oBRW = 0.4 : Module1.oBRH = 0.2 : Module1.oBRL = 0.3
             f.spWall_Sheet1.SetText(0, 0, "STA.0+0.00")
             f.spWall_Sheet1.SetText(0, 2, "12")
@@ -276,22 +271,6 @@ Public Class AutoWallTests
     End Function
 
     ''' <summary>Fills and confirms each modal dialog of type T that a job opens.</summary>
-    Private NotInheritable Class DialogAnswer(Of T As Form)
-        Implements IDisposable
-        Private ReadOnly timer As New Timer With {.Interval = 200}
-        Public Sub New(answer As Action(Of T))
-            AddHandler timer.Tick, Sub()
-                                       For Each d In Windows.Forms.Application.OpenForms.OfType(Of T)().Where(Function(x) x.Visible).ToList()
-                                           answer(d)
-                                       Next
-                                   End Sub
-            timer.Start()
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            timer.Dispose()
-        End Sub
-    End Class
-
     ''' <summary>Reinforcement of the calculation files: elevation above the base and length (m), type; the wall is 4.8 m.</summary>
     Private Shared ReadOnly Layers As (El As Double, L As Double, T As Integer)() = {(0.4, 3.5, 1), (1.2, 3.5, 1), (2, 3.5, 1), (2.8, 3.5, 1), (3.6, 4, 2), (4.4, 4, 2)}
 
@@ -334,7 +313,7 @@ Public Class AutoWallTests
 
     <Fact>
     Public Sub W1_DevelopmentDrawing()
-        Using f = WallMain(), box As New MessageBoxCloser
+        Using f = WallMain(), box As New DialogAnswer
             Module1.WallDrawing(1)
             Assert.Empty(box.Texts)
             Assert.Equal({"1,NO.0+0.00,NO.2+0.00,15.000,10.200,4.800,,", "2,NO.2+0.00,NO.3+0.00,15.000,10.200,4.800,,", "END"},
@@ -351,7 +330,7 @@ Public Class AutoWallTests
 
     <Fact>
     Public Sub W2_WallLines()
-        Using f = WallMain(), box As New MessageBoxCloser
+        Using f = WallMain(), box As New DialogAnswer
             f.Button8.PerformClick()
             Assert.Equal({"0,10500 20000,10600", "0,13000 20000,14000", "0,10000 20000,10000", "20000,10600 40000,10800", "20000,14000 40000,15000", "20000,10000 40000,10200",
                           "40000,10800 60000,10400", "40000,15000 60000,13500", "40000,10200 60000,10000"}, Lines(Ents("CEN")))
@@ -365,7 +344,7 @@ Public Class AutoWallTests
     <InlineData(3)>
     <InlineData(4)>
     Public Sub W3_SectionsFromEachCalculationFormat(format As Integer)
-        Using f = WallMain(), box As New MessageBoxCloser
+        Using f = WallMain(), box As New DialogAnswer
             Module1.iConWall = format : Module1.OptDir = folder : Module1.FACIA_TYPE = 2
             For r = 0 To 1
                 f.spWallHeight_Sheet1.SetText(r, 0, CStr(r + 1))
@@ -395,7 +374,7 @@ Public Class AutoWallTests
 
     <Fact>
     Public Sub W3_MissingCalculationFileStopsTheSections()
-        Using f = WallMain(), box As New MessageBoxCloser
+        Using f = WallMain(), box As New DialogAnswer
             Module1.OptDir = folder
             f.spWallHeight_Sheet1.SetText(0, 0, "1")
             f.spWallHeight_Sheet1.SetText(0, 6, "none")
@@ -407,7 +386,7 @@ Public Class AutoWallTests
 
     <Fact>
     Public Sub W4_GridLayoutOnTheDrawnWall()
-        Using f = WallMain(), box As New MessageBoxCloser
+        Using f = WallMain(), box As New DialogAnswer
             Module1.WallDrawing(1)
             Module1.OptDir = folder
             For r = 0 To 1
@@ -425,8 +404,10 @@ Public Class AutoWallTests
 
     <Fact>
     Public Sub W5_AnchorsInsideTheWall()
-        Using f = WallMain(), box As New MessageBoxCloser, anchor As New DialogAnswer(Of frmAnchor)(
-            Sub(d)
+        Using f = WallMain(), box As New DialogAnswer(
+            Sub(form)
+                Dim d = TryCast(form, frmAnchor)
+                If d Is Nothing Then Return
                 d.GridType1.Text = "1" : d.GridType2.Text = "0.5" : d.GridType3.Text = "5" : d.GridType4.Text = "1"
                 d.TextBox2.Text = "100" : d.TextBox3.Text = "1" : d.TextBox4.Text = "ANCHOR"
                 d.OK_Button.PerformClick()
@@ -444,7 +425,7 @@ Public Class AutoWallTests
 
     <Fact>
     Public Sub W6_ProfileCutAtTheCutStations()
-        Using f = WallMain(), box As New MessageBoxCloser
+        Using f = WallMain(), box As New DialogAnswer
             Module1.WallDrawing(1)
             Dim before = Ents().Count
             f.Button5.PerformClick()
@@ -478,14 +459,17 @@ Public Class AutoWallTests
     <Fact>
     Public Sub W8_DesignPerSection()
         DefaultDesigns()
-        Using f = WallMain(), box As New MessageBoxCloser, kind As New DialogAnswer(Of AppDocX.frmDefault)(
-            Sub(d)
-                d.optStripGrid.Checked = True
-                d.OK_Button.PerformClick()
-            End Sub), input As New DialogAnswer(Of AppDocX.frmInPut)(
-            Sub(d)
-                If d.InDesign.InputData.H1 = 3.5D Then d.cntrl_Geometry.txtH1.Text = "4"
-                d.btnOK.PerformClick()
+        Using f = WallMain(), box As New DialogAnswer(
+            Sub(form)
+                If TypeOf form Is AppDocX.frmDefault Then
+                    Dim kind = DirectCast(form, AppDocX.frmDefault)
+                    kind.optStripGrid.Checked = True
+                    kind.OK_Button.PerformClick()
+                ElseIf TypeOf form Is AppDocX.frmInPut Then
+                    Dim d = DirectCast(form, AppDocX.frmInPut)
+                    If d.InDesign.InputData.H1 = 3.5D Then d.cntrl_Geometry.txtH1.Text = "4"
+                    d.btnOK.PerformClick()
+                End If
             End Sub)
             TwoSections(f)
             ClickCell(f.spWallHeight, -1, 0, MouseButtons.Left)
@@ -513,7 +497,7 @@ Public Class AutoWallTests
 
     <Fact>
     Public Sub W9_CalculationThenSectionsFromTheDesigns()
-        Using f = WallMain(), box As New MessageBoxCloser
+        Using f = WallMain(), box As New DialogAnswer
             TwoSections(f)
             Designs()
             f.btnMSEC.PerformClick()
@@ -530,7 +514,7 @@ Public Class AutoWallTests
     <Fact>
     Public Sub W10_ReportPerSection()
         Dim file = Path.Combine(folder, "wall.docx")
-        Using f = WallMain(), box As New MessageBoxCloser, answer As New AppDocXReportTests.SaveDialogAnswer(file)
+        Using f = WallMain(), box As New DialogAnswer(file:=file)
             TwoSections(f)
             Designs()
             For Each d In Module1.AutoWallXML.Designs
@@ -545,7 +529,7 @@ Public Class AutoWallTests
     <Fact>
     Public Sub W11_AllInOne()
         DefaultDesigns()
-        Using f = WallMain(), box As New MessageBoxCloser, kind As New DialogAnswer(Of AppDocX.frmDefault)(Sub(d) d.OK_Button.PerformClick())
+        Using f = WallMain(), box As New DialogAnswer(Sub(form) If TypeOf form Is AppDocX.frmDefault Then DirectCast(form, AppDocX.frmDefault).OK_Button.PerformClick())
             Module1.iConWall = 5 : f.btnAll.Visible = True
             f.btnAll.PerformClick()
             ' the drawing's two sections, a design each with H1 from the section table, calculated, then drawn again

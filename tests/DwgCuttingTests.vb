@@ -58,7 +58,7 @@ Public Class DwgCuttingTests
     Private Shared Function Cut(stations As Double()) As Dictionary(Of Integer, List(Of String))
         Dim dy = CType(Core.Application.GetSystemVariable("EXTMAX"), Point3d).Y + 30000 - CType(Core.Application.GetSystemVariable("EXTMIN"), Point3d).Y
         Dim before = Ents().Count
-        Using boxes As New MessageBoxCloser()
+        Using boxes As New DialogAnswer()
             Call New DwgCutting.clsDwgCut().Do_ProfileCutting(stations)
             Assert.Empty(boxes.Texts)
         End Using
