@@ -165,8 +165,9 @@ Public Class clsCalc
             sumLe += a.Le
         Next
         If d.seismic > 0 Then
-            For i As Integer = 0 To sorted.Count - 1
-                Dim a As Internal = sorted(i)
+            ' In the order of the given layers.
+            For Each a As Internal In layers
+                Dim i As Integer = sorted.IndexOf(a)
                 Dim s As New Internal
                 s.No = a.No
                 s.GridH = a.GridH
@@ -179,14 +180,6 @@ Public Class clsCalc
                 ok = Layer(s, svi, True) And ok
                 Design.Result.SeismicInternal.Add(s)
             Next
-            ' In the order of the given layers.
-            Dim inOrder As New List(Of Internal)
-            For Each a As Internal In layers
-                For Each s As Internal In Design.Result.SeismicInternal
-                    If s.No = a.No Then inOrder.Add(s)
-                Next
-            Next
-            Design.Result.SeismicInternal = inOrder
         End If
         Return extOk AndAlso lengthOk
     End Function

@@ -11,24 +11,19 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         TextRight = 2
         TextAlign = 3
         TextMid = 4
-        TextFit = 5
     End Enum
 
     Public Enum TextVerticalMode
         TextBase = 0
         TextBottom = 1
         TextVerticalMid = 2
-        TextTop = 3
     End Enum
 
     Public Enum AttachmentPoint
         TopLeft = 1
-        TopCenter = 2
         TopRight = 3
-        MiddleLeft = 4
         MiddleCenter = 5
         MiddleRight = 6
-        BottomLeft = 7
         BottomCenter = 8
         BottomRight = 9
     End Enum
@@ -281,16 +276,11 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Derived = 4
         Textbox = 8
         Outermost = 16
-        NotClosed = 32
-        SelfIntersecting = 64
-        TextIsland = 128
         Duplicate = 256
     End Enum
 
     Public Enum HatchPatternType
-        UserDefined = 0
         PreDefined = 1
-        CustomDefined = 2
     End Enum
 
     Public Enum HatchStyle

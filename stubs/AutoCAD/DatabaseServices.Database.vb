@@ -19,10 +19,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
 
     Public Enum DwgVersion
         Current = 29
-        AC1024 = 29
-        AC1027 = 31
-        AC1032 = 33
-        Newest = 33
     End Enum
 
     Partial Public Class Database

@@ -10,8 +10,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     Public Enum PlotRotation
         Degrees000 = 0
         Degrees090 = 1
-        Degrees180 = 2
-        Degrees270 = 3
     End Enum
 
     Public Enum PlotType

@@ -506,15 +506,9 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Start = 0
         Text = 1
         BlockName = 2
-        LinetypeName = 6
         LayerName = 8
         Color = 62
         Int16 = 70
-        ExtendedDataAsciiString = 1000
-        ExtendedDataRegAppName = 1001
-        ExtendedDataReal = 1040
-        ExtendedDataInteger16 = 1070
-        ExtendedDataInteger32 = 1071
     End Enum
 
     Public Structure TypedValue

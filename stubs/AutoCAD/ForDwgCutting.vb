@@ -6,12 +6,9 @@ Imports Autodesk.AutoCAD.Geometry
 Namespace Autodesk.AutoCAD.ApplicationServices
 
     Public Enum DocumentLockMode
-        NotLocked = 0
         Read = 1
-        ProtectedAutoWrite = 2
         AutoWrite = 4
         Write = 8
-        ExclusiveWrite = 16
     End Enum
 
     ''' <summary>The document's lock: nothing else writes to the drawing, so it only has to be released.</summary>

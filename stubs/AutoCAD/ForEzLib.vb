@@ -220,9 +220,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     End Enum
 
     Public Enum Vertex2dType
-        SimpleVertex = 0
-        SplineCtlVertex = 1
-        SplineFitVertex = 2
         CurveFitVertex = 3
     End Enum
 
@@ -928,8 +925,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         NotApplicable = 0
         Ignore = 1
         Replace = 2
-        XrefMangleName = 3
-        MangleName = 4
     End Enum
 
     ''' <summary>The source and clone ids of a copy.</summary>

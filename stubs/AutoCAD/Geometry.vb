@@ -57,18 +57,6 @@ Namespace Autodesk.AutoCAD.Geometry
         Public Shared Operator -(p As Point2d, q As Point2d) As Vector2d
             Return q.GetVectorTo(p)
         End Operator
-        Public Shared Operator *(p As Point2d, d As Double) As Point2d
-            Return New Point2d(p.X * d, p.Y * d)
-        End Operator
-        Public Shared Operator *(d As Double, p As Point2d) As Point2d
-            Return New Point2d(p.X * d, p.Y * d)
-        End Operator
-        Public Shared Operator *(m As Matrix2d, p As Point2d) As Point2d
-            Return p.TransformBy(m)
-        End Operator
-        Public Shared Operator /(p As Point2d, d As Double) As Point2d
-            Return New Point2d(p.X / d, p.Y / d)
-        End Operator
         Public Shared Operator =(a As Point2d, b As Point2d) As Boolean
             Return a.IsEqualTo(b)
         End Operator
@@ -141,9 +129,6 @@ Namespace Autodesk.AutoCAD.Geometry
             Return a.Negate()
         End Operator
         Public Shared Operator *(a As Vector2d, d As Double) As Vector2d
-            Return New Vector2d(a.X * d, a.Y * d)
-        End Operator
-        Public Shared Operator *(d As Double, a As Vector2d) As Vector2d
             Return New Vector2d(a.X * d, a.Y * d)
         End Operator
         Public Shared Operator /(a As Vector2d, d As Double) As Vector2d
@@ -241,18 +226,6 @@ Namespace Autodesk.AutoCAD.Geometry
         End Operator
         Public Shared Operator -(p As Point3d, q As Point3d) As Vector3d
             Return q.GetVectorTo(p)
-        End Operator
-        Public Shared Operator *(p As Point3d, d As Double) As Point3d
-            Return New Point3d(p.X * d, p.Y * d, p.Z * d)
-        End Operator
-        Public Shared Operator *(d As Double, p As Point3d) As Point3d
-            Return New Point3d(p.X * d, p.Y * d, p.Z * d)
-        End Operator
-        Public Shared Operator *(m As Matrix3d, p As Point3d) As Point3d
-            Return p.TransformBy(m)
-        End Operator
-        Public Shared Operator /(p As Point3d, d As Double) As Point3d
-            Return New Point3d(p.X / d, p.Y / d, p.Z / d)
         End Operator
         Public Shared Operator =(a As Point3d, b As Point3d) As Boolean
             Return a.IsEqualTo(b)
@@ -379,9 +352,6 @@ Namespace Autodesk.AutoCAD.Geometry
         End Operator
         Public Shared Operator *(d As Double, a As Vector3d) As Vector3d
             Return New Vector3d(a.X * d, a.Y * d, a.Z * d)
-        End Operator
-        Public Shared Operator *(m As Matrix3d, a As Vector3d) As Vector3d
-            Return a.TransformBy(m)
         End Operator
         Public Shared Operator /(a As Vector3d, d As Double) As Vector3d
             Return New Vector3d(a.X / d, a.Y / d, a.Z / d)

@@ -10,10 +10,7 @@ Namespace Autodesk.AutoCAD.Runtime
     Public Enum CommandFlags
         Modal = 0
         Transparent = 1
-        UsePickSet = 2
         Redraw = 4
-        NoPaperSpace = 8
-        Session = &H200000
     End Enum
 
     <AttributeUsage(AttributeTargets.Method, AllowMultiple:=True)>
@@ -57,15 +54,7 @@ Namespace Autodesk.AutoCAD.Runtime
         NullObjectId = 18
         WasErased = 26
         InvalidIndex = 49
-        NotInDatabase = 76
-        BrokenHandle = 97
         DuplicateRecordName = 100
-        NotImplementedYet = 125
-        InvalidKey = 130
-        WrongObjectType = 6
-        OutOfRange = 29
-        AmbiguousOutput = 175
-        HatchTooDense = 372
         CannotBeErasedByCaller = 20072
         FileNotFound = 84
         InvalidExtents = 128

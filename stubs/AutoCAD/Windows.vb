@@ -7,7 +7,6 @@ Namespace Autodesk.AutoCAD.Windows
         Public Enum ColorTabs
             ACITab = 1
             TrueColorTab = 2
-            ColorBookTab = 4
         End Enum
 
         Public Property Color As Colors.Color

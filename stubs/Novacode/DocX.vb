@@ -14,8 +14,6 @@ Namespace Novacode
     End Enum
 
     Public Enum TableDesign
-        TableNormal
-        TableGrid
         ColorfulGridAccent2
     End Enum
 
@@ -33,7 +31,6 @@ Namespace Novacode
 
     Public Enum BorderStyle
         Tcbs_none
-        Tcbs_single
         Tcbs_double
     End Enum
 
