@@ -64,11 +64,11 @@ Public Class LayoutEx
 
     ''' <summary>
     ''' Returns the names of all paper space layouts in the working database, excluding Model in any
-    ''' letter case. If an AutoCAD exception occurs, the result is not assigned. LayoutExists treats
-    ''' a Nothing result as having no layouts.
+    ''' letter case. If an AutoCAD exception occurs, an empty array is returned, which LayoutExists
+    ''' treats as having no layouts.
     ''' </summary>
     Private Shared Function GetLayoutNames() As String()
-        Dim ret() As String
+        Dim ret() As String = New String() {}
         Try
             Dim listLayouts As New List(Of Layout)()
 
@@ -80,20 +80,20 @@ Public Class LayoutEx
             Using (tr)
                 Dim lays As DBDictionary
                 lays = tr.GetObject(db.LayoutDictionaryId, OpenMode.ForRead)
-                ' Every layout is opened inside this one transaction. The names are read after the
+                ' Every layout is opened inside this one transaction. The names are read before the
                 ' commit.
                 For Each item As DBDictionaryEntry In lays
                     Dim id As ObjectId
                     id = item.Value
                     listLayouts.Add(TryCast(tr.GetObject(id, OpenMode.ForRead), Layout))
                 Next
+                count = listLayouts.Count
+                'Alle Layouts auslesen, außer das Model-Layout
+                ret = (From lay In listLayouts
+                    Where lay.LayoutName.ToUpper <> "MODEL"
+                    Select lay.LayoutName).ToArray()
                 tr.Commit()
             End Using
-            count = listLayouts.Count
-            'Alle Layouts auslesen, außer das Model-Layout
-            ret = (From lay In listLayouts
-                Where lay.LayoutName.ToUpper <> "MODEL"
-                Select lay.LayoutName).ToArray()
         Catch ex As Autodesk.AutoCAD.Runtime.Exception
         End Try
 
@@ -251,6 +251,8 @@ Public Class LayoutEx
                     If lyoMgr.GetLayoutId(oldname) <> ObjectId.Null Then
                         Dim lyo As Layout
                         lyo = TryCast(tr.GetObject(lyoid, OpenMode.ForWrite), Layout)
+                        RemoveHandler lyoMgr.LayoutRenamed, AddressOf lm_LayoutRenamed
+                        RemoveHandler lyoMgr.LayoutToBeRenamed, AddressOf lm_LayoutToBeRenamed
                         AddHandler lyoMgr.LayoutRenamed, AddressOf lm_LayoutRenamed
                         AddHandler lyoMgr.LayoutToBeRenamed, AddressOf lm_LayoutToBeRenamed
                         lyo.LayoutName = newname
@@ -278,7 +280,7 @@ Public Class LayoutEx
         Try
             ' Block illegal characters - in 2010 the new name is validated before
             ' the event is fired and the illegal characters are replaced with a hyphen
-            SymbolUtilityServices.ValidateSymbolName(oldname, False)
+            SymbolUtilityServices.ValidateSymbolName(e.NewName, False)
         Catch ex As Autodesk.AutoCAD.Runtime.Exception
             Application.DocumentManager.MdiActiveDocument.Editor.WriteMessage(vbLf & "Invalid layout name: {0}" & vbLf & "{1}", e.NewName, ex.ErrorStatus)
         End Try
@@ -486,11 +488,8 @@ Public Class LayoutEx
             ' Open the layout object for write
             lOut = TryCast(tr.GetObject(id, OpenMode.ForWrite), Layout)
 
-            Dim ps As New PlotSettings(lOut.ModelType)
-            ps.CopyFrom(lOut)
-
             psv.SetPlotConfigurationName(lOut, "None", "ISO_A4_(210.00_x_297.00_MM)")
-            psv.SetPlotRotation(ps, PlotRotation.Degrees090)
+            psv.SetPlotRotation(lOut, PlotRotation.Degrees090)
             ' Now commit the transaction so the object gets written to the db
             tr.Commit()
         End Using
@@ -553,34 +552,37 @@ Public Class LayoutEx
             ' value of 0 makes the plot finish before the code continues.
             bgPlot = Application.GetSystemVariable("BACKGROUNDPLOT")
             Application.SetSystemVariable("BACKGROUNDPLOT", 0)
+            Try
 
-            ' A PlotEngine does the actual plotting
-            ' (can also create one for Preview)
-            Using En As Object = PlotFactory.CreatePublishEngine()
-                ' Let's begin the plot, writing progress to the command-line
-                En.BeginPlot(Nothing, Nothing)
+                ' A PlotEngine does the actual plotting
+                ' (can also create one for Preview)
+                Using En As Object = PlotFactory.CreatePublishEngine()
+                    ' Let's begin the plot, writing progress to the command-line
+                    En.BeginPlot(Nothing, Nothing)
 
-                ' We'll be plotting a single document
-                En.BeginDocument(pi, doc.Name, Nothing, 1, True, "H:\test.png")
+                    ' We'll be plotting a single document
+                    En.BeginDocument(pi, doc.Name, Nothing, 1, True, "H:\test.png")
 
-                ' Which contains a single sheet
-                Dim pageInfo As New PlotPageInfo
+                    ' Which contains a single sheet
+                    Dim pageInfo As New PlotPageInfo
 
-                En.BeginPage(pageInfo, pi, True, Nothing)
-                En.BeginGenerateGraphics(Nothing)
-                En.EndGenerateGraphics(Nothing)
+                    En.BeginPage(pageInfo, pi, True, Nothing)
+                    En.BeginGenerateGraphics(Nothing)
+                    En.EndGenerateGraphics(Nothing)
 
-                ' Finish the sheet
-                En.EndPage(Nothing)
+                    ' Finish the sheet
+                    En.EndPage(Nothing)
 
-                ' Finish the document
-                En.EndDocument(Nothing)
+                    ' Finish the document
+                    En.EndDocument(Nothing)
 
-                ' And finish the plot
-                En.EndPlot(Nothing)
-            End Using
-            ' Restores the value saved above.
-            Application.SetSystemVariable("BACKGROUNDPLOT", bgPlot)
+                    ' And finish the plot
+                    En.EndPlot(Nothing)
+                End Using
+            Finally
+                ' Restores the value saved above.
+                Application.SetSystemVariable("BACKGROUNDPLOT", bgPlot)
+            End Try
             tr.Commit()
         End Using
 
@@ -623,14 +625,14 @@ Public Class LayoutEx
         ValueStr = deviceNames.Item(res.Value - 1)
 
         ' Let's get a media size for our page size
-        Dim pwOpt As New PromptDoubleOptions(vbLf & "Enter Media Height(mm): ")
+        Dim pwOpt As New PromptDoubleOptions(vbLf & "Enter Media Width(mm): ")
         Dim pWidth As PromptDoubleResult = ed.GetDouble(pwOpt)
 
         If pWidth.Status <> PromptStatus.OK Then
             Exit Sub
         End If
 
-        Dim phOpt As New PromptDoubleOptions(vbLf & "Enter Media Width(mm): ")
+        Dim phOpt As New PromptDoubleOptions(vbLf & "Enter Media Height(mm): ")
         Dim pHeight As PromptDoubleResult = ed.GetDouble(phOpt)
 
         If pHeight.Status <> PromptStatus.OK Then
@@ -697,11 +699,11 @@ Public Class LayoutEx
                 mediaHeight -= (layout.PlotPaperMargins.MinPoint.Y + layout.PlotPaperMargins.MaxPoint.Y)
             End If
             ' Assume portrait orientation first
-            Dim rotation As PlotRotation = PlotRotation.Degrees090
+            Dim rotation As PlotRotation = PlotRotation.Degrees000
 
             If mediaWidth < pageWidth OrElse mediaHeight < pageHeight Then
                 ' If that doesn't fit, then try landscape orientation
-                If mediaHeight < pageWidth OrElse mediaWidth >= pageHeight Then
+                If mediaHeight < pageWidth OrElse mediaWidth < pageHeight Then
                     Continue For
                 End If
                 rotation = PlotRotation.Degrees090
@@ -1033,9 +1035,9 @@ Public Class LayoutEx
                 ResizeViewport(vp, Ps_extend3d, 1)
 
 
-                ' The twist is added to the viewport's current value. On a reused viewport, the
-                ' rotation stacks on top of any earlier twist.
-                vp.TwistAngle += rotation + ViewTwist
+                ' The twist replaces the viewport's current value, so a reused viewport does not
+                ' keep any earlier twist.
+                vp.TwistAngle = rotation + ViewTwist
                 ' Set after ResizeViewport so the UCS origin is the new center point.
                 vp.SetUcs(vp.CenterPoint, Vector3d.XAxis, Vector3d.YAxis)
 
@@ -1127,9 +1129,9 @@ Public Class LayoutEx
                 vp.Layer = la
                 ResizeViewport(vp, New Extents3d(Paper_intPt1, Paper_inPt2), 1)
 
-                ' Only the layout rotation is added here; there is no separate view twist. The
-                ' value still adds to any twist already on a reused viewport.
-                vp.TwistAngle = vp.TwistAngle + rotation
+                ' Only the layout rotation is set here; there is no separate view twist. The
+                ' value replaces any twist already on a reused viewport.
+                vp.TwistAngle = rotation
 
                 vp.SetUcs(vp.CenterPoint, Vector3d.XAxis, Vector3d.YAxis)
 
