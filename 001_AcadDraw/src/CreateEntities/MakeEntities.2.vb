@@ -61,6 +61,8 @@ Partial Public Class MakeEntities
             trans.Commit()
         Catch ex As System.Exception
             trans.Abort()
+        Finally
+            trans.Dispose()
         End Try
     End Function
 
@@ -83,6 +85,8 @@ Partial Public Class MakeEntities
             trans.Commit()
         Catch ex As System.Exception
             trans.Abort()
+        Finally
+            trans.Dispose()
         End Try
     End Function
     Public Shared Sub SetLayerCurrent(ByVal la As String)
@@ -148,8 +152,6 @@ Partial Public Class MakeEntities
                 ' to the failure rather than nothing.
                 tr.Commit()
                 tr.Dispose()
-                .Dispose()
-                db.Dispose()
             End Try
         End With
 
@@ -187,8 +189,6 @@ Partial Public Class MakeEntities
                 ' style names is returned.
                 tr.Commit()
                 tr.Dispose()
-                .Dispose()
-                db.Dispose()
             End Try
         End With
 
@@ -223,8 +223,6 @@ Partial Public Class MakeEntities
             Finally
                 tr.Commit()
                 tr.Dispose()
-                .Dispose()
-                db.Dispose()
             End Try
         End With
 
