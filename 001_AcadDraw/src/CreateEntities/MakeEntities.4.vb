@@ -80,14 +80,14 @@ Partial Public Class MakeEntities
                                 Dim attRef As New AttributeReference()
                                 With attRef
                                     ' SetAttributeFromBlock applies the full block transform. The
-                                    ' Position line below then sets the position again using only
-                                    ' the insertion offset.
+                                    ' Position line below then sets the position again using the
+                                    ' same block transform.
                                     .SetPropertiesFrom(attDef)
                                     .Visible = attDef.Visible
                                     .SetAttributeFromBlock(attDef, blkRef.BlockTransform)
-                                    ' Example: a definition at (2,1) inserted at (100,50) gives an
-                                    ' attribute at (102,51).
-                                    .Position = attDef.Position + blkRef.Position.GetAsVector
+                                    ' Example: with the base point at the origin, a definition at
+                                    ' (2,1) inserted at (100,50) gives an attribute at (102,51).
+                                    .Position = attDef.Position.TransformBy(blkRef.BlockTransform)
                                     .Height = attDef.Height
                                     .HorizontalMode = attDef.HorizontalMode
                                     .VerticalMode = attDef.VerticalMode
@@ -201,7 +201,7 @@ Partial Public Class MakeEntities
                                     .SetPropertiesFrom(attDef)
                                     .Visible = attDef.Visible
                                     .SetAttributeFromBlock(attDef, blkRef.BlockTransform)
-                                    .Position = attDef.Position + blkRef.Position.GetAsVector
+                                    .Position = attDef.Position.TransformBy(blkRef.BlockTransform)
                                     .Height = attDef.Height
                                     .HorizontalMode = attDef.HorizontalMode
                                     .VerticalMode = attDef.VerticalMode
@@ -364,15 +364,15 @@ Partial Public Class MakeEntities
             pv.Visible = True
             pv.Closed = CLOSED
             pv.Elevation = elevation
+            pv.Layer = la
         Catch ex As System.Exception
             MsgBox("레이어가 없습니다.")
             fg = 0
             Exit Function
         End Try
-        ' fg becomes 1 before the layer is assigned and the entity is added. Failures in those two
-        ' steps are outside the Try.
+        ' fg becomes 1 after the layer is assigned and before the entity is added. A failure in
+        ' adding the entity is outside the Try.
         fg = 1
-        pv.Layer = la
         Dim lID As ObjectId = AddEntity(pv)
         Return lID
 
@@ -392,13 +392,13 @@ Partial Public Class MakeEntities
             pv.Visible = True
             pv.Closed = CLOSED
             pv.Elevation = elevation
+            pv.Layer = la
         Catch ex As System.Exception
             MsgBox("레이어가 없습니다.")
             fg = 0
             Exit Function
         End Try
         fg = 1
-        pv.Layer = la
         Dim lID As ObjectId = AddEntityPaperspae(pv)
         Return lID
 
@@ -420,6 +420,7 @@ Partial Public Class MakeEntities
             End If
             pv.Visible = True
             pv.Closed = CLOSED
+            pv.Layer = la
 
         Catch ex As System.Exception
             MsgBox("레이어가 없습니다.")
@@ -427,7 +428,6 @@ Partial Public Class MakeEntities
             Exit Function
         End Try
         fg = 1
-        pv.Layer = la
         Dim lID As ObjectId = AddEntity(pv)
         Return lID
 
@@ -447,6 +447,7 @@ Partial Public Class MakeEntities
             End If
             pv.Visible = True
             pv.Closed = CLOSED
+            pv.Layer = la
 
         Catch ex As System.Exception
             MsgBox("레이어가 없습니다.")
@@ -454,7 +455,6 @@ Partial Public Class MakeEntities
             Exit Function
         End Try
         fg = 1
-        pv.Layer = la
         Dim lID As ObjectId = AddEntity(pv)
         Return lID
 
