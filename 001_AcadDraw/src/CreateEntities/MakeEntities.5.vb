@@ -29,15 +29,15 @@ Namespace CreateEntities
                 If co > 0 Then model.ColorIndex = co
                 model.Visible = True
                 model.Closed = CLOSED
+                model.Layer = la
             Catch ex As System.Exception
                 MsgBox("레이어가 없습니다.")
-                ' fg is 0 and Nothing is returned when vertex setup throws, and fg is 1 on
+                ' fg is 0 and Nothing is returned when vertex or layer setup throws, and fg is 1 on
                 ' success.
                 fg = 0
                 Exit Function
             End Try
             fg = 1
-            model.Layer = la
             ' The entity is added to the database only after the layer is assigned.
             Dim object_id As ID = AddEntity(model)
             Return object_id
@@ -116,7 +116,10 @@ Namespace CreateEntities
 
             ' The polygon always goes on layer "0" with colour 256 (ByLayer) and is closed. The
             ' returned polyline is not yet in the database.
-            Return MakePLine(PTS, "0", 256, True, 0)
+            Dim poly As Polyline = MakePLine(PTS, "0", 256, True, 0)
+            poly.TransformBy(Matrix3d.Rotation(rotation, Vector3d.ZAxis, ptCenter))
+            poly.ConstantWidth = width
+            Return poly
         End Function
 
         Public Shared Function DrawRectangle(x1 As Double, y1 As Double, x2 As Double, y2 As Double, la As String, co As Integer) As ObjectId
@@ -268,6 +271,7 @@ Namespace CreateEntities
                         ' ExtendBoth intersects the infinite extensions, so the two lines need not
                         ' touch. The first intersection point becomes the dimension vertex.
                         refln.IntersectWith(entn, Intersect.ExtendBoth, pl, pts, 1, 1)
+                        If pts.Count = 0 Then Continue Do
                         vec2 = entn.EndPoint - entn.StartPoint
                         dbase_angle2 = (vec2.AngleOnPlane(pl) / Math.PI * 180)
                         angles_diff = (dbase_angle2 - dbase_angle1)
