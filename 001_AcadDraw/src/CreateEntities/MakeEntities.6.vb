@@ -252,7 +252,7 @@ Partial Public Class MakeEntities
         Else
             Dim ang As Double = Math.Atan(dy / dx)
             If dx >= 0 And dy >= 0 Then Return ang
-            If dy <= 0 Then
+            If dx < 0 Then
                 ang = ang + APPMAIN.PI
             Else
                 ang = APPMAIN.PI * 2 + ang
@@ -323,16 +323,16 @@ Partial Public Class MakeEntities
             Dim blkTbl As BlockTable = myT.GetObject(db.BlockTableId, OpenMode.ForRead, False)
             Dim blkTblRec As BlockTableRecord = myT.GetObject(blkTbl(BlockTableRecord.ModelSpace), OpenMode.ForWrite, False)
             Dim rDim As RotatedDimension = New RotatedDimension()
-            Dim rDim1 As AlignedDimension = New AlignedDimension()
             rDim.XLine1Point = pt1
             rDim.XLine2Point = pt2
-            rDim1.UsingDefaultTextPosition = True
-            rDim1.TextLineSpacingStyle = LineSpacingStyle.AtLeast
-            rDim1.TextLineSpacingFactor = 2
-            rDim1.TextAttachment = AttachmentPoint.BottomCenter
+            rDim.UsingDefaultTextPosition = True
+            rDim.TextLineSpacingStyle = LineSpacingStyle.AtLeast
+            rDim.TextLineSpacingFactor = 2
+            rDim.TextAttachment = AttachmentPoint.BottomCenter
             blkTblRec.AppendEntity(rDim)
             myT.AddNewlyCreatedDBObject(rDim, True)
             myT.Commit()
+            DrawDim = rDim.ObjectId
         End Using
         myT.Dispose()
         tm.Dispose()
