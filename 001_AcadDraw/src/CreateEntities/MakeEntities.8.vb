@@ -21,6 +21,8 @@ Partial Public Class MakeEntities
         Dim ang As Double = arc.ReferenceVector.AngleOnPlane(New Plane(acCenter, normal))
         acArc = New Arc(acCenter, normal, arc.Radius, arc.StartAngle + ang, arc.EndAngle + ang)
         acArc.SetDatabaseDefaults()
+        acArc.Layer = la
+        If co > 0 Then acArc.ColorIndex = co
         ' Center, normal, radius and the angles are value copies, so the geometry object can be
         ' disposed before the Arc is added.
         arc.Dispose()
