@@ -188,19 +188,24 @@ Partial Public Class MakeEntities
         Dim ent As Entity
         Dim en As DBObject
         Dim tr As Transaction = Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction
-        ' This call is outside the Try, so a bad Id raises to the caller without a message.
-        en = tr.GetObject(Id, OpenMode.ForWrite)
+        ' A bad Id raises to the caller without a message, after the transaction is disposed.
+        Try
+            en = tr.GetObject(Id, OpenMode.ForWrite)
+        Catch
+            tr.Dispose()
+            Throw
+        End Try
         Try
             ent = CType(en, Entity)
             ent.ColorIndex = co
+            tr.Commit()
         Catch ex As System.Exception
             MsgBox(ex.Message)
             tr.Abort()
         Finally
-            tr.Commit()
             tr.Dispose()
         End Try
-        Return CType(en, Entity)
+        Return TryCast(en, Entity)
     End Function
 
     Public Shared Function SetPolylineClose(ByVal Id As ObjectId) As Polyline
@@ -208,7 +213,12 @@ Partial Public Class MakeEntities
         Dim en As DBObject
         Dim res As Polyline = Nothing
         Dim tr As Transaction = Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction
-        en = tr.GetObject(Id, OpenMode.ForWrite)
+        Try
+            en = tr.GetObject(Id, OpenMode.ForWrite)
+        Catch
+            tr.Dispose()
+            Throw
+        End Try
         Try
             ' A non-Polyline object makes this cast throw, and Nothing is returned.
             res = CType(en, Polyline)
@@ -217,12 +227,12 @@ Partial Public Class MakeEntities
             If res.Closed = False Then
                 res.Closed = True
             End If
+            tr.Commit()
 
         Catch ex As System.Exception
             MsgBox(ex.Message)
             tr.Abort()
         Finally
-            tr.Commit()
             tr.Dispose()
         End Try
         Return res
@@ -293,9 +303,8 @@ Partial Public Class MakeEntities
             ' Add the new group to the dictionary
             Dim acDict As DBDictionary
             acDict = acTrans.GetObject(acCurDb.GroupDictionaryId, OpenMode.ForWrite, True)
-            ' The dictionary key is the group's name, so every call uses this same key; pGroupName
-            ' only goes to the Group constructor.
-            acDict.SetAt("ASDK_NEWNAME", acGroup)
+            ' The dictionary key is the group's name, so each group is stored under pGroupName.
+            acDict.SetAt(pGroupName, acGroup)
 
             For Each phbj As ObjectId In objIds
                 acGroup.Append(phbj)
