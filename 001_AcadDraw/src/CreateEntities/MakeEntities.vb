@@ -201,7 +201,7 @@ Namespace CreateEntities
                             Using newltr As LayerTableRecord = New LayerTableRecord()
                                 newltr.Name = LayerName
                                 newltr.Color = Autodesk.AutoCAD.Colors.Color.FromColorIndex( _
-                                ColorMethod.ByLayer, CShort(co))
+                                ColorMethod.ByAci, CShort(co))
                                 lt.Add(newltr)
                                 tm.AddNewlyCreatedDBObject(newltr, True)
                             End Using
@@ -362,9 +362,9 @@ Namespace CreateEntities
                 Dim itLayerId As ObjectId
                 For Each itLayerId In lt
                     ltr = CType(trans.GetObject(itLayerId, OpenMode.ForRead, False), LayerTableRecord)
-                    ' Only layers that are not yet frozen are opened for write. Layers that need
-                    ' no change stay read-only.
-                    If Not ltr.IsFrozen Then
+                    ' Only layers that are not yet frozen are opened for write, and the current layer,
+                    ' which cannot be frozen, is skipped. Layers that need no change stay read-only.
+                    If Not ltr.IsFrozen AndAlso itLayerId <> db.Clayer Then
                         ltr.UpgradeOpen()
                         ltr.IsFrozen = True
                     End If
