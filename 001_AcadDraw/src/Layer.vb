@@ -90,7 +90,7 @@ Public Class Layer
                         ltr.UpgradeOpen()
                         Using ltrec As New LayerTableRecord()
                             ltrec.Name = LayerName
-                            ltrec.Color = Color.FromColorIndex(ColorMethod.ByLayer, co)
+                            ltrec.Color = Color.FromColorIndex(ColorMethod.ByAci, co)
                             ltr.Add(ltrec)
                             transMngr.AddNewlyCreatedDBObject(ltrec, True)
                         End Using
@@ -159,13 +159,13 @@ Public Class Layer
 
                         Using ltrec As LayerTableRecord = transMngr.GetObject(ObjectID_, OpenMode.ForRead, False)
                             ltrec.UpgradeOpen()
-                            ltrec.Color = Color.FromColorIndex(ColorMethod.ByLayer, co)
+                            ltrec.Color = Color.FromColorIndex(ColorMethod.ByAci, co)
                         End Using
                     Else
                         ltr.UpgradeOpen()
                         Using ltrec As New LayerTableRecord()
                             ltrec.Name = LayerName
-                            ltrec.Color = Color.FromColorIndex(ColorMethod.ByLayer, co)
+                            ltrec.Color = Color.FromColorIndex(ColorMethod.ByAci, co)
                             ltr.Add(ltrec)
                             transMngr.AddNewlyCreatedDBObject(ltrec, True)
                         End Using
@@ -254,8 +254,6 @@ Public Class Layer
             ' On failure the names collected up to that point are returned.
             actTr.Commit()
             actTr.Dispose()
-            tm.Dispose()
-            db.Dispose()
         End Try
 
         Return reColl
@@ -291,8 +289,6 @@ Public Class Layer
         Finally
             actTr.Commit()
             actTr.Dispose()
-            tm.Dispose()
-            db.Dispose()
         End Try
 
         Return reColl
@@ -327,8 +323,6 @@ Public Class Layer
         Finally
             actTr.Commit()
             actTr.Dispose()
-            tm.Dispose()
-            db.Dispose()
         End Try
 
     End Function
@@ -355,6 +349,8 @@ Public Class Layer
             tr.Commit()
         Catch ex As System.Exception
             tr.Abort()
+        Finally
+            tr.Dispose()
         End Try
     End Sub
 
@@ -460,6 +456,8 @@ Public Class Layer
             tr.Commit()
         Catch ex As System.Exception
             tr.Abort()
+        Finally
+            tr.Dispose()
         End Try
     End Function
 
@@ -558,6 +556,8 @@ Public Class Layer
             tr.Commit()
         Catch ex As System.Exception
             tr.Abort()
+        Finally
+            tr.Dispose()
         End Try
     End Sub
 
@@ -581,12 +581,14 @@ Public Class Layer
             tr.Commit()
         Catch ex As System.Exception
             tr.Abort()
+        Finally
+            tr.Dispose()
         End Try
     End Function
 
     ''' <summary>
-    ''' Freezes every layer except layer "0" and the layers of the picked objects. Layers that
-    ''' are already frozen are skipped.
+    ''' Freezes every layer except layer "0", the current layer and the layers of the picked
+    ''' objects. Layers that are already frozen are skipped.
     ''' </summary>
     Public Shared Sub Do_LayerFreezExclude()
         Dim ed As Editor = Core.Application.DocumentManager.MdiActiveDocument.Editor
@@ -617,7 +619,7 @@ Public Class Layer
             Dim lt As LayerTable = actTr.GetObject(db.LayerTableId, OpenMode.ForRead, False)
             For Each layerId As ObjectId In lt
                 Dim ltr As LayerTableRecord = actTr.GetObject(layerId, OpenMode.ForRead, False)
-                If Not ltr.Name = "0" And Not ltr.IsFrozen Then
+                If Not ltr.Name = "0" And Not ltr.IsFrozen And layerId <> db.Clayer Then
                     ltr.UpgradeOpen()
                     If Not collLayer.Contains(ltr.Name.ToUpper) Then
                         ltr.IsFrozen = True
@@ -675,8 +677,8 @@ Public Class Layer
     End Function
 
     ''' <summary>
-    ''' This applies to every layer, including "0", and shows the full exception text before
-    ''' aborting.
+    ''' This applies to every layer, including "0", except that the current layer is never
+    ''' frozen, and shows the full exception text before aborting.
     ''' </summary>
     Public Shared Sub AllLayersFreeze(ByVal Freez As Boolean)
         Dim db As Database = HostApplicationServices.WorkingDatabase
@@ -686,7 +688,7 @@ Public Class Layer
             For Each layerId As ObjectId In lt
                 Dim ltr As LayerTableRecord = CType(tr.GetObject(layerId, OpenMode.ForRead, False), LayerTableRecord)
                 If Freez = True Then
-                    If ltr.IsFrozen = False Then
+                    If ltr.IsFrozen = False And layerId <> db.Clayer Then
                         ltr.UpgradeOpen()
                         ltr.IsFrozen = Freez
                     End If
@@ -702,11 +704,14 @@ Public Class Layer
         Catch ex As System.Exception
             MsgBox(ex.ToString)
             tr.Abort()
+        Finally
+            tr.Dispose()
         End Try
     End Sub
 
     ''' <summary>
-    ''' Freezes every layer except "0". Any exception aborts all the changes without a message.
+    ''' Freezes every layer except "0" and the current layer. Any exception aborts all the changes
+    ''' without a message.
     ''' </summary>
     Public Shared Sub AllLayersFreeze()
         Dim db As Database = HostApplicationServices.WorkingDatabase
@@ -715,7 +720,7 @@ Public Class Layer
                 Dim lt As LayerTable = CType(tr.GetObject(db.LayerTableId, OpenMode.ForRead, False), LayerTable)
                 For Each layerId As ObjectId In lt
                     Dim ltr As LayerTableRecord = CType(tr.GetObject(layerId, OpenMode.ForRead, False), LayerTableRecord)
-                    If Not ltr.Name = "0" Then
+                    If Not ltr.Name = "0" And layerId <> db.Clayer Then
                         If ltr.IsFrozen = False Then
                             ltr.UpgradeOpen()
                             ltr.IsFrozen = True
@@ -783,6 +788,8 @@ Public Class Layer
             tr.Commit()
         Catch ex As System.Exception
             tr.Abort()
+        Finally
+            tr.Dispose()
         End Try
     End Function
 
