@@ -162,7 +162,9 @@ Public Class DrawWall
             GridY2 = GridY1
 
             DrawLine(Pens.Black, GridX1, GridY1, GridX2, GridY2)
-            DrawString(Brushes.Black, New Font("굴림", 9, FontStyle.Regular), "G(" & grid.No & ") " & grid.GridName, TexP, GridTx)
+            Using gridFont As New Font("굴림", 9, FontStyle.Regular)
+                DrawString(Brushes.Black, gridFont, "G(" & grid.No & ") " & grid.GridName, TexP, GridTx)
+            End Using
         Next
         GridX1 = 0
         GridY1 = -0.6
@@ -268,18 +270,20 @@ Public Class DrawWall
             ' this call.
             If Val(Ao) < 0 Then
                 MsgBox("등분포하중의 시작거리입력하세요")
+                gr.Dispose()
+                Geometry.Dispose()
                 Exit Sub
             Else
                 Ao = Val(Ao)
                 D21 = Val(W1) + D22
                 GridY1 = D22
-                If Ao <= Sx And Sx > 0 Then
+                If GridMx + Ao <= Sx And Sx > 0 Then
                     GridY1 = GridY1 + Ao * System.Math.Tan(BRAD)
                     ' Arrows are 0.3 m apart and 0.53 m tall. Along the slope, each step raises
                     ' the arrow base by 0.3 · tan(BRAD); tan(BRAD) = 0.5 gives 0.15 m. Beyond the
                     ' crest the arrows continue at the level top, S1 + D22.
                     For GridX1 = GridMx + Ao To Sx Step 0.3
-                        GridX2 = GridX1 + System.Math.Tan(ARAD) * D22
+                        GridX2 = GridX1
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2, GridY1 + 0.53)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 + 0.1, GridY1 + 0.21)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 - 0.1, GridY1 + 0.21)
@@ -288,7 +292,7 @@ Public Class DrawWall
 
                     GridY1 = Design.InputData.S1 + D22
                     For GridX1 = Sx + 0.3 To GridMx + DrawW * 2 Step 0.3
-                        GridX2 = GridX1 + System.Math.Tan(ARAD) * D22
+                        GridX2 = GridX1
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2, GridY1 + 0.53)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 + 0.1, GridY1 + 0.21)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 - 0.1, GridY1 + 0.21)
@@ -296,7 +300,7 @@ Public Class DrawWall
                 Else
                     GridY1 = Design.InputData.S1 + D22
                     For GridX1 = GridMx + Ao To Ao + DrawW * 2 Step 0.3
-                        GridX2 = GridX1 + System.Math.Tan(ARAD) * D22
+                        GridX2 = GridX1
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2, GridY1 + 0.53)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 + 0.1, GridY1 + 0.21)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 - 0.1, GridY1 + 0.21)
@@ -308,6 +312,8 @@ Public Class DrawWall
         ' folder does not exist.
         Geometry.Save(My.Computer.FileSystem.SpecialDirectories.MyDocuments _
   & "\Brivevel\AutoWall\Forms\ee3.bmp")
+        gr.Dispose()
+        Geometry.Dispose()
     End Sub
 
     ''' <summary>
@@ -412,6 +418,7 @@ Public Class DrawWall
                 DrawLine(Pens.Black, GridMx, GridY1, GridX1, GridY1)
                 DrawLine(Pens.Black, GridX1, GridY1, GridX2, GridY2)
                 AddGrapicPath(gp, GridX1, GridY1, GridX2, GridY2)
+                AddGrapicPath(gp, GridX2, GridY2, 100, GridY2)
 
                 ' IntX stays 0 without a backslope, and the surcharge code then uses the level-top
                 ' branches.
@@ -422,6 +429,7 @@ Public Class DrawWall
             GridY1 = D22
             GridX2 = DrawW
             GridY2 = GridY1
+            If Design.InputData.S1 <= 0 Then DrawLine(Pens.Black, GridX1, GridY1, GridX2, GridY2)
 
         Else
             GridX1 = GridMx
@@ -507,10 +515,10 @@ Public Class DrawWall
                 Ao = Val(Ao)
                 D21 = Val(W1) + D22
                 GridY1 = D22
-                If Ao <= IntX And IntX > 0 Then
+                If GridMx + Ao <= IntX And IntX > 0 Then
                     GridY1 = GridY1 + Ao * System.Math.Tan(BRAD)
                     For GridX1 = GridMx + Ao To IntX Step 0.3
-                        GridX2 = GridX1 + System.Math.Tan(ARAD) * D22
+                        GridX2 = GridX1
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2, GridY1 + 0.53)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 + 0.1, GridY1 + 0.21)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 - 0.1, GridY1 + 0.21)
@@ -519,7 +527,7 @@ Public Class DrawWall
 
                     GridY1 = Design.InputData.S1 + D22
                     For GridX1 = IntX + 0.3 To GridMx + DrawW * 2 Step 0.3
-                        GridX2 = GridX1 + System.Math.Tan(ARAD) * D22
+                        GridX2 = GridX1
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2, GridY1 + 0.53)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 + 0.1, GridY1 + 0.21)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 - 0.1, GridY1 + 0.21)
@@ -529,7 +537,7 @@ Public Class DrawWall
                     ' Level-ground arrows run from the load start out to twice the drawing width;
                     ' anything beyond the bitmap is clipped.
                     For GridX1 = GridMx + Ao To Ao + DrawW * 2 Step 0.3
-                        GridX2 = GridX1 + System.Math.Tan(ARAD) * D22
+                        GridX2 = GridX1
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2, GridY1 + 0.53)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 + 0.1, GridY1 + 0.21)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 - 0.1, GridY1 + 0.21)
@@ -642,8 +650,8 @@ Public Class DrawWall
             If X0 > 0 Then
                 GridX1 = GridX2
                 GridY1 = GridY2
-                ' GridX2 here is measured from x = 0, not from the lower wall top.
-                GridX2 = X0 / System.Math.Tan(BRAD2)
+                ' GridX2 here is measured from the lower wall top.
+                GridX2 = GridX1 + X0 / System.Math.Tan(BRAD2)
                 GridY2 = GridY1 + X0
                 DrawLine(Pens.Black, GridX1, GridY1, GridX2, GridY2)
                 GridX1 = GridX2
@@ -688,6 +696,7 @@ Public Class DrawWall
             GridY1 = D22
             GridX2 = Brikwid
             GridY2 = GridY1
+            If Design.InputData.S1 <= 0 Then DrawLine(Pens.Black, GridX1, GridY1, GridX2, GridY2)
         Else
             GridX1 = GridMx
             GridY1 = D22
@@ -791,10 +800,10 @@ Public Class DrawWall
                 Ao = Val(Ao)
                 D21 = Val(W1) + D22
                 GridY1 = D22
-                If Ao <= IntX And IntX > 0 Then
+                If GridMx + Ao <= IntX And IntX > 0 Then
                     GridY1 = GridY1 + Ao * System.Math.Tan(BRAD)
                     For GridX1 = GridMx + Ao To IntX Step 0.3
-                        GridX2 = GridX1 + System.Math.Tan(ARAD) * D22
+                        GridX2 = GridX1
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2, GridY1 + 0.53)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 + 0.1, GridY1 + 0.21)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 - 0.1, GridY1 + 0.21)
@@ -803,7 +812,7 @@ Public Class DrawWall
 
                     GridY1 = Design.InputData.S1 + D22
                     For GridX1 = IntX + 0.3 To GridMx + Brikwid * 2 Step 0.3
-                        GridX2 = GridX1 + System.Math.Tan(ARAD) * D22
+                        GridX2 = GridX1
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2, GridY1 + 0.53)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 + 0.1, GridY1 + 0.21)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 - 0.1, GridY1 + 0.21)
@@ -811,7 +820,7 @@ Public Class DrawWall
                 Else
                     GridY1 = Design.InputData.S1 + D22
                     For GridX1 = GridMx + Ao To Ao + Brikwid * 2 Step 0.3
-                        GridX2 = GridX1 + System.Math.Tan(ARAD) * D22
+                        GridX2 = GridX1
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2, GridY1 + 0.53)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 + 0.1, GridY1 + 0.21)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 - 0.1, GridY1 + 0.21)
@@ -947,7 +956,7 @@ Public Class DrawWall
             If X0 > 0 Then
                 GridX1 = GridMx
                 GridY1 = GridY2
-                GridX2 = X0 / System.Math.Tan(BRAD2)
+                GridX2 = GridX1 + X0 / System.Math.Tan(BRAD2)
                 GridY2 = GridY1 + X0
 
                 DrawLine(Pens.Black, GridX1, GridY1, GridX2, GridY2)
@@ -997,6 +1006,7 @@ Public Class DrawWall
             GridY1 = DW1 + GridY1
 
             GridMx = GridX1
+            GridMy = GridY1
         End If
 
         For Each grid In Design.Result.Internal
@@ -1013,7 +1023,9 @@ Public Class DrawWall
             GridY2 = GridY1
 
             DrawLine(Pens.Black, GridX1, GridY1, GridX2, GridY2)
-            DrawString(Brushes.Black, New Font("굴림", 9, FontStyle.Regular), "G(" & grid.No & ") " & grid.GridName, GridTx, GridTy)
+            Using gridFont As New Font("굴림", 9, FontStyle.Regular)
+                DrawString(Brushes.Black, gridFont, "G(" & grid.No & ") " & grid.GridName, GridTx, GridTy)
+            End Using
         Next
         'line back
 
@@ -1034,6 +1046,7 @@ Public Class DrawWall
             GridY1 = SpY
             GridX2 = DrawW
             GridY2 = GridY1
+            If Design.InputData.S1 <= 0 Then DrawLine(Pens.Black, GridX1, GridY1, GridX2, GridY2)
 
         Else
 
@@ -1144,10 +1157,10 @@ Public Class DrawWall
                 GridY1 = SpY
                 ' This uses the same placement as the other methods, but heights are measured from
                 ' SpY.
-                If Ao <= Sx And Sx > 0 Then
+                If GridMx + Ao <= Sx And Sx > 0 Then
                     GridY1 = GridY1 + Ao * System.Math.Tan(BRAD)
                     For GridX1 = GridMx + Ao To Sx Step 0.3
-                        GridX2 = GridX1 + System.Math.Tan(ARAD) * SpY
+                        GridX2 = GridX1
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2, GridY1 + 0.53)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 + 0.1, GridY1 + 0.21)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 - 0.1, GridY1 + 0.21)
@@ -1156,7 +1169,7 @@ Public Class DrawWall
 
                     GridY1 = Design.InputData.S1 + SpY
                     For GridX1 = Sx + 0.3 To GridMx + DrawW * 2 Step 0.3
-                        GridX2 = GridX1 + System.Math.Tan(ARAD) * SpY
+                        GridX2 = GridX1
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2, GridY1 + 0.53)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 + 0.1, GridY1 + 0.21)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 - 0.1, GridY1 + 0.21)
@@ -1164,7 +1177,7 @@ Public Class DrawWall
                 Else
                     GridY1 = Design.InputData.S1 + SpY
                     For GridX1 = GridMx + Ao To Ao + DrawW * 2 Step 0.3
-                        GridX2 = GridX1 + System.Math.Tan(ARAD) * SpY
+                        GridX2 = GridX1
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2, GridY1 + 0.53)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 + 0.1, GridY1 + 0.21)
                         DrawLine(Pens.Black, GridX2, GridY1, GridX2 - 0.1, GridY1 + 0.21)
@@ -1259,6 +1272,7 @@ ByVal x2 As Single, ByVal y2 As Single) As Graphics
     Private Sub FillRegion(ByVal Brush As Brush, ByVal gp As GraphicsPath)
         Dim rgn As New Region(gp)
         gr.FillRegion(Brush, rgn)
+        rgn.Dispose()
     End Sub
     ''' <summary>
     ''' Unlike the other helpers, this one does not negate y, so y1 is taken in screen direction.
