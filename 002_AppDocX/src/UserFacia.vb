@@ -28,8 +28,10 @@ Public Class UserFacia
 
     Private Sub spGrid_CellClick(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.CellClickEventArgs) Handles spGrid.CellClick
         ' Clear only detaches, so each row's input keeps its values while hidden.
-        Panel1.Controls.Clear()
-        Panel1.Controls.Add(cntrlConnect(e.Row))
+        If e.Row >= 0 AndAlso e.Row <= cntrlConnect.GetUpperBound(0) Then
+            Panel1.Controls.Clear()
+            Panel1.Controls.Add(cntrlConnect(e.Row))
+        End If
         ' The menu handlers use SPREAD, so they need a prior cell click.
         SPREAD = spGrid_Sheet1
 
