@@ -127,6 +127,7 @@ Public Class UserGrid
         If frm.DialogResult = DialogResult.OK Then
             SetInputData(frm.GridUseData)
         End If
+        frm.Dispose()
         frm = Nothing
     End Sub
 
