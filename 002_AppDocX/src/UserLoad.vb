@@ -19,6 +19,7 @@ Public Class UserLoad
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim helpForm As New frmTrafficHelp
         helpForm.ShowDialog()
+        helpForm.Dispose()
         helpForm = Nothing
     End Sub
 
