@@ -41,6 +41,16 @@ Partial Public Class UserResult
         Dim oCalc As New clsCalc
         oCalc.gDesignType = 0
 
+        ' Every row that will be read must hold numbers before the lists are emptied.
+        Dim chk As Integer
+        For chk = 0 To spGrid.Sheets(0).RowCount
+            If spGrid.Sheets(0).GetText(chk, 0) = "" Then Exit For
+            If Not IsNumeric(spGrid.Sheets(0).GetText(chk, 0)) OrElse Not IsNumeric(spGrid.Sheets(0).GetText(chk, 1)) OrElse Not IsNumeric(spGrid.Sheets(0).GetText(chk, 2)) Then
+                MsgBox("격자 입력값을 확인하세요", MsgBoxStyle.OkOnly, "AutoWall")
+                Exit Sub
+            End If
+        Next
+
         ' Both lists are emptied before the grid is read back; otherwise new layers would be
         ' appended after the old ones.
         ReDesign.Result.Internal.Clear()
@@ -132,7 +142,7 @@ Partial Public Class UserResult
         Dim Row As Integer = 0
         ' Only data is cleared, so each row's colour is reset to black below before the failure
         ' checks.
-        spConnect.Sheets(0).ClearRange(0, 0, 500, 8, True)
+        spConnect.Sheets(0).ClearRange(0, 0, 500, 10, True)
         Row = 0
 
         Dim oInternal As AppDocX.AutoWallLib.Internal
@@ -189,7 +199,7 @@ Partial Public Class UserResult
         If ReDesign.Result.Internal.Count = 0 Then Exit Sub
 
         Dim Row As Integer = 0
-        spConnect.Sheets(0).ClearRange(0, 0, 500, 8, True)
+        spConnect.Sheets(0).ClearRange(0, 0, 500, 10, True)
         Row = 0
 
         Dim oInternal As AppDocX.AutoWallLib.Internal
