@@ -131,7 +131,7 @@ Public Class frmGridDB
     Public Sub SetInputData(ByVal inputData As AppDocX.AutoWallLib.InputData)
 
         If inputData Is Nothing Then Exit Sub
-        ' Rows are written from 0 upward, and rows past Count are not cleared. More than 30
+        ' Rows are written from 0 upward, and rows past Count are cleared afterwards. More than 30
         ' entries would index past cntrlConnect(29). The check column is not set here.
         For ii As Integer = 0 To inputData.GridData.Count - 1
             Dim p As AppDocX.AutoWallLib.GridData = inputData.GridData(ii)
@@ -160,6 +160,9 @@ Public Class frmGridDB
 
 
         Next
+        If inputData.GridData.Count < spGrid_Sheet1.RowCount Then
+            spGrid_Sheet1.ClearRange(inputData.GridData.Count, 0, spGrid_Sheet1.RowCount - inputData.GridData.Count, spGrid_Sheet1.ColumnCount, True)
+        End If
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
@@ -185,33 +188,57 @@ Public Class frmGridDB
         Panel1.Controls.Clear()
         ' e.Row picks the matching UserConnect, so a click swaps the panel to that row's
         ' connection data.
-        Panel1.Controls.Add(cntrlConnect(e.Row))
+        If e.Row >= 0 AndAlso e.Row <= UBound(cntrlConnect) Then
+            Panel1.Controls.Add(cntrlConnect(e.Row))
+        End If
 
     End Sub
 
     Private Sub 삽입ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 삽입ToolStripMenuItem.Click
+        ShiftConnect(SPREAD.ActiveRowIndex, True)
         SPREAD.Rows(SPREAD.ActiveRowIndex).Add()
     End Sub
 
     Private Sub 삭제ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 삭제ToolStripMenuItem.Click
+        ShiftConnect(SPREAD.ActiveRowIndex, False)
         SPREAD.Rows(SPREAD.ActiveRowIndex).Remove()
     End Sub
 
     Private Sub 모두삭제ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 모두삭제ToolStripMenuItem.Click
         ' dataOnly True clears values but keeps cell types and formatting. The range covers
-        ' columns 0 to 7 of 500 rows.
-        SPREAD.ClearRange(0, 0, 500, 8, True)
+        ' columns 0 to 10 of 500 rows.
+        SPREAD.ClearRange(0, 0, 500, 11, True)
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        ShiftConnect(SPREAD.ActiveRowIndex, False)
         SPREAD.Rows(SPREAD.ActiveRowIndex).Remove()
     End Sub
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
-        SPREAD.ClearRange(0, 0, 500, 8, True)
+        SPREAD.ClearRange(0, 0, 500, 11, True)
     End Sub
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+        ShiftConnect(SPREAD.ActiveRowIndex, True)
         SPREAD.Rows(SPREAD.ActiveRowIndex).Add()
+    End Sub
+
+    Private Sub ShiftConnect(ByVal row As Integer, ByVal insert As Boolean)
+        If row < 0 OrElse row > UBound(cntrlConnect) Then Exit Sub
+        If insert Then
+            For i As Integer = UBound(cntrlConnect) To row + 1 Step -1
+                cntrlConnect(i) = cntrlConnect(i - 1)
+            Next
+            cntrlConnect(row) = New UserConnect
+        Else
+            For i As Integer = row To UBound(cntrlConnect) - 1
+                cntrlConnect(i) = cntrlConnect(i + 1)
+            Next
+            cntrlConnect(UBound(cntrlConnect)) = New UserConnect
+        End If
+        ' The active row now has another connection input: show that one.
+        Panel1.Controls.Clear()
+        Panel1.Controls.Add(cntrlConnect(row))
     End Sub
 End Class
