@@ -23,18 +23,21 @@ Public Class clsJExcel
     ''' </summary>
     Public Sub Do_ReadExcelReco()
 
+        Dim w As jxl.Workbook = Nothing
+
         Try
 
             inputWorkbook = New System.IO.FileInfo(input)
 
-            Dim w As jxl.Workbook = jxl.Workbook.getWorkbook(inputWorkbook)
+            w = jxl.Workbook.getWorkbook(inputWorkbook)
 
             Read_ExcelReco(w)
 
-            w.close()
-
         Catch ex As Exception
             MsgBox(ex.ToString)
+
+        Finally
+            If w IsNot Nothing Then w.close()
 
         End Try
     End Sub
