@@ -64,10 +64,11 @@ Partial Public Class clsWallDraw
 
 
         Catch ex As Autodesk.AutoCAD.Runtime.Exception
+            MsgBox(ex.Message.ToString)
+        Finally
+            ' Placed in Finally so the lock is released whether or not an exception occurs.
+            doclock.Dispose()
         End Try
-
-        ' Placed after the Try so the lock is also released when an AutoCAD exception is caught.
-        doclock.Dispose()
 
     End Sub
 
