@@ -381,8 +381,8 @@ Partial Public Class clsWallDraw
 
 
         Dim outVarsln As Integer
-        ' A negative CBRW means no cap blocks are drawn.
-        If CBRW < 0 Then
+        ' A CBRW of zero or less means no cap blocks are drawn.
+        If CBRW <= 0 Then
             Exit Sub
         End If
 
