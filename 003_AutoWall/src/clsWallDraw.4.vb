@@ -103,13 +103,13 @@ Partial Public Class clsWallDraw
             Call DTR(Ang)
 
             VTy = maxEL - minEL + 11516 : VTx = VTy + 790
-            Call Acad_Draw.CreateEntities.MakeEntities.DrawLine(StaPos * Hscl, VTy * Hscl, StaPos * Hscl, VTx * Hscl, 0, "DIM")
+            Call Acad_Draw.CreateEntities.MakeEntities.DrawLine(StaPos * Hscl, VTy * Vscl, StaPos * Hscl, VTx * Vscl, 0, "DIM")
 
 
             ' The slanted leader rises 2021 over 3500 across (2021/3500 ≈ 0.577 = tan 30°), so it
             ' runs at the same 30 degrees used for the label text.
             Enda = StaPos + 3500 : VTz = VTx + 2021
-            Call Acad_Draw.CreateEntities.MakeEntities.DrawLine(StaPos * Hscl, VTx * Hscl, Enda * Hscl, VTz * Hscl, 0, "DIM")
+            Call Acad_Draw.CreateEntities.MakeEntities.DrawLine(StaPos * Hscl, VTx * Vscl, Enda * Hscl, VTz * Vscl, 0, "DIM")
 
             StaPos = sta(1).LENGTH
             Call Acad_Draw.CreateEntities.MakeEntities.DrawText((StaPos + 1664) * Hscl, (VTx + 1252) * Vscl, _
@@ -122,18 +122,18 @@ Partial Public Class clsWallDraw
             For i = 2 To STA_Count - 1
                 StaPos = sta(i).LENGTH
                 If sta(i).DIS <> 0 Then
-                    Call Acad_Draw.CreateEntities.MakeEntities.DrawLine(StaPos * Hscl, VTy * Hscl, StaPos * Hscl, VTx * Hscl, 0, "DIM")
+                    Call Acad_Draw.CreateEntities.MakeEntities.DrawLine(StaPos * Hscl, VTy * Vscl, StaPos * Hscl, VTx * Vscl, 0, "DIM")
                     Enda = StaPos + 3500 : VTz = VTx + 2021
-                    Call Acad_Draw.CreateEntities.MakeEntities.DrawLine(StaPos * Hscl, VTx * Hscl, Enda * Hscl, VTz * Hscl, 0, "DIM")
+                    Call Acad_Draw.CreateEntities.MakeEntities.DrawLine(StaPos * Hscl, VTx * Vscl, Enda * Hscl, VTz * Vscl, 0, "DIM")
                     Call Acad_Draw.CreateEntities.MakeEntities.DrawText((StaPos + 1664) * Hscl, (VTx + 1252) * Vscl, _
                     sta(i).STA1, TextHorizontalMode.TextMid, TextVerticalMode.TextVerticalMid, Ang, DimSize, 0, "DTXT", 0)
                 End If
             Next
 
             StaPos = sta(STA_Count).LENGTH
-            Call Acad_Draw.CreateEntities.MakeEntities.DrawLine(StaPos * Hscl, VTy * Hscl, StaPos * Hscl, VTx * Hscl, 0, "DIM")
+            Call Acad_Draw.CreateEntities.MakeEntities.DrawLine(StaPos * Hscl, VTy * Vscl, StaPos * Hscl, VTx * Vscl, 0, "DIM")
             Enda = StaPos + 3500 : VTz = VTx + 2021
-            Call Acad_Draw.CreateEntities.MakeEntities.DrawLine(StaPos * Hscl, VTx * Hscl, Enda * Hscl, VTz * Hscl, 0, "DIM")
+            Call Acad_Draw.CreateEntities.MakeEntities.DrawLine(StaPos * Hscl, VTx * Vscl, Enda * Hscl, VTz * Vscl, 0, "DIM")
             Call Acad_Draw.CreateEntities.MakeEntities.DrawText((StaPos + 1664) * Hscl, (VTx + 1252) * Vscl, _
             "보강토옹벽종점", TextHorizontalMode.TextMid, TextVerticalMode.TextVerticalMid, Ang, DimSize, 0, "DTXT", 0)
             Call Acad_Draw.CreateEntities.MakeEntities.DrawText((StaPos + 1933) * Hscl, (VTx + 816) * Vscl, _
@@ -181,7 +181,7 @@ Partial Public Class clsWallDraw
         Call Acad_Draw.CreateEntities.MakeEntities.DrawText(StaPos, iEL, sStr, TextHorizontalMode.TextMid, TextVerticalMode.TextVerticalMid, 0, TitleSize, 7, "ETC", 0)
 
 
-        If Not Desc Is Nothing Or Desc <> "" Then
+        If Not Desc Is Nothing AndAlso Desc <> "" Then
             Call Acad_Draw.CreateEntities.MakeEntities.DrawText(StaPos, (iEL - TitleSize * 2), Desc, TextHorizontalMode.TextMid, TextVerticalMode.TextVerticalMid, 0, TitleSize, 7, "sta", 0)
         End If
 
@@ -198,7 +198,7 @@ Partial Public Class clsWallDraw
                                                                  Format(emDeep, "0.0"), TextHorizontalMode.TextRight, TextVerticalMode.TextBase, 0, 800 / 2, 7, "근입깊이", 0)
         Else
             Call Acad_Draw.CreateEntities.MakeEntities.DrawText(StaPos + 5357.2884, iEL + 1560.974, _
-                                                                 "0.0", TextHorizontalMode.TextLeft, TextVerticalMode.TextBase, 0, 800 / 2, 7, "근입깊이", 0)
+                                                                 "0.0", TextHorizontalMode.TextRight, TextVerticalMode.TextBase, 0, 800 / 2, 7, "근입깊이", 0)
         End If
         ' The infill width is always written as "0.2".
         Call Acad_Draw.CreateEntities.MakeEntities.DrawText(StaPos + 11047.5381, iEL + 1560.974, _
