@@ -337,8 +337,8 @@ Partial Public Class clsWallDraw
                         ' sits on the stacked y1.
                         circleId = MakeEntities.DrawCircle(posX * Module1.Hscl, posY * Module1.Vscl, 38 * Module1.Hscl, 0, "DIMGRID")
                         MakeEntities.DrawSolid(circleId, "DIMGRID", 0, 0)
-                        MakeEntities.DrawText(posX + 100, gridItem.y1 + 60, label, TextHorizontalMode.TextLeft, TextVerticalMode.TextBottom, 0, Module1.GridSize, 0, "GRID", 0)
-                        MakeEntities.DrawLine(posX * Module1.Hscl, gridItem.y1 * Module1.Vscl, posX + label.Length * Module1.GridSize, gridItem.y1 * Module1.Vscl, 0, "DIMGRID")
+                        MakeEntities.DrawText((posX + 100) * Module1.Hscl, (gridItem.y1 + 60) * Module1.Vscl, label, TextHorizontalMode.TextLeft, TextVerticalMode.TextBottom, 0, Module1.GridSize, 0, "GRID", 0)
+                        MakeEntities.DrawLine(posX * Module1.Hscl, gridItem.y1 * Module1.Vscl, posX * Module1.Hscl + label.Length * Module1.GridSize, gridItem.y1 * Module1.Vscl, 0, "DIMGRID")
                     Else
                         posX = (staL1 + staL2) / 2
                         MakeEntities.DrawText(posX * Module1.Hscl, (gridItem.y1 + 60) * Module1.Vscl, label, TextHorizontalMode.TextCenter, TextVerticalMode.TextBase, 0, Module1.GridSize, 0, "GRID", 0)
