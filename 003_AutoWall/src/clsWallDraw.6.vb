@@ -351,7 +351,7 @@ Partial Public Class clsWallDraw
         LOE = -1000000000.0
 
         For i As Integer = 0 To BRKT2.Length - 1
-            If ss >= BRKT2(i).x1 - 0.001 And ss <= BRKT2(i).x2 + 0.001 And BRKT2(i).y2 > LOE Then
+            If ss >= BRKT2(i).x1 - 0.001 And ss <= BRKT2(i).x2 + 0.001 And BRKT2(i).y1 > LOE Then
                 LOE = BRKT2(i).y1
             End If
 
