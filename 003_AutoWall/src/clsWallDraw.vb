@@ -156,6 +156,9 @@ Partial Public Class clsWallDraw
             EraseEntityFromLayerName("외곽")
         Catch ex As Autodesk.AutoCAD.Runtime.Exception
             MsgBox(ex.Message.ToString)
+        Catch ex As System.Exception
+            dlk.Dispose()
+            Throw
         End Try
 end_routine:
         dlk.Dispose()
@@ -239,6 +242,10 @@ end_routine:
             Dim GridType2 As Double = Val(dlg.GridType2.Text) * 1000
             Dim GridType3 As Double = Val(dlg.GridType3.Text) * 1000
             Dim GridType4 As Double = Val(dlg.GridType4.Text) * 1000
+            If GridType3 = 0 Or GridType4 = 0 Then
+                dlk.Dispose()
+                Exit Sub
+            End If
             Dim ANCHOR_LAY As String = dlg.TextBox4.Text
             Dim ANCHOR_LAYERCOLOR As Integer = Val(dlg.TextBox3.Text)
             Dim AchorDia As Double = Val(dlg.TextBox2.Text)
