@@ -77,7 +77,7 @@ Partial Public Class frmMainX
                     ' "12.30" does not. It is only ever set to True here.
                     If Text(0) <> "" And txt = 5 Then
                         ' 연장
-                        If Text(txt).Substring(Text(txt).Length - 1) <> "0" Then
+                        If Text(txt) <> "" AndAlso Text(txt).Substring(Text(txt).Length - 1) <> "0" Then
                             bLenPoint3 = True
                         End If
                     End If
