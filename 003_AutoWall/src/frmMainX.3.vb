@@ -507,7 +507,12 @@ Partial Public Class frmMainX
         ReDim Wallcut_(colwallcut_STA.Count)
 
         ' With no profile stations nothing is cut.
-        If colwallprofile_STA.Count = 0 Then Exit Sub
+        If colwallprofile_STA.Count = 0 Then
+            frmMain.lbco.Visible = False
+            frmMain.PrBar1.Visible = False
+            frmMain.lbPercent.Visible = False
+            Exit Sub
+        End If
 
         For i = 1 To colwallprofile_STA.Count
             Dim i_Tem = colwallprofile_STA(i)
