@@ -11,6 +11,34 @@ Partial Public Class frmOption
     Public WithEvents Label41 As System.Windows.Forms.Label
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        If Val(txtB.Text) = 0 Or Val(txtA.Text) = 0 Or Val(txtC.Text) = 0 Then
+            MsgBox("블럭사이즈를 입력하세요")
+            Exit Sub
+        End If
+
+        If Val(txtBc.Text) = 0 Or Val(txtAC.Text) = 0 Or Val(txtCc.Text) = 0 Then
+            MsgBox("마감사이즈를 입력하세요")
+            Exit Sub
+        End If
+
+        If Val(txtTitleFontSize.Text) = 0 Or Val(txtGridFontSize.Text) = 0 Or Val(txtTableSize.Text) = 0 Or Val(txtTableDim.Text) = 0 Or Val(txtDimSize.Text) = 0 Or Val(txtScaleBar.Text) = 0 Then
+            MsgBox("폰트치수를 입력하세요")
+            txtTitleFontSize.Focus()
+            Exit Sub
+        End If
+
+        If Val(txtBackSoil.Text) = 0 Then
+            MsgBox("배면토을 입력하세요")
+            txtBackSoil.Focus()
+            Exit Sub
+        End If
+
+        If Val(txtStone.Text) = 0 Then
+            MsgBox("잡석두께을 입력하세요")
+            txtStone.Focus()
+            Exit Sub
+        End If
+
         Desc = txtDesc.Text
         '-------> Brick Size
 
@@ -22,8 +50,8 @@ Partial Public Class frmOption
         oCBRL = Val(txtCc.Text)
 
         ' Val returns 0 for empty or non-numeric text, so a blank or non-numeric box fails this
-        ' check. The six sizes above are already stored in the shared settings before it runs, so
-        ' an early exit leaves them changed while the dialog stays open.
+        ' check. The same check runs on the text boxes at the start of this handler, before
+        ' anything is stored in the shared settings.
         If oBRH = 0 Or oBRW = 0 Or oBRL = 0 Then
             MsgBox("블럭사이즈를 입력하세요")
             Exit Sub
@@ -120,8 +148,8 @@ Partial Public Class frmOption
         DimSize2 = Val(txtDimSize2.Text)
 
         dBackSoil = Val(txtBackSoil.Text)
-        ' The back soil value and the stone thickness below must be non-zero. Everything read
-        ' before these checks is already stored when one of them fails.
+        ' The back soil value and the stone thickness below must be non-zero. They are also
+        ' checked at the start of this handler, before anything is stored.
         If dBackSoil = 0 Then
             MsgBox("배면토을 입력하세요")
             txtBackSoil.Focus()
@@ -450,6 +478,7 @@ Partial Public Class frmOption
             ComboBox1.SelectedIndex = 0
         End If
 
+        frm.Dispose()
         frm = Nothing
 
     End Sub
