@@ -39,6 +39,7 @@ Partial Public Class frmOption
         ' This runs even when the dialog is cancelled, so the selection always returns to the
         ' first item whenever the list is not empty.
         If ComboBox2.Items.Count > 0 Then ComboBox2.SelectedIndex = 0
+        frm.Dispose()
         frm = Nothing
     End Sub
 
