@@ -15,6 +15,8 @@ Partial Public Class clsExcel
     Public CBRH As Double
     Public CBRL As Double
     Private theExcel As Microsoft.Office.Interop.Excel.Application
+    ' The Excel process excelSetup started; excelSave ends only that one.
+    Private excelPid As Integer
 
     Public Sub New()
 
@@ -25,13 +27,19 @@ Partial Public Class clsExcel
             Dim p() As System.Diagnostics.Process
 
             p = System.Diagnostics.Process.GetProcessesByName("Excel")
-
+            ' Excel processes already running are the user's and are left alone.
+            Dim running As New System.Collections.Generic.List(Of Integer)
             For i As Integer = 0 To p.GetUpperBound(0)
-                p(i).Kill()
+                running.Add(p(i).Id)
             Next
 
             ' Create a new instance of Excel
             theExcel = New Microsoft.Office.Interop.Excel.Application
+            ' The process that was not running before is the one started here.
+            p = System.Diagnostics.Process.GetProcessesByName("Excel")
+            For i As Integer = 0 To p.GetUpperBound(0)
+                If Not running.Contains(p(i).Id) Then excelPid = p(i).Id
+            Next
 
             If theExcel.Workbooks.Count > 0 Then theExcel.Quit()
             ' Determine if Excel is really loaded...
@@ -72,13 +80,13 @@ Partial Public Class clsExcel
 
             theExcel.Application.Quit()
             theExcel = Nothing
-            ' After Quit, every remaining process named Excel is ended, not only the one started
-            ' here.
+            ' After Quit, the process started here is ended if it is still running.
             Dim p() As System.Diagnostics.Process
             p = System.Diagnostics.Process.GetProcessesByName("Excel")
             For i As Integer = 0 To p.GetUpperBound(0)
-                p(i).Kill()
+                If excelPid <> 0 AndAlso p(i).Id = excelPid Then p(i).Kill()
             Next
+            excelPid = 0
         End If
 
     End Sub
