@@ -77,12 +77,12 @@ Partial Public Class clsWallDraw
                 For Ax As Integer = 1 To OPL.NumberOfVertices - 2
                     PT18 = OPL.GetPoint2dAt(Ax)
                     PT18B = OPL.GetPoint2dAt(Ax + 1)
-                    ' A vertex is kept only when the next vertex differs from the last kept one by
-                    ' over 0.00001 in both X and Y. This drops middle points of straight
+                    ' A vertex is dropped only when it shares X, or shares Y, with both the last
+                    ' kept vertex and the next vertex (within 0.00001). This drops middle points of straight
                     ' horizontal or vertical runs. For example, with (0,0) kept, (5,0) here and
                     ' (10,0) next, Y is shared, so (5,0) is skipped. The first and end points are
                     ' always kept.
-                    If Math.Abs(PT17.X - PT18B.X) > 0.00001 And Math.Abs(PT17.Y - PT18B.Y) > 0.00001 Then
+                    If (Math.Abs(PT17.X - PT18B.X) > 0.00001 Or Math.Abs(PT17.X - PT18.X) > 0.00001) And (Math.Abs(PT17.Y - PT18B.Y) > 0.00001 Or Math.Abs(PT17.Y - PT18.Y) > 0.00001) Then
                         PT17 = PT18
                         NPL.AddVertexAt(NPL.NumberOfVertices, PT18, 0, 0, 0)
                     End If
@@ -102,7 +102,7 @@ Partial Public Class clsWallDraw
                     PT_B18 = OPL_B.GetPoint2dAt(Ax)
                     PT_B18B = OPL_B.GetPoint2dAt(Ax + 1)
                     ' Same thinning as the top line, applied to the bottom line.
-                    If Math.Abs(PT_B17.X - PT_B18B.X) > 0.00001 And Math.Abs(PT_B17.Y - PT_B18B.Y) > 0.00001 Then
+                    If (Math.Abs(PT_B17.X - PT_B18B.X) > 0.00001 Or Math.Abs(PT_B17.X - PT_B18.X) > 0.00001) And (Math.Abs(PT_B17.Y - PT_B18B.Y) > 0.00001 Or Math.Abs(PT_B17.Y - PT_B18.Y) > 0.00001) Then
                         PT_B17 = PT_B18
                         NPL_B.AddVertexAt(NPL_B.NumberOfVertices, PT_B18, 0, 0, 0)
                     End If
@@ -171,9 +171,9 @@ Partial Public Class clsWallDraw
 
             Call Draw_WallLine()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
-        ' Runs even after a swallowed exception, so the document lock is always released.
+        ' Runs even after a caught exception, so the document lock is always released.
         acLckDoc.Dispose()
     End Sub
 
