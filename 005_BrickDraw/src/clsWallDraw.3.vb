@@ -35,8 +35,8 @@ Partial Public Class clsWallDraw
             .ExtendY2 = (maxEL - minEL) * Vscl
         End With
         ' Ceiling keeps a partial last column or row as a cell.
-        NCOL = Math.Ceiling(STA_INFO(STA_Count).LENGTH / TopLink.dx)
-        NROW = Math.Ceiling((maxEL - minEL) / TopLink.dy)
+        NCOL = Math.Ceiling(STA_INFO(STA_Count).LENGTH * Hscl / TopLink.dx)
+        NROW = Math.Ceiling((maxEL - minEL) * Vscl / TopLink.dy)
 
         ' The +2 margin keeps the j+1 lookups in range when j reaches NCOL.
         ReDim BB(NROW + 2, NCOL + 2)
