@@ -76,7 +76,7 @@ Partial Public Class clsWallDraw
         ' For the lower course, a line within one row whose offset computes to exactly zero lies
         ' on a grid line, so both row indices move down one.
         If jySt = jyEd AndAlso UpDown = 2 Then
-            Dim TTT As Double = Abs(pt1.Y - (jySt * TopLink.dy) + TopLink.ExtendX1)
+            Dim TTT As Double = Abs(pt1.Y - (jySt * TopLink.dy) - TopLink.ExtendY1)
             If TTT = 0 Then
                 jySt = jySt - 1
                 jyEd = jyEd - 1
@@ -88,7 +88,7 @@ Partial Public Class clsWallDraw
         If jySt < jyEd Then
             ' An exact zero means the higher endpoint sits on the grid line of row jyEd, so that
             ' row is dropped and the cell above is not scanned.
-            Dim YY As Double = Abs(IIf(pt2.Y > pt1.Y, pt2.Y, pt1.Y) - (jyEd * TopLink.dy) + TopLink.ExtendX1)
+            Dim YY As Double = Abs(IIf(pt2.Y > pt1.Y, pt2.Y, pt1.Y) - (jyEd * TopLink.dy) - TopLink.ExtendY1)
             If YY = 0 Then jyEd = jyEd - 1
         End If
 
@@ -98,7 +98,7 @@ Partial Public Class clsWallDraw
         End If
 
         If jxSt < jxEd Then
-            Dim XX As Double = Abs(IIf(pt2.X > pt1.X, pt2.X, pt1.X) - (jxEd * TopLink.dx) + TopLink.ExtendX1)
+            Dim XX As Double = Abs(IIf(pt2.X > pt1.X, pt2.X, pt1.X) - (jxEd * TopLink.dx) - TopLink.ExtendX1)
             If XX = 0 Then jxEd = jxEd - 1
         End If
 
@@ -213,9 +213,11 @@ Partial Public Class clsWallDraw
             x = (iX + 1) * TopLink.dx + TopLink.ExtendX1 '第 x 格的右側座標
             Call Cal_Elevation(s, CutSta, x, y1, y3)
             For i = jySt To jyEd Step jy
-                If i = 23 And iX = 1 Then Stop
+#If DEBUG Then
+                If i = 23 And iX = 1 AndAlso System.Diagnostics.Debugger.IsAttached Then Stop
                 If i = 23 And iX = 1 Then _
                     MakeEntities.DrawLine(New Point3d(pt1.X, pt1.Y, 0), New Point3d(pt2.X, pt2.Y, 0), 2, "0")
+#End If
                 y = i * TopLink.dy + minEL * Vscl '一格的上緣
                 '-----------------
                 If (iX + i Mod 2) Mod 2 = 1 Then
@@ -328,13 +330,15 @@ Partial Public Class clsWallDraw
                     Else
                         '------   (左到右)
                         If BrickTangen_Flag = 1 AndAlso (BB(i, iX) > 0 Or BB(i, iX + 1) > 0) Then
+#If DEBUG Then
                             Dim pp3 As Point3d = New Point3d(iX * TopLink.dx + TopLink.ExtendX1,
                                                              i * TopLink.dy + TopLink.ExtendY1, 0)
                             MakeEntities.DrawText(pp3, iX, 0, 10, 1, "0")
                             pp3 = New Point3d(iX * TopLink.dx + TopLink.ExtendX1 + 20, i * TopLink.dy + TopLink.ExtendY1, 0)
                             MakeEntities.DrawText(pp3, i, 0, 10, 1, "0")
+#End If
 
-                            Dim ff As Double = Abs(pt1.X - (iX * TopLink.dx) + TopLink.ExtendX1)
+                            Dim ff As Double = Abs(pt1.X - (iX * TopLink.dx) - TopLink.ExtendX1)
                             Dim ff1 As Double = iX * TopLink.dx + TopLink.ExtendX1
 
                             '---
