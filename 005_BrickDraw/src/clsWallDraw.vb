@@ -232,10 +232,11 @@ Partial Public Class clsWallDraw
         Catch ex As Exception
             ' Errors end the run with a message box and are not rethrown.
             MsgBox(ex.Message)
+        Finally
+            acDocLk.Dispose()
         End Try
 
 
-        acDocLk.Dispose()
     End Sub
 
     ''' <summary>
@@ -309,8 +310,9 @@ Partial Public Class clsWallDraw
             If bAlignFlag = True And fgROAD = True Then Draw_Alignment()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            acDocLk.Dispose()
         End Try
-        acDocLk.Dispose()
     End Sub
     ''' <summary>
     ''' Rebuilds the outline and top lines from entities already on the brick layers, without
