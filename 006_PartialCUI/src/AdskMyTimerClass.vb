@@ -222,9 +222,9 @@ Public Class AdskMyTimerClass
             ' Set before queuing so cmdWillStart sees the CUILOAD and turns FILEDIA off; otherwise
             ' CUILOAD would open a file dialog instead of reading the path.
             myCommandStarted = True
-            ' The trailing FILEDIA 1 runs after CUILOAD in the same queued string, so file dialogs
-            ' come back on once the menu has loaded.
-            acDoc.SendStringToExecute("_.cuiload " & cuiFile & " _.FILEDIA 1 ", False, False, False)
+            ' The trailing FILEDIA 1 and CMDECHO run after CUILOAD in the same queued string, so file
+            ' dialogs and command echo come back once the menu has loaded.
+            acDoc.SendStringToExecute("_.cuiload " & cuiFile & " _.FILEDIA 1 _.CMDECHO " & oldCmdEchoVal.ToString() & " ", False, False, False)
 
             ' Stopped right after queuing, so a later tick cannot queue a second CUILOAD.
             StopTimerMethod()
