@@ -32,11 +32,11 @@ Public Class clsDwgCut
         Dim selection As PromptSelectionResult = ezLib.SelectSet.GetEntitysAll("LWPOLYLINE,POLYLINE,LINE,TEXT,MTEXT", "SCALE,TABLE1,TEXT", -1) '기존 스케일, TABLE1
 
 
-        If selection.Status <> PromptStatus.OK Then Exit Sub
+        If selection.Status <> PromptStatus.OK Then DocumentLock.Dispose() : Exit Sub
         Dim objIDs() As ObjectId = selection.Value.GetObjectIds()
 
         Dim selection2 As PromptSelectionResult = ezLib.SelectSet.GetEntitysAll("LWPOLYLINE,POLYLINE,LINE,TEXT,MTEXT", "TABLE2", -1) '기존 TABLE2
-        Dim objIDs2() As ObjectId = selection2.Value.GetObjectIds()
+        Dim objIDs2() As ObjectId = If(selection2.Status = PromptStatus.OK, selection2.Value.GetObjectIds(), New ObjectId() {})
 
 
         Dim distX As Double = extmax.X - extmin.X
@@ -54,7 +54,7 @@ Public Class clsDwgCut
             fence = New Point3d(dCutDrawSta(i) - 300, extmin.Y - 500, 0)
             fence2 = New Point3d(dCutDrawSta(i + 1) + 3000, extmax.Y + 500, 0)
             Dim sSet As PromptSelectionResult = ezLib.SelectSet.GetEntitysCrossingWindow("*", "~TABLE2", fence, fence2, -1)
-            If sSet.Status <> PromptStatus.OK Then Exit Sub
+            If sSet.Status <> PromptStatus.OK Then DocumentLock.Dispose() : Exit Sub
             Dim objIDs3() As ObjectId = sSet.Value.GetObjectIds() '패치 잡을 영역
             ' Each sheet starts 30000 after the previous sheet's right end, because sta(i) -
             ' sta(i-1) is the previous sheet's width. With extmin.X = 0 and stations 0, 1000,
@@ -137,7 +137,7 @@ Public Class clsDwgCut
         Dim objIDs() As ObjectId = selection.Value.GetObjectIds()
 
         Dim selection2 As PromptSelectionResult = ezLib.SelectSet.GetEntitysAll("LWPOLYLINE,POLYLINE,LINE,TEXT,MTEXT", "TABLE2", -1) '기존 TABLE2
-        Dim objIDs2() As ObjectId = selection2.Value.GetObjectIds()
+        Dim objIDs2() As ObjectId = If(selection2.Status = PromptStatus.OK, selection2.Value.GetObjectIds(), New ObjectId() {})
 
         Dim distX As Double = extmax.X - extmin.X
         Dim distY As Double = extmax.Y - extmin.Y
@@ -311,6 +311,11 @@ Public Class clsDwgCut
                                     NewPoly = ent2.Clone
                                     NewPoly.SetPointAt(2, New Point2d(end_station, ent2.GetPoint2dAt(2).Y))
                                     NewPoly.SetPointAt(3, New Point2d(end_station, ent2.GetPoint2dAt(3).Y))
+                                    If ent2.GetPoint2dAt(1).X < Start_station Then
+                                        NewPoly.SetPointAt(0, New Point2d(Start_station, ent2.GetPoint2dAt(0).Y))
+                                        NewPoly.SetPointAt(1, New Point2d(Start_station, ent2.GetPoint2dAt(1).Y))
+                                        NewPoly.SetPointAt(4, New Point2d(Start_station, ent2.GetPoint2dAt(4).Y))
+                                    End If
                                 ElseIf ent2.GetPoint2dAt(1).X < Start_station And Start_station < ent2.GetPoint2dAt(2).X Then
                                     NewPoly = ent2.Clone
                                     NewPoly.SetPointAt(0, New Point2d(Start_station, ent2.GetPoint2dAt(0).Y))
@@ -380,6 +385,8 @@ Public Class clsDwgCut
                 fg = 0
             End If
         Else
+            Dim org() As Double = sp
+            If ep(0) < sp(0) Then sp = ep : ep = org
             If ep(0) < st Then
                 fg = 0
             ElseIf sp(0) <= st And ep(0) <= et And st <= (ep(0) + 0.001) Then
@@ -397,6 +404,7 @@ Public Class clsDwgCut
             ElseIf et <= sp(0) Then
                 fg = 0
             End If
+            If org IsNot sp Then ep = sp : sp = org
         End If
     End Sub
 
@@ -435,8 +443,9 @@ Public Class clsDwgCut
         Dim ed As Editor = acEd.Editor
 
         Dim Ts As Transaction = acDb.TransactionManager.StartTransaction
+        Dim DocumentLock As DocumentLock = Nothing
         Try
-            Application.DocumentManager.MdiActiveDocument.LockDocument(DocumentLockMode.AutoWrite, Nothing, Nothing, True)
+            DocumentLock = Application.DocumentManager.MdiActiveDocument.LockDocument(DocumentLockMode.AutoWrite, Nothing, Nothing, True)
             If ids.Count > 0 Then
                 Dim JID As ObjectId
                 For Each JID In ids
@@ -453,7 +462,7 @@ Public Class clsDwgCut
             Ts.Abort()
         Finally
             Ts.Dispose()
-            Application.DocumentManager.MdiActiveDocument.LockDocument().Dispose()
+            If DocumentLock IsNot Nothing Then DocumentLock.Dispose()
         End Try
 
     End Sub
@@ -490,7 +499,7 @@ Public Class clsDwgCut
     ''' left in place.
     ''' </summary>
     Private Sub CopyMove(ByVal ss() As ObjectId, ByVal disp As Vector3d)
-        Application.DocumentManager.MdiActiveDocument.LockDocument(DocumentLockMode.AutoWrite, Nothing, Nothing, True)
+        Dim DocumentLock As DocumentLock = Application.DocumentManager.MdiActiveDocument.LockDocument(DocumentLockMode.AutoWrite, Nothing, Nothing, True)
         Dim doc As Document = Application.DocumentManager.MdiActiveDocument
         Dim db As Database = doc.Database
         Using tr As Transaction = db.TransactionManager.StartTransaction
@@ -506,7 +515,7 @@ Public Class clsDwgCut
             Next
             tr.Commit()
         End Using
-        Application.DocumentManager.MdiActiveDocument.LockDocument().Dispose()
+        DocumentLock.Dispose()
     End Sub
 
     Private Sub CopyMove(ByVal ids As ObjectIdCollection, ByVal disp As Vector3d)
@@ -533,7 +542,7 @@ Public Class clsDwgCut
     ''' are not read.
     ''' </summary>
     Private Sub getHBlock(ByVal ss() As ObjectId, ByRef minH As Double, ByRef maxH As Double)
-        Application.DocumentManager.MdiActiveDocument.LockDocument(DocumentLockMode.AutoWrite, Nothing, Nothing, True)
+        Dim DocumentLock As DocumentLock = Application.DocumentManager.MdiActiveDocument.LockDocument(DocumentLockMode.AutoWrite, Nothing, Nothing, True)
         ' With an empty list, minH and maxH stay at these sentinels and their midpoint is 0. Both
         ' callers return early on an empty list before reaching this.
         Dim minY As Double = 10 ^ 10
@@ -543,14 +552,14 @@ Public Class clsDwgCut
         Using tr As Transaction = db.TransactionManager.StartTransaction
             Dim btr As BlockTableRecord
             btr = tr.GetObject(db.CurrentSpaceId, OpenMode.ForWrite)
-            Dim pl As Polyline
+            Dim pl As Curve
             For Each id As ObjectId In ss
                 pl = tr.GetObject(id, OpenMode.ForWrite, False)
-                If pl.GetPoint3dAt(0).Y < minY Then
-                    minY = pl.GetPoint3dAt(0).Y
+                If pl.StartPoint.Y < minY Then
+                    minY = pl.StartPoint.Y
                 End If
-                If pl.GetPoint3dAt(0).Y > maxY Then
-                    maxY = pl.GetPoint3dAt(0).Y
+                If pl.StartPoint.Y > maxY Then
+                    maxY = pl.StartPoint.Y
                 End If
             Next
             tr.Commit()
@@ -558,7 +567,7 @@ Public Class clsDwgCut
         minH = minY
         maxH = maxY
 
-        Application.DocumentManager.MdiActiveDocument.LockDocument().Dispose()
+        DocumentLock.Dispose()
     End Sub
 
 
