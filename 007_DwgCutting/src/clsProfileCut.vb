@@ -28,10 +28,13 @@ Partial Public Class clsProfileCut
         Dim dwgPath As String       '강제코드
         '-----------------------------------------
 
+        Dim db2 As Database = Nothing
+        Dim trans2 As Transaction = Nothing
+        Dim trans As Transaction = Nothing
         Try
             ' No default objects are built and there is no document, so ReadDwgFile fills the
             ' database entirely from the template.
-            Dim db2 As Database = New Database(False, True)             'Open the file as DWG and in background
+            db2 = New Database(False, True)             'Open the file as DWG and in background
             Dim tm2 As DatabaseServices.TransactionManager = db2.TransactionManager
             Dim acDocument As Document = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
             Dim acCurDb As Database = acDocument.Database
@@ -45,8 +48,8 @@ Partial Public Class clsProfileCut
 
             'For reading, every database should be accessed with a transaction
             'Transactions are always needed both for reading and or writing to a database
-            Dim trans2 As Transaction = tm2.StartTransaction()
-            Dim trans As Transaction = acTransMgr.StartTransaction()
+            trans2 = tm2.StartTransaction()
+            trans = acTransMgr.StartTransaction()
 
             Dim btbl_db2 As BlockTable
             btbl_db2 = db2.BlockTableId.GetObject(OpenMode.ForWrite)
@@ -165,6 +168,11 @@ Partial Public Class clsProfileCut
                                 Cut_No = 1
                                 oPline.SetPointAt(2, New Point2d(end_station, oPline.GetPoint2dAt(2).Y))
                                 oPline.SetPointAt(3, New Point2d(end_station, oPline.GetPoint2dAt(3).Y))
+                                If oPline.GetPoint2dAt(1).X < Start_station Then
+                                    oPline.SetPointAt(0, New Point2d(Start_station, oPline.GetPoint2dAt(0).Y))
+                                    oPline.SetPointAt(1, New Point2d(Start_station, oPline.GetPoint2dAt(1).Y))
+                                    oPline.SetPointAt(4, New Point2d(Start_station, oPline.GetPoint2dAt(4).Y))
+                                End If
                             ElseIf oPline.GetPoint2dAt(1).X < Start_station And Start_station <= oPline.GetPoint2dAt(2).X Then
                                 Cut_No = 1
                                 oPline.SetPointAt(0, New Point2d(Start_station, oPline.GetPoint2dAt(0).Y))
@@ -189,13 +197,19 @@ Partial Public Class clsProfileCut
                         oDim = acEnt
                         oDimPt = oDim.DimLinePoint
                         ' A dimension is kept only if it overlaps the range, with both ends
-                        ' strict. The test assumes XLine1Point is left of XLine2Point.
-                        If Start_station < oDim.XLine2Point.X And oDim.XLine1Point.X < end_station Then
+                        ' strict. The extension points may be in either order.
+                        If Start_station < Math.Max(oDim.XLine1Point.X, oDim.XLine2Point.X) And Math.Min(oDim.XLine1Point.X, oDim.XLine2Point.X) < end_station Then
                             If oDim.XLine1Point.X < Start_station Then
                                 oDim.XLine1Point = New Point3d(Start_station, oDim.XLine1Point.Y, 0)
                             End If
+                            If oDim.XLine1Point.X > end_station Then
+                                oDim.XLine1Point = New Point3d(end_station, oDim.XLine1Point.Y, 0)
+                            End If
                             If oDim.XLine2Point.X > end_station Then
                                 oDim.XLine2Point = New Point3d(end_station, oDim.XLine2Point.Y, 0)
+                            End If
+                            If oDim.XLine2Point.X < Start_station Then
+                                oDim.XLine2Point = New Point3d(Start_station, oDim.XLine2Point.Y, 0)
                             End If
                             ' The dimension line is recentred between the clamped points and keeps
                             ' its height. For example, extension points at 800 and 1500 with range
@@ -211,6 +225,7 @@ Partial Public Class clsProfileCut
                 ' Replace means layers and styles with the same name in the template are
                 ' overwritten by those of the open drawing. One IdMapping is shared by every call.
                 WblockCloneObjects(db2, myobjs, btrec_db2.ObjectId, mymap)
+                myobjs.Clear()
 
             Next
             ' Disposing without Commit aborts the transaction, so the shifts and trims are undone
@@ -234,6 +249,10 @@ Partial Public Class clsProfileCut
             ' Any failure shows the full exception and skips the save, so no numbered file is
             ' written for that cut.
             MsgBox(es.ToString)
+        Finally
+            If trans IsNot Nothing Then trans.Dispose()
+            If trans2 IsNot Nothing Then trans2.Dispose()
+            If db2 IsNot Nothing Then db2.Dispose()
         End Try
         acDoc.Dispose()
     End Function
@@ -250,6 +269,9 @@ Partial Public Class clsProfileCut
         Dim dwgPath As String       '강제코드
         '-----------------------------------------
 
+        Dim db2 As Database = Nothing
+        Dim trans2 As Transaction = Nothing
+        Dim trans As Transaction = Nothing
         Try
             ' The drawing extents give the Y span of the crossing polygon below.
             Dim min As Point3d = Autodesk.AutoCAD.ApplicationServices.Core.Application.GetSystemVariable("EXTMIN")
@@ -259,7 +281,7 @@ Partial Public Class clsProfileCut
             Dim acDocument As Document = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
             Dim acEditor As Editor = acDocument.Editor
 
-            Dim db2 As Database = New Database(False, True)             'Open the file as DWG and in background
+            db2 = New Database(False, True)             'Open the file as DWG and in background
             Dim tm2 As DatabaseServices.TransactionManager = db2.TransactionManager
             Dim acCurDocument As Document = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
             Dim acCurDb As Database = acCurDocument.Database
@@ -271,8 +293,8 @@ Partial Public Class clsProfileCut
 
             'For reading, every database should be accessed with a transaction
             'Transactions are always needed both for reading and or writing to a database
-            Dim trans2 As Transaction = tm2.StartTransaction()
-            Dim trans As Transaction = acTransMgr.StartTransaction()
+            trans2 = tm2.StartTransaction()
+            trans = acTransMgr.StartTransaction()
 
             Dim btbl_db2 As BlockTable
             btbl_db2 = db2.BlockTableId.GetObject(OpenMode.ForWrite)
@@ -428,6 +450,11 @@ Partial Public Class clsProfileCut
                                     Cut_No = 1
                                     oPline.SetPointAt(2, New Point2d(end_station, oPline.GetPoint2dAt(2).Y))
                                     oPline.SetPointAt(3, New Point2d(end_station, oPline.GetPoint2dAt(3).Y))
+                                    If oPline.GetPoint2dAt(1).X < Start_station Then
+                                        oPline.SetPointAt(0, New Point2d(Start_station, oPline.GetPoint2dAt(0).Y))
+                                        oPline.SetPointAt(1, New Point2d(Start_station, oPline.GetPoint2dAt(1).Y))
+                                        oPline.SetPointAt(4, New Point2d(Start_station, oPline.GetPoint2dAt(4).Y))
+                                    End If
                                 ElseIf oPline.GetPoint2dAt(1).X < Start_station And Start_station <= oPline.GetPoint2dAt(2).X Then
                                     Cut_No = 1
                                     oPline.SetPointAt(0, New Point2d(Start_station, oPline.GetPoint2dAt(0).Y))
@@ -451,12 +478,18 @@ Partial Public Class clsProfileCut
                         Case "AlignedDimension"
                             oDim = acEnt
                             oDimPt = oDim.DimLinePoint
-                            If Start_station < oDim.XLine2Point.X And oDim.XLine1Point.X < end_station Then
+                            If Start_station < Math.Max(oDim.XLine1Point.X, oDim.XLine2Point.X) And Math.Min(oDim.XLine1Point.X, oDim.XLine2Point.X) < end_station Then
                                 If oDim.XLine1Point.X < Start_station Then
                                     oDim.XLine1Point = New Point3d(Start_station, oDim.XLine1Point.Y, 0)
                                 End If
+                                If oDim.XLine1Point.X > end_station Then
+                                    oDim.XLine1Point = New Point3d(end_station, oDim.XLine1Point.Y, 0)
+                                End If
                                 If oDim.XLine2Point.X > end_station Then
                                     oDim.XLine2Point = New Point3d(end_station, oDim.XLine2Point.Y, 0)
+                                End If
+                                If oDim.XLine2Point.X < Start_station Then
+                                    oDim.XLine2Point = New Point3d(Start_station, oDim.XLine2Point.Y, 0)
                                 End If
                                 oDim.DimLinePoint = New Point3d((oDim.XLine1Point.X + oDim.XLine2Point.X) / 2, oDimPt.Y, 0)
                                 myobjs.Add(oDim.ObjectId)
@@ -486,6 +519,10 @@ Partial Public Class clsProfileCut
             db2.Dispose()
         Catch es As System.Exception
             MsgBox(es.ToString)
+        Finally
+            If trans IsNot Nothing Then trans.Dispose()
+            If trans2 IsNot Nothing Then trans2.Dispose()
+            If db2 IsNot Nothing Then db2.Dispose()
         End Try
         acDoc.Dispose()
     End Function
@@ -500,6 +537,12 @@ Partial Public Class clsProfileCut
     ''' <remarks></remarks>
     Public Sub GetY(ByRef sp As Object, ByRef ep As Object, ByVal st As Double, ByVal et As Double, ByRef fg As Integer)
         '-----------------------------------------------------------------------
+        Dim rev As Boolean = sp(0) > ep(0)
+        If rev Then
+            Dim t As Object = sp
+            sp = ep
+            ep = t
+        End If
         If ep(0) = sp(0) Then       'vertical line
             ' A vertical line is handled first, so GetSt and GetEt never divide by a zero X
             ' difference.
@@ -535,6 +578,11 @@ Partial Public Class clsProfileCut
             fg = 1
         ElseIf et <= sp(0) Then     'Start line Right is end_station
             fg = 0
+        End If
+        If rev Then
+            Dim t As Object = sp
+            sp = ep
+            ep = t
         End If
 
     End Sub
