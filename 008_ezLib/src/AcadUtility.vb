@@ -149,7 +149,7 @@ Partial Public Module AcadUtility
                 Next
 
                 If poly.Closed Then
-                    If Not coordinates.Contains(coordinates.Item(0)) Then
+                    If coordinates.Count > 0 Then
                         coordinates.Add(coordinates.Item(0))
                     End If
                 End If
@@ -344,7 +344,13 @@ Partial Public Module AcadUtility
         Dim fromDb As New Database()
         Dim fromTran As Transaction
         ' The file is read with read sharing, code-page conversion allowed, and no password.
-        fromDb.ReadDwgFile(FromFile, IO.FileShare.Read, True, "")
+        Try
+            fromDb.ReadDwgFile(FromFile, IO.FileShare.Read, True, "")
+        Catch
+            curTran.Dispose()
+            fromDb.Dispose()
+            Throw
+        End Try
 
         Dim fromTm As Autodesk.AutoCAD.DatabaseServices.TransactionManager = fromDb.TransactionManager
         fromTran = fromTm.StartTransaction()
@@ -399,7 +405,13 @@ Partial Public Module AcadUtility
         Dim curTran As Transaction = curTm.StartTransaction()
         Dim fromDb As New Database()
         Dim fromTran As Transaction
-        fromDb.ReadDwgFile(FromFile, IO.FileShare.Read, True, "")
+        Try
+            fromDb.ReadDwgFile(FromFile, IO.FileShare.Read, True, "")
+        Catch
+            curTran.Dispose()
+            fromDb.Dispose()
+            Throw
+        End Try
 
         Dim fromTm As Autodesk.AutoCAD.DatabaseServices.TransactionManager = fromDb.TransactionManager
         fromTran = fromTm.StartTransaction()
@@ -448,7 +460,13 @@ Partial Public Module AcadUtility
         Dim curTran As Transaction = curTm.StartTransaction()
         Dim fromDb As New Database()
         Dim fromTran As Transaction
-        fromDb.ReadDwgFile(FromFile, IO.FileShare.Read, True, "")
+        Try
+            fromDb.ReadDwgFile(FromFile, IO.FileShare.Read, True, "")
+        Catch
+            curTran.Dispose()
+            fromDb.Dispose()
+            Throw
+        End Try
 
         Dim fromTm As Autodesk.AutoCAD.DatabaseServices.TransactionManager = fromDb.TransactionManager
         fromTran = fromTm.StartTransaction()
@@ -496,7 +514,13 @@ Partial Public Module AcadUtility
         Dim fromDb As New Database()
         Dim fromTran As Transaction
 
-        fromDb.ReadDwgFile(FromFile, IO.FileShare.Read, True, "")
+        Try
+            fromDb.ReadDwgFile(FromFile, IO.FileShare.Read, True, "")
+        Catch
+            curTran.Dispose()
+            fromDb.Dispose()
+            Throw
+        End Try
         Dim fromTm As Autodesk.AutoCAD.DatabaseServices.TransactionManager = fromDb.TransactionManager
         fromTran = fromTm.StartTransaction()
 
@@ -652,7 +676,7 @@ Partial Public Module AcadUtility
 
     Public Function TransformByUCS(ByVal ent As Entity, ByVal db As Database) As Entity
         ent.TransformBy(GetUcsMatrix(db))
-        Dim e As Entity
+        Dim e As Entity = ent
         Return e
     End Function
 
@@ -678,7 +702,7 @@ Partial Public Module AcadUtility
             Return Pt
         End If
 
-        RetPt = Pt.RotateBy(Angle, New Vector3d(0, 0, 0), New Point3d(0, 0, 0))
+        RetPt = Pt.RotateBy(Angle, New Vector3d(0, 0, 1), New Point3d(0, 0, 0))
         Return RetPt
 
     End Function
@@ -991,9 +1015,9 @@ Partial Public Module AcadUtility
         Using trans As Transaction = HostApplicationServices.WorkingDatabase.TransactionManager.StartTransaction()
             Try
                 Dim ent As Curve = trans.GetObject(objid, OpenMode.ForRead, False)
-                GetPolyLineBoxEye(view, CType(ent, Polyline), pt1, pt2)
+                Dim r As Integer = GetPolyLineBoxEye(view, CType(ent, Polyline), pt1, pt2)
                 trans.Commit()
-                Return 1
+                Return r
             Catch ex As Autodesk.AutoCAD.Runtime.Exception
                 trans.Abort()
                 Return 0
@@ -1163,6 +1187,8 @@ Partial Public Module AcadUtility
         Catch ex As Autodesk.AutoCAD.Runtime.Exception
             trans.Abort()
             MsgBox(ex.Message)
+        Finally
+            trans.Dispose()
         End Try
         Return tx
     End Function
@@ -1252,7 +1278,7 @@ Partial Public Module AcadUtility
                 Dim pfrom As Point3d
                 Dim pcorp As Point3d
 
-                cvr = CType(tr.GetObject(id, OpenMode.ForWrite), Curve)
+                cvr = CType(tr.GetObject(id, OpenMode.ForRead), Curve)
                 Dim pars As New List(Of Double)()  '크기가 변경가능한 목록
                 For Each pfrom In Point3ds
                     ' With extend False, a point off the curve is snapped to the nearest point on
@@ -1369,6 +1395,14 @@ Partial Public Module AcadUtility
                         End If
                     End If
                 Next
+            Else
+                If PointinSide.IsInsideCurve(Bdy, CurveMidPoint(cut)) Then
+                    inside.Add(cut)
+                Else
+                    outside.Add(cut)
+                End If
+                pts.Dispose()
+                Return 0
             End If
             pts.Dispose()
             ' 1 means cut was split; 0 means cut was classified whole and added as the same
@@ -1531,7 +1565,7 @@ Partial Public Module AcadUtility
     Public Sub Xdata(id As ObjectId, AppName As String, dxftype As DxfCode, Var As Object)
         Dim curDb As Database = Application.DocumentManager.MdiActiveDocument.Database
         Dim ent As DBObject
-        Dim trans As Transaction = HostApplicationServices.WorkingDatabase.TransactionManager.StartTransaction()
+        Using trans As Transaction = HostApplicationServices.WorkingDatabase.TransactionManager.StartTransaction()
         ent = trans.GetObject(id, OpenMode.ForWrite)
 
         Dim dat As New ResultBuffer()
@@ -1541,7 +1575,9 @@ Partial Public Module AcadUtility
         dat.Add(New TypedValue(1001, AppName))
         dat.Add(New TypedValue(dxftype, Var))
         ent.XData = dat
+        dat.Dispose()
         trans.Commit()
+        End Using
 
     End Sub
 
@@ -1553,12 +1589,13 @@ Partial Public Module AcadUtility
     Public Sub Xdata(id As ObjectId, rb As ResultBuffer)
         Dim curDb As Database = Application.DocumentManager.MdiActiveDocument.Database
         Dim ent As DBObject
-        Dim trans As Transaction = HostApplicationServices.WorkingDatabase.TransactionManager.StartTransaction()
+        Using trans As Transaction = HostApplicationServices.WorkingDatabase.TransactionManager.StartTransaction()
         ent = trans.GetObject(id, OpenMode.ForWrite)
         ' rb must begin with a 1001 application name that is already registered. Data of
         ' applications not named in rb stays on the object.
         ent.XData = rb
         trans.Commit()
+        End Using
     End Sub
     ''' <summary>
     ''' Xdata 삭제
@@ -1634,7 +1671,7 @@ Partial Public Module AcadUtility
 
         Dim acCurDb As Database = Application.DocumentManager.MdiActiveDocument.Database
         Dim acTrans As Autodesk.AutoCAD.DatabaseServices.TransactionManager = acCurDb.TransactionManager
-        Dim myT As Transaction = acTrans.StartTransaction()
+        Using myT As Transaction = acTrans.StartTransaction()
         Dim tname As String
         For Each id As ObjectId In idarray
             Dim ent As Entity = myT.GetObject(id, OpenMode.ForWrite)
@@ -1662,6 +1699,7 @@ Partial Public Module AcadUtility
             End Select
         Next
         myT.Commit()
+        End Using
         ' 1 is returned whatever the entity types were. Types not listed are left untouched.
         Return 1
     End Function
@@ -1822,7 +1860,7 @@ Partial Public Module AcadUtility
         Dim acadDocument As Document = Application.DocumentManager.MdiActiveDocument
         Dim ed As Editor = Application.DocumentManager.MdiActiveDocument.Editor
         Dim ent As Polyline
-        Dim tran As Transaction = HostApplicationServices.WorkingDatabase.TransactionManager.StartTransaction()
+        Using tran As Transaction = HostApplicationServices.WorkingDatabase.TransactionManager.StartTransaction()
         ent = tran.GetObject(objid, OpenMode.ForRead, False)
         Dim crv As Curve = tran.GetObject(Lineid, OpenMode.ForRead, False)
 
@@ -1848,6 +1886,7 @@ Partial Public Module AcadUtility
             tran.Abort()
             ed.WriteMessage(vbLf & ex.Message.ToString())
         End Try
+        End Using
         Return co
     End Function
 
@@ -1900,7 +1939,7 @@ Partial Public Module AcadUtility
         Dim vMax As Point3d = CType(Application.GetSystemVariable("VSMAX"), Point3d) '우측상단
         Dim viewH As Double = DirectCast(Application.GetSystemVariable("VIEWSIZE"), Double)
         Dim viewShf As Double = viewH / 2
-        Dim rat As Double = viewShf / vMax.Y - vMin.Y
+        Dim rat As Double = viewShf / (vMax.Y - vMin.Y)
         Dim viewDis As Double = rat * ezFunction.Distance(vMax, vMin) '연장될 길이
         Dim rad As Double = Angle(vMin, vMax) ' 라인의 기울기
         ' The four points lie at the same distance from ctr. For rad between 0 and π/2 they come
@@ -2179,7 +2218,7 @@ Partial Public Module AcadUtility
 
             End With
         Catch ex As Exception
-
+            Return -1
         Finally
             xResBuf.Dispose()
         End Try
