@@ -28,11 +28,13 @@ Public Class ArcCommands
                     pLine.AddVertexAt(n, bv.Vertex, bv.Bulge, 0, 0) 'bv对象加入折线
                     n += 1
                 Loop
+                pLine.Closed = True
                 pLine.TransformBy(mx)                     '坐标系转换
                 Return pLine
             Else                               '只包含直线和圆弧时，返回FALSE
                 For Each cu As Curve2d In hl.Curves
-                    Dim cv As Curve = ConvertCurve.ToCurve(cu, mx)
+                    Using cv As Curve = ConvertCurve.ToCurve(cu, mx)
+                    End Using
                 Next
             End If
         Next
