@@ -62,7 +62,12 @@ Public Class ConvertCurve
                 Dim pl As New Polyline()
                 Select Case pl3d.PolyType
                     Case Poly3dType.SimplePoly
-                        pl.ConvertFrom(pl3d, True)
+                        Dim nv As Integer = CInt(pl3d.EndParam)
+                        If pl3d.Closed Then nv = nv - 1
+                        For i As Integer = 0 To nv
+                            Dim p3 As Point3d = pl3d.GetPointAtParameter(i)
+                            pl.AddVertexAt(i, New Point2d(p3.X, p3.Y), 0.0, 0.0, 0.0)
+                        Next
                     Case Else
                         MsgBox("곡선이 Polyline3d는 변환할 수 없습니다.")
                         Exit Function
@@ -821,8 +826,10 @@ Public Class ConvertCurve
 
     Public Shared Function ToPolylineCurve3d(pl As Autodesk.AutoCAD.DatabaseServices.Polyline3d) As Autodesk.AutoCAD.Geometry.PolylineCurve3d
         Dim points As Autodesk.AutoCAD.Geometry.Point3dCollection = New Autodesk.AutoCAD.Geometry.Point3dCollection()
-        For Each vert As Autodesk.AutoCAD.DatabaseServices.PolylineVertex3d In pl
-            points.Add(vert.Position)
+        Dim nv As Integer = CInt(pl.EndParam)
+        If pl.Closed Then nv = nv - 1
+        For i As Integer = 0 To nv
+            points.Add(pl.GetPointAtParameter(i))
         Next
         Return New Autodesk.AutoCAD.Geometry.PolylineCurve3d(points)
     End Function
@@ -886,6 +893,7 @@ Public Class ConvertCurve
                         Dim v = verts(i)
                         pline.AddVertexAt(i, v.Vertex, v.Bulge, 0.0, 0.0)
                     Next
+                    pline.Closed = True
                     pline.TransformBy(convMatrix)
                     dbs.Add(pline)
                 Else
@@ -977,9 +985,8 @@ Public Class ConvertCurve
                     ply.Dispose()
                 Else
                     ply.TransformBy(Matrix3d.PlaneToWorld(pl))
+                    dbs.Add(ply)
                 End If
-                pl.Dispose()
-                dbs.Add(ply)
                 If cvs.Count = 0 Then Exit Do
                 ' The last pass joined nothing, so the remaining curves do not continue this
                 ' chain; the loop stops and they are disposed below.
@@ -1045,10 +1052,10 @@ Public Class ConvertCurve
             Dim btr As BlockTableRecord = tr.GetObject(btb(BlockTableRecord.ModelSpace), OpenMode.ForRead)
 
             If Not rgn Is Nothing Then
-                ' Plane through the origin with the region's normal; vertices are taken as 2D
-                ' coordinates in it and mapped back by PlaneToWorld below, which keeps a tilted
-                ' region in place.
-                Dim pl3d As Plane = New Plane(New Point3d(), rgn.Normal)
+                ' Plane through a point of the region with the region's normal; vertices are taken
+                ' as 2D coordinates in it and mapped back by PlaneToWorld below, which keeps a
+                ' tilted region in place.
+                Dim pl3d As Plane = New Plane(TryCast(rgns(0), Curve).StartPoint, rgn.Normal)
                 Dim pline As New Polyline()
                 pline.SetPropertiesFrom(rgn)
                 ' The first exploded piece seeds the chain; its start and end become the first two
@@ -1098,8 +1105,8 @@ Public Class ConvertCurve
                     dbs.Add(pline)
                 End If
             End If
-            rgn.Dispose()
-            rgns.Dispose()
+            If Not rgn Is Nothing Then rgn.Dispose()
+            If Not rgns Is Nothing Then rgns.Dispose()
             tr.Commit()
 
         End Using
@@ -1151,7 +1158,7 @@ Public Class ConvertCurve
             Dim btr As BlockTableRecord = tr.GetObject(btb(BlockTableRecord.ModelSpace), OpenMode.ForRead)
 
             If Not rgn Is Nothing Then
-                Dim pl3d As Plane = New Plane(New Point3d(), rgn.Normal)
+                Dim pl3d As Plane = New Plane(TryCast(rgns(0), Curve).StartPoint, rgn.Normal)
                 Dim pline As New Polyline()
                 pline.SetPropertiesFrom(rgn)
                 Dim c1 As Curve = TryCast(rgns(0), Curve)
@@ -1193,8 +1200,8 @@ Public Class ConvertCurve
                     result = pline
                 End If
             End If
-            rgn.Dispose()
-            rgns.Dispose()
+            If Not rgn Is Nothing Then rgn.Dispose()
+            If Not rgns Is Nothing Then rgns.Dispose()
             tr.Commit()
 
         End Using
