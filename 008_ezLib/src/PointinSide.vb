@@ -560,15 +560,17 @@ Public Class PointinSide
 		Try
 			If iPts.Count > 1 Then
 				For Each p As GEOS.Point3d In iPts
-					' Two hits at the same distance make Add throw. The catch then skips the
-					' fallback, and the default Point3d at the origin is returned.
-					sLst.Add(baseLine.StartPoint.DistanceTo(p), p)
+					' A second hit at the same distance is dropped, so sLst never gets a
+					' duplicate key.
+					If Not sLst.ContainsKey(baseLine.StartPoint.DistanceTo(p)) Then
+						sLst.Add(baseLine.StartPoint.DistanceTo(p), p)
+					End If
 				Next
 
                 ' Neighbours are paired by distance from the line start, (0,1), (1,2) and so on,
                 ' and the first midpoint that IsInsideCurve accepts is returned.
-                For i As Int32 = 0 To iPts.Count - 1
-                    If (i + 1) = iPts.Count Then Exit For
+                For i As Int32 = 0 To sLst.Count - 1
+                    If (i + 1) = sLst.Count Then Exit For
 
                     Dim spt As GEOS.Point3d = sLst.Values(i)
                     Dim ept As GEOS.Point3d = sLst.Values(i + 1)
@@ -588,6 +590,7 @@ Public Class PointinSide
 			inPt = ptClosest.Add(New GEOS.Vector3d(0.01, 0, 0))
 
 		Catch ex As System.Exception
+			Throw
 		Finally
 			' Runs on every path, including the early Return, so both temporaries are always
 			' disposed.
@@ -711,9 +714,10 @@ Public Class PointinSide
 
                 Dim midPt As GEOS.Point3d = AcadUtility.PointMid(spt, ept)
 
-                ' cur must be a DBS.Polyline here. Only a result of 1 counts, so a midpoint on the
-                ' boundary (2) is rejected.
-                If (IsPointInsideMPolygon(CType(cur, DBS.Polyline), midPt) = 1) Then
+                ' A DBS.Polyline is tested through an MPolygon and only a result of 1 counts, so a
+                ' midpoint on the boundary (2) is rejected. Other curves use the ray-parity test.
+                If (TypeOf cur Is DBS.Polyline AndAlso IsPointInsideMPolygon(CType(cur, DBS.Polyline), midPt) = 1) OrElse
+                        (Not TypeOf cur Is DBS.Polyline AndAlso IsInsideCurve(cur, midPt)) Then
 
                     CntPnt = midPt
                     resultBool = True
@@ -839,12 +843,12 @@ endUpHere:
                     angle = Math.Atan2(rot, sin)
 
                     ' An angle of exactly π means start and end lie on one line on opposite sides
-                    ' of the point, so the point is on that segment. The comparison is exact.
-                    If angle = Math.PI Then
+                    ' of the point, so the point is on that straight segment. The comparison is exact.
+                    If angle = Math.PI AndAlso pPoly.GetSegmentType(i) <> DBS.SegmentType.Arc Then
                         Return 2
                     End If
 
-                    totalAngle += angle
+                    totalAngle += ArcSegmentAngle(pPoly, i, inPt, angle)
                 Next
 
                 'the manner already leaves you one vertex away from the
@@ -884,6 +888,34 @@ endUpHere:
         Finally
 
         End Try
+    End Function
+
+    ''' <summary>
+    ''' Angle swept by segment i as seen from inPt, given the angle of its chord. For an arc
+    ''' segment the sweep differs from the chord by a full turn when inPt lies between the arc
+    ''' and the chord.
+    ''' </summary>
+    Private Shared Function ArcSegmentAngle(pPoly As DBS.Polyline, i As Integer, inPt As GEOS.Point3d,
+                                            chordAngle As Double) As Double
+        If pPoly.GetSegmentType(i) <> DBS.SegmentType.Arc Then Return chordAngle
+
+        Dim arc As GEOS.CircularArc3d = pPoly.GetArcSegmentAt(i)
+        Dim a As GEOS.Point3d = pPoly.GetPointAtParameter(i)
+        Dim b As GEOS.Point3d = pPoly.GetPointAtParameter(i + 1)
+        Dim ccw As Boolean = pPoly.GetBulgeAt(i) * pPoly.Normal.Z > 0
+        Dim side As Double = (b.X - a.X) * (inPt.Y - a.Y) - (b.Y - a.Y) * (inPt.X - a.X)
+        Dim dx As Double = inPt.X - arc.Center.X
+        Dim dy As Double = inPt.Y - arc.Center.Y
+
+        ' The arc of a counter-clockwise segment lies to the right of its chord.
+        If (ccw AndAlso side > 0) OrElse (Not ccw AndAlso side < 0) OrElse
+                dx * dx + dy * dy >= arc.Radius * arc.Radius Then
+            Return chordAngle
+        End If
+        If side = 0 Then
+            Return If(ccw, Math.PI, -Math.PI)
+        End If
+        Return If(ccw, chordAngle + 2 * Math.PI, chordAngle - 2 * Math.PI)
     End Function
 
 
