@@ -44,6 +44,7 @@ Public Class RegionPro
         Catch ex As System.Exception
 
             dbs.Dispose()
+            dbs = New DBObjectCollection
 
         End Try
 
@@ -214,7 +215,7 @@ Public Class RegionPro
         Catch ex As System.Exception
 
             regions2.Dispose()
-            element.Dispose()
+            RegionExplode = Nothing
 
         End Try
 
@@ -282,9 +283,9 @@ Public Class RegionPro
 
             Next
 
-            ' Vertices are stored in the coordinates of a plane through the origin with the
-            ' region's normal, and are moved back to world coordinates once the outline is closed.
-            Dim plane As New Plane(New Point3d(0, 0, 0), reg.Normal)
+            ' Vertices are stored in the coordinates of a plane through a point of the region with
+            ' the region's normal, and are moved back to world coordinates once the outline is closed.
+            Dim plane As New Plane(mCur.StartPoint, reg.Normal)
 
             pline.SetPropertiesFrom(reg)
 
@@ -335,6 +336,7 @@ Public Class RegionPro
             ' Only an outline that returns to its start point is closed and transformed.
             If startCur <> endCur Then
                 pline.Dispose()
+                pline = Nothing
             Else
                 pline.Closed = True
                 pline.TransformBy(Matrix3d.PlaneToWorld(plane))
