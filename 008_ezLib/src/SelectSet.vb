@@ -133,11 +133,13 @@ Public Module SelectSet
         M_pso.MessageForAdding = sMessage
         Dim M_psr As PromptSelectionResult = M_Ed.GetSelection(M_pso, M_filter)
         If M_psr.Status = PromptStatus.OK AndAlso M_psr.Value.Count > 0 Then
-            Dim M_tr As Transaction = db.TransactionManager.StartTransaction
-            ' SingleOnly limits the pick to one object, so only the first ID is read.
-            Dim M_objID As ObjectId = M_psr.Value.GetObjectIds()(0)
-            Dim M_Curve As Curve = M_tr.GetObject(M_objID, OpenMode.ForRead, False)
-            M_tr.Commit()
+            Dim M_Curve As Curve
+            Using M_tr As Transaction = db.TransactionManager.StartTransaction
+                ' SingleOnly limits the pick to one object, so only the first ID is read.
+                Dim M_objID As ObjectId = M_psr.Value.GetObjectIds()(0)
+                M_Curve = M_tr.GetObject(M_objID, OpenMode.ForRead, False)
+                M_tr.Commit()
+            End Using
             If Not M_Curve Is Nothing Then
                 Return M_Curve
             Else
@@ -164,7 +166,7 @@ Public Module SelectSet
         ' or when nothing is selected.
         pso.MessageForAdding = If(String.IsNullOrEmpty(msg), vbLf & "Select lines: ", msg)
         ' Only the entity types listed in this string can be selected.
-        Dim psr As PromptSelectionResult = ed.GetSelection(pso, New SelectionFilter(New TypedValue() {New TypedValue(DxfCode.Start, "LINE,POLYLINE,ARC,CIRCLE,POLYLINE2D,POLYLINE3D,SPLINE")}))
+        Dim psr As PromptSelectionResult = ed.GetSelection(pso, New SelectionFilter(New TypedValue() {New TypedValue(DxfCode.Start, "LINE,LWPOLYLINE,POLYLINE,ARC,CIRCLE,SPLINE")}))
         If psr.Status <> PromptStatus.OK OrElse psr.Value.Count <= 0 Then
             Return Nothing
         End If
@@ -346,7 +348,7 @@ Public Module SelectSet
         Dim MainEditor As Editor = dwg.Editor
         Dim Cornerorts As New PromptPointOptions("")
         Cornerorts.Message = msg
-        Cornerorts.AllowNone = True
+        Cornerorts.AllowNone = AllowNone
         Cornerorts.AllowArbitraryInput = True
         Dim Cornerres As PromptPointResult = MainEditor.GetPoint(Cornerorts)
         Return Cornerres
@@ -480,9 +482,9 @@ Public Module SelectSet
                     Dim myNumber As Decimal
                     Dim Result As Boolean
                     ' A label that is a plain number, such as "12.35", is taken whole here.
-                    Result = Decimal.TryParse(Elevation, myNumber)
+                    Result = Decimal.TryParse(Elevation, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.InvariantCulture, myNumber)
                     If Result Then
-                        m_Elev = Val(Elevation)
+                        m_Elev = CDbl(myNumber)
                         Exit Do
                     Else
                         ' 문자열 끝에 숫자 있으면
@@ -506,9 +508,9 @@ exit_for:
                         For iA As Integer = 1 To Elevation.Length
                             Dim Elev = Elevation.Substring(iA)
                             Dim Result1 As Boolean
-                            Result1 = Decimal.TryParse(Elev, myNumber)
+                            Result1 = Decimal.TryParse(Elev, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.InvariantCulture, myNumber)
                             If Result1 Then
-                                m_Elev = Val(Elev)
+                                m_Elev = CDbl(myNumber)
                                 Exit Do
                             End If
 
