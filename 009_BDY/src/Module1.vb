@@ -105,7 +105,7 @@ Module Module1
     ''' </summary>
     Public Function get_Line(lst As struct.str_List, ByVal h As Integer) As struct.str_4
         If h < 1 OrElse h > lst.LineColls.Count Then
-            MsgBox("" & vbLf & "array ::_():  Array Limits Exceeded, element number %i", h)
+            MsgBox("" & vbLf & "array ::_():  Array Limits Exceeded, element number " & h)
             Return lst.LineColls.Lines(0)
         End If
 
