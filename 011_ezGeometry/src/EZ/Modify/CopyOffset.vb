@@ -18,8 +18,8 @@ Public Class CopyOffset
         Handteller = db.TransactionManager.StartTransaction()
 
         ' Every exit goes through Finally, which disposes the transaction; without the Commit
-        ' below, disposal discards anything drawn. Exceptions land in the empty Catch, so a
-        ' failure draws nothing and shows no message.
+        ' below, disposal discards anything drawn. Exceptions land in the Catch, which shows the
+        ' message, so a failure draws nothing.
         Try                                                           'use Try after Handteller begin.
             'Choise pline to make offset
             Dim entOpts As PromptEntityOptions = New PromptEntityOptions(vbLf & "Select 3dPOlyLine: ")
@@ -31,10 +31,13 @@ Public Class CopyOffset
             'Specify offset direction and distance
             Dim ptOpts As PromptPointOptions = New PromptPointOptions(vbLf & "Specify Offset direction: ")
             Dim ptRes As PromptPointResult = ed.GetPoint(ptOpts)
+            If ptRes.Status <> PromptStatus.OK Then Return
             Dim dstOpts As PromptDistanceOptions = New PromptDistanceOptions(vbLf & "Specify Offset Distance: ")
             Dim dstRes As PromptDoubleResult = ed.GetDistance(dstOpts)
+            If dstRes.Status <> PromptStatus.OK Then Return
             Dim dstOptsZ As PromptDistanceOptions = New PromptDistanceOptions(vbLf & "Specify Z value: ")
             Dim dstResZ As PromptDoubleResult = ed.GetDistance(dstOptsZ)
+            If dstResZ.Status <> PromptStatus.OK Then Return
 
             Dim oPoly3d = DirectCast(Handteller.GetObject(entRes.ObjectId, OpenMode.ForRead), Polyline3d)
             Dim oCurve As Curve = oPoly3d
@@ -71,7 +74,7 @@ Public Class CopyOffset
 
                 If ln <> oEndParam Then
                     nPoint = oCurve.GetPointAtParameter(ln + 1)
-                    Slength = V(nPoint, oBasePoint)
+                    Slength = Math.Atan2(nPoint.Y - oBasePoint.Y, nPoint.X - oBasePoint.X)
                 ElseIf ln = oEndParam Then
                     nPoint = oCurve.GetPointAtParameter(ln - 1)
                     Slength = V(oBasePoint, nPoint)
@@ -124,7 +127,8 @@ Public Class CopyOffset
             'finish transaction.
             Handteller.Commit()
 
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message)
         Finally
             Handteller.Dispose()
 
@@ -146,7 +150,9 @@ Public Class CopyOffset
         ' intersecting infinite lines.
         Dim Alpha = Math.Atan((p2.Y - p1.Y) / (p2.X - p1.X))
         Dim Alphix = Math.Atan((p4.Y - p3.Y) / (p4.X - p3.X))
-        ' Parallel adjacent segments make Sin(Alpha - Alphix) zero here.
+        ' Parallel adjacent segments make Sin(Alpha - Alphix) zero; the corner is then the offset
+        ' vertex p3.
+        If Math.Abs(Math.Sin(Alpha - Alphix)) < Tolerance.Global.EqualVector Then Return New Point3d(p3.X, p3.Y, 0)
         Dim l1 = ((p3.Y - p1.Y) * Math.Cos(Alphix) - (p3.X - p1.X) * Math.Sin(Alphix)) / Math.Sin(Alpha - Alphix)
         Dim l2 = ((p3.Y - p1.Y) * Math.Cos(Alpha) - (p3.X - p1.X) * Math.Sin(Alpha)) / Math.Sin(Alpha - Alphix)
         Dim Xin = p1.X + l1 * Math.Cos(Alpha)
@@ -229,19 +235,22 @@ Public Class CopyOffset
 
         If Not IsNumeric(Offset) Then Offset = 0
         ' A zero offset returns Nothing before the Try is entered.
-        If Offset = 0 Then Exit Function
+        If Offset = 0 Then
+            Handteller.Dispose()
+            Exit Function
+        End If
         Dim docLock As DocumentLock = Nothing
         Try
             docLock = acApp.DocumentManager.MdiActiveDocument.LockDocument(DocumentLockMode.AutoWrite, Nothing, Nothing, True)
             Dim curveOffsetColl As DBObjectCollection
             Dim CurlineID As Curve = DirectCast(Handteller.GetObject(PolyID, OpenMode.ForWrite, False), Curve)
-            ' Committing here means each offset curve is added by HmInsEnt in its own transaction.
-            Handteller.Commit()
-            Handteller.Dispose()
 
             ' The sign of Offset picks the side. The returned curves are new and not yet in the
             ' database.
             curveOffsetColl = CurlineID.GetOffsetCurves(Offset)
+            ' Committing here means each offset curve is added by HmInsEnt in its own transaction.
+            Handteller.Commit()
+            Handteller.Dispose()
             For Each DbOC As DBObject In curveOffsetColl
                 Dim ent As Entity = DirectCast(DbOC, Entity)
                 Dim newEntId As ObjectId = HmInsEnt(ent, Color, Layer)
@@ -336,6 +345,7 @@ Public Class CopyOffset
             Handteller.AddNewlyCreatedDBObject(NewCurve, True)
 
             Handteller.Commit()
+            Return NewCurve.ObjectId
         Catch ex As Exception
             ' Abort rolls back any append made before the exception.
             Handteller.Abort()
