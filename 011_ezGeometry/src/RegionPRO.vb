@@ -56,6 +56,7 @@ Public Class RegionPro
             Col = Region.CreateFromCurves(curves)
         Catch ex As Exception
             Col.Dispose()
+            Return Nothing
         End Try
         Return Col
     End Function
@@ -163,7 +164,7 @@ Public Class RegionPro
     ''' <summary>
     ''' Always yields regions. A region with several separate areas explodes into regions. A
     ''' single-area region explodes into curves, which are discarded and replaced by the region
-    ''' itself. Returns Nothing for a Nothing input or on error, and disposes the input on error.
+    ''' itself. Returns Nothing for a Nothing input or on error.
     ''' </summary>
     Public Shared Function RegionExplode(ByVal region As Region) As DBObjectCollection
         Dim Ents As New DBObjectCollection
@@ -185,7 +186,6 @@ Public Class RegionPro
             Return Ents
         Catch ex As Exception
             Ents.Dispose()
-            plReg1.Dispose()
         End Try
     End Function
 
@@ -197,8 +197,9 @@ Public Class RegionPro
                                                   ByVal polyRegion2 As Region, _
                                                   ByVal OperationType As BooleanOperationType, _
                                                   ByRef newRegion As Region) As Double
+        Dim plyRegion1 As Region = Nothing
         Try
-            Dim plyRegion1 As Region = polyRegion1.Clone
+            plyRegion1 = polyRegion1.Clone
             If IsNothing(polyRegion1) = False Then
                 If IsNothing(polyRegion2) = False Then
                     plyRegion1.BooleanOperation(OperationType, polyRegion2)
@@ -209,6 +210,7 @@ Public Class RegionPro
         Catch ex As Exception
             Return 0
         Finally
+            If plyRegion1 IsNot Nothing AndAlso plyRegion1 IsNot newRegion Then plyRegion1.Dispose()
         End Try
     End Function
 
@@ -229,8 +231,8 @@ Public Class RegionPro
 
     ''' <summary>
     ''' Chains loose curves that touch end to end (within 0.001) into one polyline on layer "_No" in
-    ''' model space of the active drawing. Chained curves are removed from cvs; curves that never
-    ''' connect stay in it. Z values are dropped, so curves should lie in the world XY plane.
+    ''' model space of the active drawing. Chained curves are removed from cvs and disposed; curves
+    ''' that never connect stay in it. Z values are dropped, so curves should lie in the world XY plane.
     ''' </summary>
     Public Shared Sub RegionToPolyline(ByVal cvs As DBObjectCollection)
         Dim CountCvs = cvs.Count
@@ -300,12 +302,13 @@ Public Class RegionPro
             End If
             Dim CountCvs1 = cvs1.Count
             cv1 = TryCast(cvs1(0), Curve)                                   'First point of polyline seeds
-            newPolyline.AddVertexAt(newPolyline.NumberOfVertices, cv1.StartPoint.Convert2d(oldPlane), BulgeFromCurve(cv1, False), 0, 0)
-            newPolyline.AddVertexAt(newPolyline.NumberOfVertices, cv1.EndPoint.Convert2d(oldPlane), 0, 0, 0)
+            Dim seedReversed As Boolean = (cv1.EndPoint = pt_start)
+            newPolyline.AddVertexAt(newPolyline.NumberOfVertices, If(seedReversed, cv1.EndPoint, cv1.StartPoint).Convert2d(oldPlane), BulgeFromCurve(cv1, seedReversed), 0, 0)
+            newPolyline.AddVertexAt(newPolyline.NumberOfVertices, If(seedReversed, cv1.StartPoint, cv1.EndPoint).Convert2d(oldPlane), 0, 0, 0)
             ' pt_end is set to the first curve's end that lies away from the chain's free start.
             If cv1.StartPoint = pt_start Then pt_end = cv1.EndPoint
             If cv1.EndPoint = pt_start Then pt_end = cv1.StartPoint
-            cvs1.Remove(cv1)                   'Remove the seeds from the array of curves
+            cvs1.Remove(cv1) : cv1.Dispose()   'Remove the seeds from the array of curves
             i = cvs1.Count + 1
 
             While cvs1.Count > 0 AndAlso cvs1.Count < i
@@ -316,7 +319,7 @@ Public Class RegionPro
                         Math.Abs(cv2.EndPoint.DistanceTo(pt_end)) < 0.001 Then   'get if the part of the current curve starts in the last point of previous curve added to the polyline
                         ' The curve is reversed when the chain reaches its end point first, so the
                         ' bulge is negated to keep the arc on the same side.
-                        Dim Bulge As Double = BulgeFromCurve(cv2, cv2.EndPoint = pt_end)          'Calculate new bulge
+                        Dim Bulge As Double = BulgeFromCurve(cv2, Math.Abs(cv2.StartPoint.DistanceTo(pt_end)) >= 0.01)          'Calculate new bulge
                         ' A bulge belongs to the vertex where its segment starts, which is the
                         ' last vertex added so far.
                         newPolyline.SetBulgeAt(newPolyline.NumberOfVertices - 1, Bulge)       'Set bulge into new polyline
@@ -327,11 +330,16 @@ Public Class RegionPro
                         End If
                         newPolyline.AddVertexAt(newPolyline.NumberOfVertices, pt_end.Convert2d(oldPlane), 0, 0, 0)   'Add new vertex in the new polyline
                         cvs1.Remove(cv2)   'Remove the current curve from the array of curves
+                        cv2.Dispose()
                         Exit For
                     End If
                 Next
 
             End While
+            For Each cv As Curve In cvs1
+                cv.Dispose()
+            Next
+            cvs1.Dispose()
 
             ''''''''''''''''''''''''''''''''''''''''''
             If CountCvs1 = CountCvs Then
@@ -398,7 +406,7 @@ Public Class RegionPro
             Next
             ' Vertices are built in the region's own plane and moved back to world coordinates
             ' once the loop closes.
-            Dim oldPlane = New Plane(New Point3d(0.0, 0.0, 0), reg.Normal)
+            Dim oldPlane = New Plane(lnMinx.StartPoint, reg.Normal)
             NewPoly.SetPropertiesFrom(reg)
             Dim cv1 As Curve
             cv1 = lnMinx
@@ -435,6 +443,7 @@ Public Class RegionPro
             lnMinx.Dispose() : cv1.Dispose()
             If ptstart <> pt_end Then
                 NewPoly.Dispose()
+                NewPoly = Nothing
             Else
                 NewPoly.Closed = True
                 NewPoly.TransformBy(Matrix3d.PlaneToWorld(oldPlane))
