@@ -113,6 +113,7 @@ Public Class TIN
         ' come before Draw_TrianglePicBox.
         DrawTriangleScale(Bm, frm.Picture1.ClientSize.Width, frm.Picture1.ClientSize.Height, CSng(xmin), CSng(ymin), CSng(xmax), CSng(ymax))
         Draw_TrianglePicBox(nTriangles)
+        gr.Dispose() : gr = Nothing
 
         frm.Picture1.Image = Bm
 
@@ -324,9 +325,9 @@ Public Class TIN
                 End If
                 Return
             End If
-            i1 = Int(zzmin / dwgscale + 0.5) * dwgscale
-            ' The start level can lie above or below zzmin because it is rounded to the nearest
-            ' multiple. Example: zzmin 12.6 with dwgscale 5 starts at 15. Levels below zzmin give
+            i1 = Int(zzmin / dwgscale) * dwgscale
+            ' The start level is rounded down to a multiple, so it lies at or below zzmin.
+            ' Example: zzmin 12.6 with dwgscale 5 starts at 10. Levels below zzmin give
             ' 0 from ContourFace. EL must be greater than 0 for the loop to advance.
             For el1 = i1 To zzmax Step EL
                 If ContourFace(el1, x1, y1, z1, x2, y2, z2, x3, y3, z3, p0x, p0y, p0z, p1x, p1y, p1z) > 0 Then
@@ -378,7 +379,7 @@ Public Class TIN
                 End If
                 Return
             End If
-            i1 = Int(zzmin / dwgscale + 0.5) * dwgscale
+            i1 = Int(zzmin / dwgscale) * dwgscale
             For el1 = i1 To zzmax Step EL
                 ' Levels equal to a node height are left out here. DrawContourLine does not leave
                 ' them out.
@@ -400,6 +401,8 @@ Public Class TIN
             Next
         Catch ex As System.Exception
             MsgBox(ex.Message)
+        Finally
+            XD.Dispose()
         End Try
     End Sub
 
@@ -601,7 +604,7 @@ Public Class TIN
         ' faces. AutoCAD layer names ignore case, so "Tin" and "TIN" are the same layer.
         Call AcadUtility.EraseEntities("3DFACE", "TIN")
         itri = 0
-        While Not itri > nTri
+        While itri < nTri
             Triangle_TrianglePoint(itri, t1, t2, t3, n4, n7, n8)
             If Not ((t1 <> 0) AndAlso (t2 <> 0) AndAlso (t3 <> 0) AndAlso (t1 <> 1) AndAlso (t2 <> 1) AndAlso (t3 <> 1) AndAlso (t1 <> 2) AndAlso (t2 <> 2) AndAlso (t3 <> 2) AndAlso (t1 <> 3) AndAlso (t2 <> 3)) OrElse (t3 = 3) Then
             Else
