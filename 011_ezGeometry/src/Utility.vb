@@ -48,9 +48,9 @@ Module Utility
         Dim doc As Autodesk.AutoCAD.ApplicationServices.Document = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
 
         Dim editor As Autodesk.AutoCAD.EditorInput.Editor = doc.Editor
-        Dim ts As Autodesk.AutoCAD.DatabaseServices.Transaction = db.TransactionManager.StartTransaction()
+        Using ts As Autodesk.AutoCAD.DatabaseServices.Transaction = db.TransactionManager.StartTransaction()
 
-        Dim p As Autodesk.AutoCAD.DatabaseServices.Polyline = ts.GetObject(objid, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead, False)
+        Dim p As Autodesk.AutoCAD.DatabaseServices.Polyline = TryCast(ts.GetObject(objid, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead, False), Autodesk.AutoCAD.DatabaseServices.Polyline)
 
         If TypeOf (p) Is Autodesk.AutoCAD.DatabaseServices.Polyline Then
 
@@ -71,6 +71,7 @@ Module Utility
 
         ts.Commit()
         Return 1
+        End Using
 
     End Function
 
