@@ -362,6 +362,7 @@ Public Class clsDEM
         Catch ex As Exception
 
             ' An exception stops the grid, but the faces already drawn stay.
+            PM.Stop()
             MsgBox(ex.Message)
         End Try
 #End Region
@@ -743,6 +744,7 @@ Public Class clsDEM
         gr = Graphics.FromImage(bm)
         ' y2 goes in as the top and y1 as the bottom, which flips y.
         SetScale(gr, Btwid, Bthgt, x1, x2, y2, y1)
+        Return gr
     End Function
 
     ''' <summary>
