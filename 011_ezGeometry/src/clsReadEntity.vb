@@ -105,7 +105,7 @@ Public Class clsReadEntity
 
                             ' Bulge of the arc, tan of a quarter of its sweep, in the form
                             ' AngleChord expects.
-                            sb = Math.Tan((acArc.EndAngle - acArc.StartAngle) / 4)
+                            sb = Math.Tan(acArc.TotalAngle / 4)
                             Dim T As Double = AngleChord(acArc, sb, 0.1 * DwgScale, 0.0#)
 
 
@@ -163,6 +163,7 @@ Public Class clsReadEntity
 
                                             Dim acArc = ezLib.ConvertCurve.ToArc(myArc)
                                             Dim RL As Double = Convert.ToDouble(CDec(acArc.GetDistanceAtParameter(acArc.EndParam)))
+                                            acArc.Dispose()
 
                                             If st <> 0 Then
 
@@ -215,6 +216,7 @@ Public Class clsReadEntity
 
                                     Dim acArc = ezLib.ConvertCurve.ToArc(myArc)
                                     Dim RL As Double = Convert.ToDouble(CDec(acArc.GetDistanceAtParameter(acArc.EndParam)))
+                                    acArc.Dispose()
 
                                     If st <> 0 Then
 
@@ -258,7 +260,7 @@ Public Class clsReadEntity
                                 ADDLine(Linesc, startPt, endPt)
                             Next
                             'polyline Close일경우
-                            If acPoly.Closed Then
+                            If acPoly.Closed AndAlso Not acPoly.EndPoint.IsEqualTo(acPoly.StartPoint) Then
                                 ADDLine(Linesc, acPoly.EndPoint, acPoly.StartPoint)
                             End If
 
@@ -275,7 +277,7 @@ Public Class clsReadEntity
                                 ADDLine(Linesc, startPt.X, startPt.Y, startPt.Z, endPt.X, endPt.Y, endPt.Z)
                             Next
                             'polyline Close일경우
-                            If acPoly.Closed Then
+                            If acPoly.Closed AndAlso Not acPoly.EndPoint.IsEqualTo(acPoly.StartPoint) Then
                                 ADDLine(Linesc, acPoly.EndPoint, acPoly.StartPoint)
                             End If
 
@@ -292,6 +294,7 @@ Public Class clsReadEntity
                                 tmp = acPoly.GetPointAtDist(seg)
                                 pts.Add(tmp)
                             Next seg
+                            If Not CType(pts.Item(pts.Count), Point3d).IsEqualTo(acPoly.EndPoint) Then pts.Add(acPoly.EndPoint)
 
                             ' Collection is 1-based, so items 1 to Count give Count - 1 chords
                             ' between consecutive samples.
@@ -469,6 +472,7 @@ Public Class clsReadEntity
 
                                         Dim acArc = ezLib.ConvertCurve.ToArc(myArc)
                                         Dim RL As Double = Convert.ToDouble(CDec(acArc.GetDistanceAtParameter(acArc.EndParam)))
+                                        acArc.Dispose()
 
                                         If st <> 0 Then
 
@@ -532,6 +536,7 @@ Public Class clsReadEntity
 
                                 Dim acArc = ezLib.ConvertCurve.ToArc(myArc)
                                 Dim RL As Double = Convert.ToDouble(CDec(acArc.GetDistanceAtParameter(acArc.EndParam)))
+                                acArc.Dispose()
 
                                 If st <> 0 Then
 
@@ -600,7 +605,7 @@ Public Class clsReadEntity
                             ADDLine(Linesc, startPt, endPt)
                         Next
                         'polyline Close일경우
-                        If acPoly.Closed Then
+                        If acPoly.Closed AndAlso Not acPoly.EndPoint.IsEqualTo(acPoly.StartPoint) Then
                             ADDLine(Linesc, acPoly.EndPoint, acPoly.StartPoint)
                         End If
 
@@ -615,7 +620,7 @@ Public Class clsReadEntity
                             ADDLine(Linesc, startPt.X, startPt.Y, startPt.Z, endPt.X, endPt.Y, endPt.Z)
                         Next
                         'polyline Close일경우
-                        If acPoly.Closed Then
+                        If acPoly.Closed AndAlso Not acPoly.EndPoint.IsEqualTo(acPoly.StartPoint) Then
                             ADDLine(Linesc, acPoly.EndPoint, acPoly.StartPoint)
                         End If
                     Case "Spline"
@@ -628,6 +633,7 @@ Public Class clsReadEntity
                             tmp = acPoly.GetPointAtDist(seg)
                             pts.Add(tmp)
                         Next seg
+                        If Not CType(pts.Item(pts.Count), Point3d).IsEqualTo(acPoly.EndPoint) Then pts.Add(acPoly.EndPoint)
 
                         For k = 1 To pts.Count - 1
                             tmp = pts.Item(k)
