@@ -115,7 +115,7 @@ Class clsTree
                     entity.Tri_1 = DivideRun(entity.Tri_1)
                 End If
                 ' By now the fields and coordinates may hold values from the first branch's
-                ' recursion; only entity and the attr locals are unchanged.
+                ' recursion, so each later branch reads its corners again from entity.
                 t2 = entity.t2
                 If t2 > -1 AndAlso Tri(t2) = 0 AndAlso attr2 = 0 Then
                     t0 = t2
@@ -129,6 +129,12 @@ Class clsTree
                     If entity.t0 = c3 Then LineAdd.node2 = n2
 
                     LineAdds.Add(LineAdd)
+                    TriModule.Triangle_Nodecoord(entity.p1, x, y, z)
+                    x1 = x : Y1 = y : Z1 = z
+                    TriModule.Triangle_Nodecoord(entity.p2, x, y, z)
+                    x2 = x : Y2 = y : Z2 = z
+                    TriModule.Triangle_Nodecoord(entity.p3, x, y, z)
+                    x3 = x : y3 = y : Z3 = z
                     Acad_Draw.CreateEntities.MakeEntities.Draw3DFace(
                           New Autodesk.AutoCAD.Geometry.Point3d(x1, Y1, Z1),
                                                 New Autodesk.AutoCAD.Geometry.Point3d(x2, Y2, Z2),
@@ -156,6 +162,12 @@ Class clsTree
                     If entity.t0 = c3 Then LineAdd.node2 = n2
 
                     LineAdds.Add(LineAdd)
+                    TriModule.Triangle_Nodecoord(entity.p1, x, y, z)
+                    x1 = x : Y1 = y : Z1 = z
+                    TriModule.Triangle_Nodecoord(entity.p2, x, y, z)
+                    x2 = x : Y2 = y : Z2 = z
+                    TriModule.Triangle_Nodecoord(entity.p3, x, y, z)
+                    x3 = x : y3 = y : Z3 = z
                     Acad_Draw.CreateEntities.MakeEntities.Draw3DFace(
                         New Autodesk.AutoCAD.Geometry.Point3d(x1, Y1, Z1),
                         New Autodesk.AutoCAD.Geometry.Point3d(x2, Y2, Z2),
