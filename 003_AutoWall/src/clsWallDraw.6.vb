@@ -633,6 +633,9 @@ Partial Public Class clsWallDraw
             Next k
         Catch ex As Autodesk.AutoCAD.Runtime.Exception
             MsgBox(ex.Message)
+        Catch ex As System.Exception
+            dLock.Dispose()
+            Throw
         End Try
 
 ending:

@@ -219,6 +219,9 @@ end_routine:
             EraseEntityFromLayerName("외곽")
         Catch ex As Autodesk.AutoCAD.Runtime.Exception
             MsgBox("그리드 포설에서 " & ex.Message.ToString)
+        Catch ex As System.Exception
+            dlk.Dispose()
+            Throw
         End Try
 end_routine:
         dlk.Dispose()
@@ -233,6 +236,7 @@ end_routine:
         Dim dlg As New frmAnchor
         dlg.ShowDialog()
         If dlg.DialogResult <> System.Windows.Forms.DialogResult.OK Then
+            dlg.Dispose()
             dlk.Dispose()
         Else
             ' Dialog values are in metres and become millimetres. GridType1 offsets the first
@@ -242,14 +246,15 @@ end_routine:
             Dim GridType2 As Double = Val(dlg.GridType2.Text) * 1000
             Dim GridType3 As Double = Val(dlg.GridType3.Text) * 1000
             Dim GridType4 As Double = Val(dlg.GridType4.Text) * 1000
+            Dim ANCHOR_LAY As String = dlg.TextBox4.Text
+            Dim ANCHOR_LAYERCOLOR As Integer = Val(dlg.TextBox3.Text)
+            Dim AchorDia As Double = Val(dlg.TextBox2.Text)
+            dlg.Dispose()
+            dlg = Nothing
             If GridType3 = 0 Or GridType4 = 0 Then
                 dlk.Dispose()
                 Exit Sub
             End If
-            Dim ANCHOR_LAY As String = dlg.TextBox4.Text
-            Dim ANCHOR_LAYERCOLOR As Integer = Val(dlg.TextBox3.Text)
-            Dim AchorDia As Double = Val(dlg.TextBox2.Text)
-            dlg = Nothing
 
             Try
                 Dim ed As Editor = Core.Application.DocumentManager.MdiActiveDocument.Editor
@@ -346,6 +351,10 @@ end_routine:
                 EraseEntityFromLayerName("외곽")
             Catch ex As Autodesk.AutoCAD.Runtime.Exception
                 MsgBox("앙카그리기에서 " & ex.Message.ToString)
+            Catch ex As System.Exception
+                dlk.Dispose()
+                pm.Stop()
+                Throw
             End Try
 
 end_routine:

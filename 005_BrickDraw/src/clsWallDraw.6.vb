@@ -308,7 +308,7 @@ Partial Public Class clsWallDraw
         Dim sx As Single : Dim sx1 As Single
         Dim cx As Single
         Dim nd As Single
-        If CBRW < 0 Then Exit Sub
+        If CBRW <= 0 Then Exit Sub
         ' nd is the right end of the top line; every cap below is clipped there.
         nd = TLine(TLine.Length - 1).x2
         For k = 0 To TLine.Length - 1
