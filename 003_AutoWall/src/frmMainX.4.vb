@@ -147,6 +147,7 @@ Partial Public Class frmMainX
             If row = -1 Then
                 Dim frm As New frmDefault
                 frm.ShowDialog()
+                frm.Dispose()
                 Dim deffile As String = AppDocX.Settings.getDefaultXml()
 
                 If view.GetText(0, 0) = "" Then Exit Sub
@@ -187,6 +188,7 @@ Partial Public Class frmMainX
                     Next
                     btnMSEC.Visible = True
                 End If
+                newDesign1.Dispose()
             ElseIf row < AutoWallXML.Designs.Count Then
                 If view.GetText(row, 0) = "" Then Exit Sub
 
@@ -202,6 +204,7 @@ Partial Public Class frmMainX
 
                     spWallHeight_Sheet1.SetText(row, 6, "설정값수정")
                 End If
+                newDesign1.Dispose()
 
 
             End If
@@ -250,9 +253,6 @@ Partial Public Class frmMainX
             If DesignCount = 0 Then
                 Exit Sub
             End If
-            frmMain.lbco.Visible = True
-            frmMain.PrBar1.Visible = True
-            frmMain.lbPercent.Visible = True
             Dim FullFileName As String
             Dim fileName As String
             Dim sdlg As New System.Windows.Forms.SaveFileDialog
@@ -272,6 +272,9 @@ Partial Public Class frmMainX
 
             Finally
             End Try
+            frmMain.lbco.Visible = True
+            frmMain.PrBar1.Visible = True
+            frmMain.lbPercent.Visible = True
             ' The last five characters are always dropped, whatever the extension, so
             ' "C:\W\wall.docx" becomes "C:\W\wall" and the first report is saved as "wall_1구간".
             fileName = FullFileName.Remove(FullFileName.Length - 5)
@@ -283,6 +286,9 @@ Partial Public Class frmMainX
                 ' Stops at the first design without internal results; reports for the designs
                 ' before it are already written.
                 If design.Result.Internal.Count = 0 Then
+                    frmMain.lbco.Visible = False
+                    frmMain.PrBar1.Visible = False
+                    frmMain.lbPercent.Visible = False
                     Exit Sub
                 End If
 
@@ -330,6 +336,7 @@ Partial Public Class frmMainX
     Private Sub btnAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAll.Click
         Dim frm As New frmDefault
         frm.ShowDialog()
+        frm.Dispose()
         Dim deffile As String = AppDocX.Settings.getDefaultXml()
 
         WallDrawing(1)
@@ -384,6 +391,7 @@ Partial Public Class frmMainX
         End If
 
 
+        frmMain.lbco.Visible = False
         frmMain.PrBar1.Visible = False
         frmMain.lbPercent.Visible = False
     End Sub
