@@ -344,10 +344,12 @@ Public Class clsDwgCut
                             ' A dimension is kept when it overlaps the stations. Extension points
                             ' outside are clamped to the station, and the dimension line is
                             ' re-centred on the new span at its original height.
-                            If Start_station < ent2.XLine2Point.X And ent2.XLine1Point.X < end_station Then
+                            If Start_station < Math.Max(ent2.XLine1Point.X, ent2.XLine2Point.X) And Math.Min(ent2.XLine1Point.X, ent2.XLine2Point.X) < end_station Then
                                 Dim ad As AlignedDimension = ent2.Clone
                                 If ent2.XLine1Point.X < Start_station Then ad.XLine1Point = New Point3d(Start_station, ent2.XLine1Point.Y, 0)
+                                If ent2.XLine1Point.X > end_station Then ad.XLine1Point = New Point3d(end_station, ent2.XLine1Point.Y, 0)
                                 If ent2.XLine2Point.X > end_station Then ad.XLine2Point = New Point3d(end_station, ent2.XLine2Point.Y, 0)
+                                If ent2.XLine2Point.X < Start_station Then ad.XLine2Point = New Point3d(Start_station, ent2.XLine2Point.Y, 0)
                                 ad.DimLinePoint = New Point3d((ad.XLine1Point.X + ad.XLine2Point.X) / 2, dimY.Y, 0)
                                 acBlkTbl.AppendEntity(ad)
                                 acTrans.AddNewlyCreatedDBObject(ad, True)
@@ -373,7 +375,8 @@ Public Class clsDwgCut
 
     ''' <summary>
     ''' Trims the segment sp-ep to the station range [st, et] and sets fg to 1 to keep it or 0 to
-    ''' drop it. The branches treat sp as the left end.
+    ''' drop it. A right-to-left segment is swapped for the tests and swapped back, so sp stays the
+    ''' line's start point.
     ''' </summary>
     Public Sub GetY(ByRef sp() As Double, ByRef ep() As Double, ByVal st As Double, ByVal et As Double, ByRef fg As Integer)
         ' Vertical lines are settled here first, so GetSt and GetEt never divide by a zero X
@@ -519,7 +522,7 @@ Public Class clsDwgCut
     End Sub
 
     Private Sub CopyMove(ByVal ids As ObjectIdCollection, ByVal disp As Vector3d)
-        Application.DocumentManager.MdiActiveDocument.LockDocument(DocumentLockMode.AutoWrite, Nothing, Nothing, True)
+        Dim DocumentLock As DocumentLock = Application.DocumentManager.MdiActiveDocument.LockDocument(DocumentLockMode.AutoWrite, Nothing, Nothing, True)
         Dim doc As Document = Application.DocumentManager.MdiActiveDocument
         Dim db As Database = doc.Database
         Using tr As Transaction = db.TransactionManager.StartTransaction
@@ -534,7 +537,7 @@ Public Class clsDwgCut
             Next
             tr.Commit()
         End Using
-        Application.DocumentManager.MdiActiveDocument.LockDocument().Dispose()
+        DocumentLock.Dispose()
     End Sub
 
     ''' <summary>
