@@ -8,7 +8,9 @@ Public Class AutoWallExcelCommands
 
     <CommandMethod("atwexcel")>
     Public Sub AutoWallExcel()
-        If New Dialog1().ShowDialog() <> DialogResult.OK Then Exit Sub
+        Using dlg As New Dialog1
+            If dlg.ShowDialog() <> DialogResult.OK Then Exit Sub
+        End Using
         Dim sdlg As New SaveFileDialog
         sdlg.Filter = "Excel (*.xls)|*.xls"
         sdlg.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments

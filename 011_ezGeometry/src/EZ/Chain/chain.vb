@@ -45,6 +45,7 @@ Public Class chain
 
             MsgBox("완료")
         End If
+        Dlg2.Dispose()
 
     End Sub
     Public Sub Do_XChainDirection()
