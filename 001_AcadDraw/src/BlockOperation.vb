@@ -227,12 +227,11 @@ Public Class BlockOperation
                                 .SetPropertiesFrom(AttrDef)
 
                                 .Visible = AttrDef.Visible
-                                ' Definition positions are block-local, so the insertion point is
-                                ' added to them. Example: a definition at (0,10,0) with insertion
-                                ' at (100,50,0) gives (100,60,0). Rotation and scale of the
-                                ' reference are not applied.
-                                Dim SomePoint As Point3d = AttrDef.Position
-                                SomePoint += BlkRef.Position.GetAsVector
+                                ' Definition positions are block-local, so the block transform is
+                                ' applied, base point included. Example: with the base point at the
+                                ' origin, a definition at (0,10,0) with insertion at (100,50,0)
+                                ' gives (100,60,0).
+                                Dim SomePoint As Point3d = AttrDef.Position.TransformBy(BlkRef.BlockTransform)
                                 .Position = SomePoint
                                 .Height = AttrDef.Height
                                 .Rotation = AttrDef.Rotation
