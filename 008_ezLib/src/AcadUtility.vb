@@ -299,7 +299,6 @@ Partial Public Module AcadUtility
             ' The commit runs in Finally, so it also runs after an error.
             t.Commit()
             t.Dispose()
-            tm.Dispose()
         End Try
         Return coll
     End Function
@@ -386,7 +385,6 @@ Partial Public Module AcadUtility
             ' cloned before it.
             curTran.Commit()
             curTran.Dispose()
-            curTm.Dispose()
             fromTran.Dispose()
             fromTm.Dispose()
             fromDb.Dispose()
@@ -442,7 +440,6 @@ Partial Public Module AcadUtility
         Finally
             curTran.Commit()
             curTran.Dispose()
-            curTm.Dispose()
             fromTran.Dispose()
             fromTm.Dispose()
             fromDb.Dispose()
@@ -499,7 +496,6 @@ Partial Public Module AcadUtility
         Finally
             curTran.Commit()
             curTran.Dispose()
-            curTm.Dispose()
             fromTran.Dispose()
             fromTm.Dispose()
             fromDb.Dispose()
@@ -553,7 +549,6 @@ Partial Public Module AcadUtility
         Finally
             curTran.Commit()
             curTran.Dispose()
-            curTm.Dispose()
             fromTran.Dispose()
             fromTm.Dispose()
             fromDb.Dispose()

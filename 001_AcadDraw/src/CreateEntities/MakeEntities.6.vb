@@ -335,7 +335,6 @@ Partial Public Class MakeEntities
             DrawDim = rDim.ObjectId
         End Using
         myT.Dispose()
-        tm.Dispose()
     End Function
     Shared Sub DrawHatch(selId As ObjectId, ByVal sHatchPatternType As String, ByVal PatternScale As Single, Optional ByVal color As Integer = 0, Optional la As String = "0")
         Dim db As Database = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
@@ -389,7 +388,6 @@ Partial Public Class MakeEntities
             End Try
         Finally
             myT.Dispose()
-            tm.Dispose()
         End Try
     End Sub
 End Class

@@ -65,7 +65,6 @@ Partial Public Class MakeEntities
                 acTrans.Commit()
                 acBlkTbl.Dispose()
                 acBlkTblRec.Dispose()
-                db.Dispose()
             Catch ex As System.Exception
                 ' Only the exact "eHatchTooDense" message gets the pattern-scale hint; every other
                 ' failure shows its raw message. In both cases nothing is committed.
@@ -177,8 +176,6 @@ Partial Public Class MakeEntities
                 myT.Abort()
             End Try
         End If
-        tm.Dispose()
-        db.Dispose()
     End Sub
 
     ''' <summary>
@@ -308,7 +305,6 @@ Partial Public Class MakeEntities
             acTrans.Abort()
         Finally
             acTrans.Dispose()
-            acTransMgr.Dispose()
         End Try
 
     End Sub
@@ -369,7 +365,6 @@ Partial Public Class MakeEntities
             acTrans.Abort()
         Finally
             acTrans.Dispose()
-            acTransMgr.Dispose()
         End Try
 
 
@@ -424,7 +419,6 @@ Partial Public Class MakeEntities
             acTrans.Abort()
         Finally
             acTrans.Dispose()
-            acTransMgr.Dispose()
         End Try
 
 
