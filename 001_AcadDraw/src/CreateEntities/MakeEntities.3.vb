@@ -177,7 +177,7 @@ Partial Public Class MakeEntities
 		Dim tmpDB As New Database(False, True)
 
 		tmpDB.ReadDwgFile(dwgName, FileShare.Read, True, Nothing)
-		Dim tr As Transaction = doc.TransactionManager.StartTransaction()
+		Using tr As Transaction = doc.TransactionManager.StartTransaction()
 		' The whole source drawing becomes a block definition called blockName in the active
 		' drawing. An empty result means the insert failed.
 		Dim inserted As ObjectId = db.Insert(blockName, tmpDB, True)
@@ -199,6 +199,7 @@ Partial Public Class MakeEntities
 			' Returns the id of the new reference.
 			Return id
 		End If
+		End Using
 	End Function
 
 	'Create Block Exist
@@ -252,12 +253,13 @@ Partial Public Class MakeEntities
 		' Insert only if the block doesn't already exist.
 
 		Dim db As Database = HostApplicationServices.WorkingDatabase
-		Dim tr As Transaction = db.TransactionManager.StartTransaction()
+		Using tr As Transaction = db.TransactionManager.StartTransaction()
 		Dim bt As BlockTable = DirectCast(tr.GetObject(db.BlockTableId, OpenMode.ForWrite), BlockTable)
 		If Not bt.Has(blockName) Then
 			ReturnID = db.Insert(blockName, temp, True)
 		End If
 		tr.Commit()  ' Done with transaction - commit it.
+		End Using
 
 		Return ReturnID
 	End Function

@@ -151,6 +151,7 @@ Partial Public Class MakeEntities
             ' Any failure here leaves hid Null, so no loop is attempted.
             myT.Abort()
         End Try
+        myT.Dispose()
         '
         ' If we have a valid hatch, let's associate a hatch boundary
         '
@@ -175,6 +176,7 @@ Partial Public Class MakeEntities
             Catch ex As System.Exception
                 myT.Abort()
             End Try
+            myT.Dispose()
         End If
     End Sub
 

@@ -375,6 +375,8 @@ Namespace CreateEntities
                 ' If any single layer throws, the whole transaction is aborted, so no layer
                 ' changes. The exception is swallowed without a message.
                 trans.Abort()
+            Finally
+                trans.Dispose()
             End Try
         End Sub
         ''' <summary>
@@ -399,6 +401,8 @@ Namespace CreateEntities
                 trans.Commit()
             Catch ex As System.Exception
                 trans.Abort()
+            Finally
+                trans.Dispose()
             End Try
         End Sub
         ''' <summary>
@@ -426,6 +430,8 @@ Namespace CreateEntities
                 trans.Commit()
             Catch ex As System.Exception
                 trans.Abort()
+            Finally
+                trans.Dispose()
             End Try
         End Sub
         ''' <summary>
@@ -456,6 +462,8 @@ Namespace CreateEntities
                 trans.Commit()
             Catch ex As System.Exception
                 trans.Abort()
+            Finally
+                trans.Dispose()
             End Try
         End Function
         ''' <summary>
