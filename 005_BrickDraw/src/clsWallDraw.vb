@@ -403,7 +403,8 @@ Partial Public Class clsWallDraw
                 Dim collect = RegionPro.RegionExplode(rgn)
                 Dim plcol As New DBObjectCollection()
                 For Each rgn2 As Region In collect
-                    plcol.Add(RegionPro.GetOutPolyline(rgn2))
+                    Dim opl = RegionPro.GetOutPolyline(rgn2)
+                    If opl IsNot Nothing Then plcol.Add(opl)
                 Next
                 acTrans.Commit()
 

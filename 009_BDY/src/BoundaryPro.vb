@@ -24,6 +24,7 @@ Public Class BoundaryPro
             MakeEntities.CreateNewLayer(sLayer, _iOutSideColor)
             For Each piece As Region In ezLib.RegionPro.RegionExplode(rgn)
                 Dim pl As Polyline = ezLib.RegionPro.GetOutPolyline(piece)
+                If pl Is Nothing Then Continue For
                 pl.Layer = sLayer
                 MakeEntities.AddEntity(pl)
             Next
