@@ -487,6 +487,7 @@ L0010:
             MakeEntities.DrawText(Tcen, xsc.ChainNo, TextHorizontalMode.TextCenter, TextVerticalMode.TextBottom, Ca, Tsiz, 1, "0")
         Next
         FAt_Object.Commit()
+        FAt_Object.Dispose()
     End Sub
 
 
@@ -686,6 +687,7 @@ L10:
         End If
 
         FAt_Object.Commit()
+        FAt_Object.Dispose()
         Sectionid = sectionids2
         getXChainIntersectPLine = pnt3
     End Function

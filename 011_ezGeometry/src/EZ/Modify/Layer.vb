@@ -48,7 +48,7 @@ Public Class Layer
         Dim db As Database = HostApplicationServices.WorkingDatabase
         Dim doc As Document = Application.DocumentManager.MdiActiveDocument
         Dim ed As Editor = doc.Editor
-        Dim tm As Transaction = db.TransactionManager.StartTransaction()
+        Using tm As Transaction = db.TransactionManager.StartTransaction()
 
         Dim PL As Polyline = CType(tm.GetObject(objid, OpenMode.ForRead), Polyline)
 
@@ -93,6 +93,7 @@ Public Class Layer
             End If
         End If
         tm.Commit()
+        End Using
 
         MsgBox("완료")
         Return 1
@@ -178,7 +179,7 @@ Public Class Layer
         Dim db As Database = HostApplicationServices.WorkingDatabase
         Dim doc As Document = Application.DocumentManager.MdiActiveDocument
         Dim ed As Editor = doc.Editor
-        Dim tm As Transaction = db.TransactionManager.StartTransaction()
+        Using tm As Transaction = db.TransactionManager.StartTransaction()
 
         CreateNewLayer(ChangeLayerName, 1)
         Utility.ZoomExtents()
@@ -212,6 +213,7 @@ Public Class Layer
             End If
         End If
         tm.Commit()
+        End Using
 
         Return 1
     End Function
@@ -227,7 +229,7 @@ Public Class Layer
         Dim db As Database = HostApplicationServices.WorkingDatabase
         Dim doc As Document = Application.DocumentManager.MdiActiveDocument
         Dim ed As Editor = doc.Editor
-        Dim tm As Transaction = db.TransactionManager.StartTransaction()
+        Using tm As Transaction = db.TransactionManager.StartTransaction()
 
         Dim PL As Polyline = CType(tm.GetObject(objid, OpenMode.ForRead), Polyline)
 
@@ -282,6 +284,7 @@ Public Class Layer
             tm.Abort()
             ed.WriteMessage(vbLf & ex.Message.ToString())
         End Try
+        End Using
         Return 1
     End Function
 
@@ -319,7 +322,7 @@ Public Class Layer
         Dim db As Database = HostApplicationServices.WorkingDatabase
         Dim doc As Document = Application.DocumentManager.MdiActiveDocument
         Dim ed As Editor = doc.Editor
-        Dim tm As Transaction = db.TransactionManager.StartTransaction()
+        Using tm As Transaction = db.TransactionManager.StartTransaction()
 
         Dim PL As Polyline = CType(tm.GetObject(PLid, OpenMode.ForWrite), Polyline)
 
@@ -356,6 +359,7 @@ Public Class Layer
             End If
         End If
         tm.Commit()
+        End Using
 
     End Function
 
@@ -498,7 +502,7 @@ Public Class Layer
         Dim db As Database = HostApplicationServices.WorkingDatabase
         Dim doc As Document = Application.DocumentManager.MdiActiveDocument
         Dim ed As Editor = doc.Editor
-        Dim tm As Transaction = db.TransactionManager.StartTransaction()
+        Using tm As Transaction = db.TransactionManager.StartTransaction()
 
         Dim filterType As String = "LWPOLYLINE,POLYLINE"
         Dim filterValue As TypedValue() = New TypedValue(1) {}
@@ -527,6 +531,7 @@ Public Class Layer
             End If
             tm.Commit()
         End If
+        End Using
 
 
     End Function
