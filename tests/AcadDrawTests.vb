@@ -163,6 +163,12 @@ Public Class AcadDrawTests
         Assert.Equal("ISO_A4_(210.00_x_297.00_MM)", layout("Layout1").CanonicalMediaName)
         Assert.Equal("DWG To PDF.pc3", layout("배치1").PlotConfigurationName)
         Assert.Equal("ISO_full_bleed_A3_(297.00_x_420.00_MM)", layout("배치1").CanonicalMediaName)
+        Assert.Equal(PlotRotation.Degrees000, layout("배치1").PlotRotation)
+        Assert.Equal(PlotRotation.Degrees090, layout("Layout1").PlotRotation)
+        ' A landscape page takes the same sheet turned.
+        StandIn.Host.Run("SetClosestMediaNameCmd", "2", "420", "297")
+        Assert.Equal("ISO_full_bleed_A3_(297.00_x_420.00_MM)", layout("배치1").CanonicalMediaName)
+        Assert.Equal(PlotRotation.Degrees090, layout("배치1").PlotRotation)
     End Sub
 
     <Fact>
@@ -192,6 +198,7 @@ Public Class AcadDrawTests
             Dim layer As LayerTableRecord = tr.GetObject(DirectCast(tr.GetObject(db.LayerTableId, OpenMode.ForRead), LayerTable)("dim"), OpenMode.ForRead)
             Assert.False(layer.IsOff)
             Assert.Equal(2, layer.Color.ColorIndex)
+            Assert.Equal(Autodesk.AutoCAD.Colors.ColorMethod.ByAci, layer.Color.ColorMethod)
         End Using
     End Sub
 

@@ -109,4 +109,20 @@ Public Class DwgCuttingTests
             Assert.Equal(expected.OrderBy(Function(d) d), sheets(k).OrderBy(Function(d) d))
         Next
     End Sub
+
+    <Fact>
+    Public Sub C2_ReversedLinesAndDimensionsAndLongBricksTrimmedOnBothSides()
+        DrawProfile()
+        MakeEntities.DrawLine(30000, 6000, 0, 3000, 1, "cen")
+        MakeEntities.DrawAlignedDim(12000, 0, 8000, 0, 10000, -1000, "DIM")
+        MakeEntities.DrawPLine(New Point2dCollection From {New Point2d(5000, 1500), New Point2d(5000, 2000), New Point2d(25000, 2000), New Point2d(25000, 1500), New Point2d(5000, 1500)}, "블럭", 0, True)
+        Dim sheets = Cut({0, 0, 10000, 20000, 30000})
+        For k = 0 To 2
+            Dim s = k * 10000, e = s + 10000
+            Assert.Contains($"L cen {e},{3000 + e / 10} {s},{3000 + s / 10}", sheets(k))
+            Assert.Contains($"P 블럭 {Math.Max(5000, s)},1500 {Math.Min(25000, e)},2000", sheets(k))
+        Next
+        Assert.Contains("D 10000,0 8000,0 9000,-1000", sheets(0))
+        Assert.Contains("D 12000,0 10000,0 11000,-1000", sheets(1))
+    End Sub
 End Class

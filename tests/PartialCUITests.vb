@@ -17,6 +17,7 @@ Public Class PartialCUITests
         StandIn.Host.Run()
         Assert.True(Listed(), StandIn.Host.Output.ToString())
         Assert.Equal(1S, Application.GetSystemVariable("FILEDIA"))
+        Assert.Equal(1S, Application.GetSystemVariable("CMDECHO"))
 
         ' A second start sees the menu listed and queues nothing.
         Dim second As New PartialCUI.AdskMyTimerClass()
@@ -27,5 +28,6 @@ Public Class PartialCUITests
         StandIn.Host.Run("atwcui")
         Assert.True(Listed())
         Assert.Equal(1, StandIn.Host.MainMenu().PartialCuiFiles.Count)
+        Assert.Equal(1S, Application.GetSystemVariable("CMDECHO"))
     End Sub
 End Class

@@ -219,6 +219,15 @@ Public Class ezGeometryTests
             Assert.Equal("_EZAUTOELE", l.XData.AsArray()(0).Value)
         Next
         Assert.Equal({11.0, 12, 13, 14, 16, 17, 18, 19}, subs.Select(Function(l) Math.Round(l.StartPoint.Z)).Distinct().OrderBy(Function(z) z))
+        ' A drawing scale of 5 draws the same lines at every level.
+        Using boxes As New DialogAnswer(Answer(Sub(f)
+                                                   TinDialog(f)
+                                                   Ctl(Of TextBox)(f, "txtBox8").Text = "5"
+                                               End Sub))
+            StandIn.Host.Run("EZ_CONTOUR", "CMAIN5", "CSUB5")
+        End Using
+        Dim PerLevel = Function(ls As IEnumerable(Of Line)) ls.GroupBy(Function(l) Math.Round(l.StartPoint.Z)).OrderBy(Function(g) g.Key).Select(Function(g) g.Key & ":" & g.Count())
+        Assert.Equal(PerLevel(main.Concat(subs)), PerLevel(Ents(Of Line)("CMAIN5").Concat(Ents(Of Line)("CSUB5"))))
     End Sub
 
     <Fact>
@@ -279,6 +288,12 @@ Public Class ezGeometryTests
         For i = 0 To 2
             Assert.True(off.GetPointAtParameter(i).DistanceTo(expected(i)) < 0.000001, off.GetPointAtParameter(i).ToString())
         Next
+        ' A line drawn toward -X goes to the picked side too.
+        Add(New Polyline3d(Poly3dType.SimplePoly, New Point3dCollection({P(100, -50, 0), P(0, -50, 2)}), False), "P3")
+        StandIn.Host.Run("EZ_3DPLOFFSET", "50,-50", "50,-40", "10", "5")
+        off = Ents(Of Polyline3d)().Last()
+        Assert.True(off.StartPoint.DistanceTo(P(100, -40, 5)) < 0.000001, off.StartPoint.ToString())
+        Assert.True(off.EndPoint.DistanceTo(P(0, -40, 7)) < 0.000001, off.EndPoint.ToString())
     End Sub
 
     <Fact>
