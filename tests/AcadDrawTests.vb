@@ -58,7 +58,7 @@ Public Class AcadDrawTests
         Assert.Equal(2, regions.Count)
         Assert.Equal(200, regions.Min(Function(r) r.Area), 6)
         Assert.Contains("2", StandIn.Host.Output.ToString().Split(ChrW(10)).Last())
-        ' The hatch takes the pattern the command names (survey S1).
+        ' The hatch takes the pattern the command names.
         MakeEntities.AddEntity(MakeEntities.MakeRectangle(1100, 0, 1110, 10))
         Dim hatch = Added("AddHatch", "W 1090,-5 1120,15").Cast(Of Hatch)().Single()
         Assert.Equal("SOLID", hatch.PatternName)
