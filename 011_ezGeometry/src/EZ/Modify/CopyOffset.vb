@@ -10,7 +10,7 @@ Namespace EZ.Modify
 Public Class CopyOffset
 
     Public Sub Polyline3dOffset()
-        Dim Slength, Alpha As Double
+        Dim SegmentAngle, Alpha As Double
         Dim nPoint As Point3d
         Dim Handteller As Transaction
         Dim db As Database = HostApplicationServices.WorkingDatabase
@@ -74,10 +74,10 @@ Public Class CopyOffset
 
                 If ln <> oEndParam Then
                     nPoint = oCurve.GetPointAtParameter(ln + 1)
-                    Slength = Math.Atan2(nPoint.Y - oBasePoint.Y, nPoint.X - oBasePoint.X)
+                    SegmentAngle = Math.Atan2(nPoint.Y - oBasePoint.Y, nPoint.X - oBasePoint.X)
                 ElseIf ln = oEndParam Then
                     nPoint = oCurve.GetPointAtParameter(ln - 1)
-                    Slength = V(oBasePoint, nPoint)
+                    SegmentAngle = V(oBasePoint, nPoint)
                 End If
                 Dim PPt, PPn As Point3d
                 ' Get direction for offset by calculate the orientation of bule curve to value Pos
@@ -89,9 +89,9 @@ Public Class CopyOffset
                     If Pos = -1 Then
                         ' 2 * Atan(1) is pi/2, so Alpha is the segment angle turned a quarter turn
                         ' toward the picked point.
-                        Alpha = Slength - 2 * Math.Atan(1)
+                        Alpha = SegmentAngle - 2 * Math.Atan(1)
                     ElseIf Pos = 1 Then
-                        Alpha = Slength + 2 * Math.Atan(1)
+                        Alpha = SegmentAngle + 2 * Math.Atan(1)
                     End If
                 End If
 
