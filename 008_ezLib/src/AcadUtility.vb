@@ -1390,29 +1390,19 @@ Partial Public Module AcadUtility
                         End If
                     End If
                 Next
-            Else
-                If PointinSide.IsInsideCurve(Bdy, CurveMidPoint(cut)) Then
-                    inside.Add(cut)
-                Else
-                    outside.Add(cut)
-                End If
                 pts.Dispose()
-                Return 0
+                ' 1 means cut was split; 0 means cut was classified whole and added as the same
+                ' object.
+                Return 1
             End If
-            pts.Dispose()
-            ' 1 means cut was split; 0 means cut was classified whole and added as the same
-            ' object.
-            Return 1
-        Else
-            If PointinSide.IsInsideCurve(Bdy, CurveMidPoint(cut)) Then
-                inside.Add(cut)
-            Else
-                outside.Add(cut)
-            End If
-            pts.Dispose()
-            Return 0
-
         End If
+        If PointinSide.IsInsideCurve(Bdy, CurveMidPoint(cut)) Then
+            inside.Add(cut)
+        Else
+            outside.Add(cut)
+        End If
+        pts.Dispose()
+        Return 0
 
     End Function
 
