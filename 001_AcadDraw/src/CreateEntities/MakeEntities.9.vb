@@ -187,24 +187,18 @@ Partial Public Class MakeEntities
     Public Shared Function GetEntityObjectIdChangeColor(ByVal Id As ObjectId, ByVal co As Integer) As Entity
         Dim ent As Entity
         Dim en As DBObject
-        Dim tr As Transaction = Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction
-        ' A bad Id raises to the caller without a message, after the transaction is disposed.
-        Try
+        Using tr As Transaction = Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction
+            ' A bad Id raises to the caller without a message, after the transaction is disposed.
             en = tr.GetObject(Id, OpenMode.ForWrite)
-        Catch
-            tr.Dispose()
-            Throw
-        End Try
-        Try
-            ent = CType(en, Entity)
-            ent.ColorIndex = co
-            tr.Commit()
-        Catch ex As System.Exception
-            MsgBox(ex.Message)
-            tr.Abort()
-        Finally
-            tr.Dispose()
-        End Try
+            Try
+                ent = CType(en, Entity)
+                ent.ColorIndex = co
+                tr.Commit()
+            Catch ex As System.Exception
+                MsgBox(ex.Message)
+                tr.Abort()
+            End Try
+        End Using
         Return TryCast(en, Entity)
     End Function
 
@@ -212,29 +206,23 @@ Partial Public Class MakeEntities
         Dim ent As Entity
         Dim en As DBObject
         Dim res As Polyline = Nothing
-        Dim tr As Transaction = Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction
-        Try
+        Using tr As Transaction = Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction
             en = tr.GetObject(Id, OpenMode.ForWrite)
-        Catch
-            tr.Dispose()
-            Throw
-        End Try
-        Try
-            ' A non-Polyline object makes this cast throw, and Nothing is returned.
-            res = CType(en, Polyline)
-            ' An already closed polyline is left as it is; closing adds the segment from the last
-            ' vertex back to the first.
-            If res.Closed = False Then
-                res.Closed = True
-            End If
-            tr.Commit()
+            Try
+                ' A non-Polyline object makes this cast throw, and Nothing is returned.
+                res = CType(en, Polyline)
+                ' An already closed polyline is left as it is; closing adds the segment from the last
+                ' vertex back to the first.
+                If res.Closed = False Then
+                    res.Closed = True
+                End If
+                tr.Commit()
 
-        Catch ex As System.Exception
-            MsgBox(ex.Message)
-            tr.Abort()
-        Finally
-            tr.Dispose()
-        End Try
+            Catch ex As System.Exception
+                MsgBox(ex.Message)
+                tr.Abort()
+            End Try
+        End Using
         Return res
     End Function
 
