@@ -35,10 +35,20 @@ Class clsTree
 
     End Sub
 
+    ''' <summary>Reads the coordinates of the three nodes into x1..Z3.</summary>
+    Private Sub ReadCorners(ByVal a As Integer, ByVal b As Integer, ByVal c As Integer)
+        Dim x, y, z As Double
+        TriModule.Triangle_Nodecoord(a, x, y, z)
+        x1 = x : Y1 = y : Z1 = z
+        TriModule.Triangle_Nodecoord(b, x, y, z)
+        x2 = x : Y2 = y : Z2 = z
+        TriModule.Triangle_Nodecoord(c, x, y, z)
+        x3 = x : y3 = y : Z3 = z
+    End Sub
+
     Private Function DivideRun(ByVal entity As clsEntity) As clsEntity
         Dim c1, c2, c3, n1, n2, n3 As Long
         Dim k, m As Integer
-        Dim x, y, z As Double
         Dim LineAdd As Edges
         Dim n As Object
         Dim attr1, attr2, attr3 As Integer
@@ -64,12 +74,7 @@ Class clsTree
 
             ' Coordinates are read from the fields, not from entity, so they belong to the
             ' triangle just entered.
-            TriModule.Triangle_Nodecoord(p1, x, y, z)
-            x1 = x : Y1 = y : Z1 = z
-            TriModule.Triangle_Nodecoord(p2, x, y, z)
-            x2 = x : Y2 = y : Z2 = z
-            TriModule.Triangle_Nodecoord(p3, x, y, z)
-            x3 = x : y3 = y : Z3 = z
+            ReadCorners(p1, p2, p3)
 
             ' Heights must match exactly; any difference stops the walk here.
             If Z1 = Z2 AndAlso Z2 = Z3 AndAlso Z3 = Z1 Then
@@ -129,12 +134,7 @@ Class clsTree
                     If entity.t0 = c3 Then LineAdd.node2 = n2
 
                     LineAdds.Add(LineAdd)
-                    TriModule.Triangle_Nodecoord(entity.p1, x, y, z)
-                    x1 = x : Y1 = y : Z1 = z
-                    TriModule.Triangle_Nodecoord(entity.p2, x, y, z)
-                    x2 = x : Y2 = y : Z2 = z
-                    TriModule.Triangle_Nodecoord(entity.p3, x, y, z)
-                    x3 = x : y3 = y : Z3 = z
+                    ReadCorners(entity.p1, entity.p2, entity.p3)
                     Acad_Draw.CreateEntities.MakeEntities.Draw3DFace(
                           New Autodesk.AutoCAD.Geometry.Point3d(x1, Y1, Z1),
                                                 New Autodesk.AutoCAD.Geometry.Point3d(x2, Y2, Z2),
@@ -162,12 +162,7 @@ Class clsTree
                     If entity.t0 = c3 Then LineAdd.node2 = n2
 
                     LineAdds.Add(LineAdd)
-                    TriModule.Triangle_Nodecoord(entity.p1, x, y, z)
-                    x1 = x : Y1 = y : Z1 = z
-                    TriModule.Triangle_Nodecoord(entity.p2, x, y, z)
-                    x2 = x : Y2 = y : Z2 = z
-                    TriModule.Triangle_Nodecoord(entity.p3, x, y, z)
-                    x3 = x : y3 = y : Z3 = z
+                    ReadCorners(entity.p1, entity.p2, entity.p3)
                     Acad_Draw.CreateEntities.MakeEntities.Draw3DFace(
                         New Autodesk.AutoCAD.Geometry.Point3d(x1, Y1, Z1),
                         New Autodesk.AutoCAD.Geometry.Point3d(x2, Y2, Z2),
