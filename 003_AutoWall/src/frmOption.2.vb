@@ -11,6 +11,8 @@ Partial Public Class frmOption
     Public WithEvents Label41 As System.Windows.Forms.Label
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        ' Every box is checked before anything is stored in the shared settings. Val returns 0
+        ' for empty or non-numeric text, so a blank or non-numeric box fails these checks.
         If Val(txtB.Text) = 0 Or Val(txtA.Text) = 0 Or Val(txtC.Text) = 0 Then
             MsgBox("블럭사이즈를 입력하세요")
             Exit Sub
@@ -21,6 +23,7 @@ Partial Public Class frmOption
             Exit Sub
         End If
 
+        ' Focus always goes to the title size box, whichever font size is zero.
         If Val(txtTitleFontSize.Text) = 0 Or Val(txtGridFontSize.Text) = 0 Or Val(txtTableSize.Text) = 0 Or Val(txtTableDim.Text) = 0 Or Val(txtDimSize.Text) = 0 Or Val(txtScaleBar.Text) = 0 Then
             MsgBox("폰트치수를 입력하세요")
             txtTitleFontSize.Focus()
@@ -48,19 +51,6 @@ Partial Public Class frmOption
         oCBRW = Val(txtAC.Text)
         oCBRH = Val(txtBc.Text)
         oCBRL = Val(txtCc.Text)
-
-        ' Val returns 0 for empty or non-numeric text, so a blank or non-numeric box fails this
-        ' check. The same check runs on the text boxes at the start of this handler, before
-        ' anything is stored in the shared settings.
-        If oBRH = 0 Or oBRW = 0 Or oBRL = 0 Then
-            MsgBox("블럭사이즈를 입력하세요")
-            Exit Sub
-        End If
-
-        If oCBRH = 0 Or oCBRW = 0 Or oCBRL = 0 Then
-            MsgBox("마감사이즈를 입력하세요")
-            Exit Sub
-        End If
 
         ' The codes 0 for brick, 1 for panel and 2 for bag match the reverse mapping in the
         ' constructor. Any other stored value is shown as bag.
@@ -105,13 +95,6 @@ Partial Public Class frmOption
         DimSize = Val(txtDimSize.Text)
         ScaleBarSize = Val(txtScaleBar.Text)
 
-        ' Focus always goes to the title size box, whichever font size is zero.
-        If TitleSize = 0 Or GridSize = 0 Or TableSize = 0 Or TableDimSize = 0 Or DimSize = 0 Or ScaleBarSize = 0 Then
-            MsgBox("폰트치수를 입력하세요")
-            txtTitleFontSize.Focus()
-            Exit Sub
-        End If
-
         fgDrawBrick = chkNonBlock.Checked
         fgCAP = chkCap.Checked
         bAlignFlag = chkAlign.Checked
@@ -148,20 +131,7 @@ Partial Public Class frmOption
         DimSize2 = Val(txtDimSize2.Text)
 
         dBackSoil = Val(txtBackSoil.Text)
-        ' The back soil value and the stone thickness below must be non-zero. They are also
-        ' checked at the start of this handler, before anything is stored.
-        If dBackSoil = 0 Then
-            MsgBox("배면토을 입력하세요")
-            txtBackSoil.Focus()
-            Exit Sub
-        End If
-
         dStone = Val(txtStone.Text)
-        If dStone = 0 Then
-            MsgBox("잡석두께을 입력하세요")
-            txtStone.Focus()
-            Exit Sub
-        End If
 
         ' Grid product names use slots 1 to 6. Slot 0 is not written here.
         GridProName(1) = GridType1.Text
