@@ -31,7 +31,7 @@ Public Class AcadDrawTests
     <Fact>
     Public Sub A1_DrawingSamplesAddTheirEntities()
         Dim circles = Added("AddCircle").Cast(Of Circle)().ToList()
-        Assert.Equal({20.0, 60.0, 40.0}, circles.Select(Function(c) Math.Round(c.Radius, 6)))
+        Assert.Equal({20.0, 30.0, 40.0}, circles.Select(Function(c) Math.Round(c.Radius, 6)))
         Assert.All(circles, Sub(c) Assert.Equal(New Point3d(100, 100, 0), c.Center))
         Assert.Equal(4, Added("AddArc").OfType(Of Arc)().Count())
         Dim plines = Added("AddPolyline")
@@ -98,8 +98,12 @@ Public Class AcadDrawTests
 
     <Fact>
     Public Sub A6_SolidCommandsAddSolids()
-        Assert.Single(Added("AddBox").OfType(Of Solid3d)())
+        ' The box is moved to (100,100,100), and the cylinder's top is as wide as its base.
+        Dim box = Added("AddBox").OfType(Of Solid3d)().Single()
+        Assert.Equal(New Point3d(80, 75, 85), box.GeometricExtents.MinPoint)
         Assert.Single(Added("AddCylinder").OfType(Of Solid3d)())
+        StandIn.Host.Run("LISTALL")
+        Assert.Contains("top radius 10", StandIn.Host.Output.ToString().Split(ChrW(10)).Last(Function(l) l.Contains("frustum")))
         Dim spire = Added("AddSpire")
         Assert.Single(spire.OfType(Of Region)())
         Assert.Single(spire.OfType(Of Solid3d)())
@@ -218,10 +222,10 @@ Public Class AcadDrawTests
         Assert.False(MakeEntities.BlockDBInsert(file, "pin").IsNull)
         MakeEntities.CreateNewLayer("BLK", 1)
         MakeEntities.BlockExistInsert("pin", 10, 20, 0, 0, "BLK")
-        MakeEntities.BlockInsertFromFile(file, "table", New Point3d(50, 0, 0), 0, "0")
+        MakeEntities.BlockInsertFromFile(file, "table", New Point3d(50, 0, 0), 0, "BLK")
         Dim refs = Ents().Skip(before).Cast(Of BlockReference)().ToList()
         Assert.Equal({"pin", "table"}, refs.Select(Function(r) r.Name))
-        Assert.Equal("BLK", refs(0).Layer)
+        Assert.Equal({"BLK", "BLK"}, refs.Select(Function(r) r.Layer))
         Assert.Equal(New Point3d(10, 20, 0), refs(0).Position)
         Assert.Equal(53, refs(1).GeometricExtents.MaxPoint.X, 6)
     End Sub

@@ -216,7 +216,7 @@ Public Class Create3dSolid
         Dim box As New Solid3d()
         box.CreateBox(40, 50, 30)
         Dim vec As New Vector3d(100, 100, 100)
-        Dim mat As Matrix3d = Matrix3d.PlaneToWorld(vec)
+        Dim mat As Matrix3d = Matrix3d.Displacement(vec)
         box.TransformBy(mat)
         CreateEnt.PostToModelSpace(box)
     End Sub
@@ -224,7 +224,7 @@ Public Class Create3dSolid
     <CommandMethod("AddCylinder")>
     Public Sub AddCylinder()
         Dim cy As New Solid3d()
-        cy.CreateFrustum(30, 10, 10, 0)
+        cy.CreateFrustum(30, 10, 10, 10)
         CreateEnt.PostToModelSpace(cy)
     End Sub
 
@@ -295,7 +295,7 @@ Public Class Create3dSolid
         Dim cycle As New Solid3d()
         cycle.CreateBox(40, 50, 30)
         Dim boxvec As New Vector3d(20, 25, 15)
-        Dim boxmat As Matrix3d = Matrix3d.PlaneToWorld(boxvec)
+        Dim boxmat As Matrix3d = Matrix3d.Displacement(boxvec)
         box.TransformBy(boxmat)
         Dim boxid As ObjectId = CreateEnt.PostToModelSpace(box)
         Dim cycleid As ObjectId = CreateEnt.PostToModelSpace(cycle)

@@ -67,7 +67,7 @@ Public Class CreateEnt
         Dim ptCenter2d As Point2d = Calculation.MiddlePoint(pt1, pt2)
         Dim ptCenter3d As Point3d = Calculation.Pt2dTo3d(ptCenter2d)
 
-        Dim radius As Double = pt1.GetDistanceTo(pt2)
+        Dim radius As Double = pt1.GetDistanceTo(pt2) / 2
 
         Return CreateCircle(ptCenter3d, radius)
     End Function
@@ -333,9 +333,8 @@ Public Class CreateEnt
 
     ''' <summary>
     ''' Only ids whose entities are Curves are used and the rest are skipped. If opening one id
-    ''' throws, the regions are built from the curves gathered before it. The outer transaction
-    ''' is only read from and is never committed; each region is posted through a nested
-    ''' transaction.
+    ''' throws, the regions are built from the curves gathered before it. Each region is posted
+    ''' through a nested transaction, which the outer one's commit keeps.
     ''' </summary>
     Public Shared Function CreateRegion(ByRef curveIds As ObjectIdCollection) As ObjectIdCollection
         Dim ids As New ObjectIdCollection
@@ -377,6 +376,7 @@ Public Class CreateEnt
 
                 regions.Clear()
             End If
+            trans.Commit()
         End Using
 
         Return ids
