@@ -174,7 +174,7 @@ Partial Public Class MakeEntities
 
 		' The source drawing is read into a separate database with no document, so the active
 		' drawing is untouched until Insert.
-		Dim tmpDB As New Database(False, True)
+		Using tmpDB As New Database(False, True)
 
 		tmpDB.ReadDwgFile(dwgName, FileShare.Read, True, Nothing)
 		Using tr As Transaction = doc.TransactionManager.StartTransaction()
@@ -189,16 +189,17 @@ Partial Public Class MakeEntities
 			Dim curSpace As BlockTableRecord = DirectCast(tr.GetObject(db.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord)
 
 			Dim blkRef As BlockReference = New BlockReference(insPt, inserted)
+			blkRef.SetDatabaseDefaults()
 			blkRef.ScaleFactors = s3d
 			blkRef.Rotation = rot
 			blkRef.Layer = la
 			Dim id As ObjectId = curSpace.AppendEntity(blkRef)
-			blkRef.SetDatabaseDefaults()
 			tr.AddNewlyCreatedDBObject(blkRef, True)
 			tr.Commit()
 			' Returns the id of the new reference.
 			Return id
 		End If
+		End Using
 		End Using
 	End Function
 

@@ -196,7 +196,9 @@ Partial Public Class MakeEntities
             ' Associative stays False because the hatch has no database id yet when the loop is
             ' appended.
             .Associative = False
-            .PlotStyleName = "SOLID"
+            .Layer = la
+            .ColorIndex = co
+            .SetHatchPattern(HatchPatternType.PreDefined, "SOLID")
             .AppendLoop(HatchLoopTypes.External, ids)
             .EvaluateHatch(True)
         End With
@@ -230,7 +232,9 @@ Partial Public Class MakeEntities
             .Normal = Vector3d.ZAxis
             .Elevation = 0
             .Associative = False
-            .PlotStyleName = "SOLID"
+            .Layer = la
+            .ColorIndex = co
+            .SetHatchPattern(HatchPatternType.PreDefined, "SOLID")
             .AppendLoop(HatchLoopTypes.External, ids)
             .EvaluateHatch(True)
         End With
