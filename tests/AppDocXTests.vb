@@ -140,6 +140,21 @@ Public Class AppDocXTests
     End Sub
 
     <Fact>
+    Public Sub D1_FaciaRowsInsertedOrDeletedTakeTheirConnectionInputs()
+        Using closer As New DialogAnswer, f = OpenForm(Design.LoadFromFile(Path.Combine(DataDir, "기본값지오그리드.xml")))
+            Dim fa = f.cntrl_Facia
+            f.TabControl1.SelectedIndex = 4
+            fa.cntrlConnect(1).spCRu_Sheet1.SetValue(1, 1, 0.7)
+            AutoWallTests.ClickCell(fa.spGrid, 1, 0, MouseButtons.Right)
+            fa.삽입ToolStripMenuItem.PerformClick()
+            Assert.Equal("0.7", fa.cntrlConnect(2).spCRu_Sheet1.GetText(1, 1))
+            AutoWallTests.ClickCell(fa.spGrid, 0, 0, MouseButtons.Right)
+            fa.삭제ToolStripMenuItem.PerformClick()
+            Assert.Equal("0.7", fa.cntrlConnect(1).spCRu_Sheet1.GetText(1, 1))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub D1_AutoDesignFillsResultTab_D3_ReRunStaticAndApply()
         Using closer As New DialogAnswer
             Dim f = OpenForm(Design.LoadFromFile(Path.Combine(DataDir, "기본값지오그리드.xml")))

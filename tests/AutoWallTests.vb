@@ -29,7 +29,7 @@ Public Class AutoWallTests
         Return Module1.frmMain
     End Function
 
-    Private Shared Function Grid(sp As FpSpread) As DataGridView
+    Friend Shared Function Grid(sp As FpSpread) As DataGridView
         Return DirectCast(sp.Controls(0), DataGridView)
     End Function
 
@@ -43,7 +43,7 @@ Public Class AutoWallTests
     End Sub
 
     ''' <summary>Clicks a cell (row -1: its column's header) as the mouse does: down, up and click at its middle.</summary>
-    Private Shared Sub ClickCell(sp As FpSpread, row As Integer, col As Integer, button As MouseButtons)
+    Friend Shared Sub ClickCell(sp As FpSpread, row As Integer, col As Integer, button As MouseButtons)
         Dim g = Grid(sp), r = g.GetCellDisplayRectangle(col, row, False)
         For Each m In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
             GetType(DataGridView).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New MouseEventArgs(button, 1, r.X + r.Width \ 2, r.Y + r.Height \ 2, 0)})
