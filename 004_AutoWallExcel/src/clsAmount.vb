@@ -468,6 +468,7 @@ Partial Public Class clsAmount
 
         row = row + 3
         XL.inputText(col, row - 1, 1, "3.잔    토", True, Excel.XlHAlign.xlHAlignLeft)
+        rowL = SLS.Count + 7
         For i = 1 To SLS.Count
             If i = 1 Then
                 XL.InputJantoHeadText(col, row)
