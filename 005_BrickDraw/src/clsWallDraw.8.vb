@@ -89,9 +89,7 @@ Partial Public Class clsWallDraw
         Select Case PanelType
             Case 1
                 x1 = x1 + PanelB
-                If Cut = emCutSlope.LEVEL Then
-                    y1 = y1 + AddY
-                ElseIf Cut = emCutSlope.LEFT2 Then
+                If Cut = emCutSlope.LEFT2 Then
                     y1 = y1 + PanelA / 2
                 ElseIf Cut = emCutSlope.RIGHT2 Then
                     y1 = y1 - PanelA / 2
@@ -140,6 +138,8 @@ Partial Public Class clsWallDraw
             Case 1
                 If Cut = emCutSlope.LEVEL Then
                     y1 = y1 - PanelA - AddY
+                ElseIf Cut = emCutSlope.LEFT2 Then
+                    y1 = y1 - PanelA
                 ElseIf Cut = emCutSlope.RIGHT2 Then
                     y1 = y1 - PanelA / 2 - AddY
                 End If
@@ -257,8 +257,10 @@ Partial Public Class clsWallDraw
         ' The outline is drawn LEVEL with no extra height before it is cut.
         Dim pl As Polyline = PanelLines(x1, y1, emCutSlope.LEVEL, 0)
         Dim pl1 As Polyline = PanelDivid(pl, x1, y1, d, CUT)
-        pl1.Layer = FaciaLayer
-        AddEntity(pl1)
+        If pl1 IsNot Nothing Then
+            pl1.Layer = FaciaLayer
+            AddEntity(pl1)
+        End If
         pl.Dispose()
         Return re
     End Function
