@@ -799,7 +799,7 @@ Module Module1
 
         Return newArc
     End Function
-    Public Sub get_Arc_Point(a1 As Integer, ByRef dist As Integer, ByRef p3 As struct.P3)
+    Public Sub get_Arc_Point(a1 As Integer, ByRef dist As Double, ByRef p3 As struct.P3)
 
         Dim newArc As New struct.str_Arc
         New_Arc(newArc)
