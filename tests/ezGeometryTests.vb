@@ -165,6 +165,13 @@ Public Class ezGeometryTests
         Dim prefix = Core.Application.GetSystemVariable("DWGPREFIX")
         Core.Application.SetSystemVariable("DWGPREFIX", dir & Path.DirectorySeparatorChar)
         Try
+            ' With no layer chosen there is nothing to build: the command ends without an error.
+            Dim shown = StandIn.Host.Output.Length
+            Using boxes As New DialogAnswer(Answer(Sub(f) Ctl(Of ComboBox)(f, "ComboBox1").Text = ""))
+                StandIn.Host.Run("EZ_TIN")
+                Assert.Empty(boxes.Texts)
+            End Using
+            Assert.DoesNotContain("failed", StandIn.Host.Output.ToString(shown, StandIn.Host.Output.Length - shown))
             Using boxes As New DialogAnswer(Answer(AddressOf TinDialog))
                 StandIn.Host.Run("EZ_TIN")
                 Assert.Contains("완료", boxes.Texts)

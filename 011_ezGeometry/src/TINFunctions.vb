@@ -37,11 +37,12 @@ Public Module TINFunctions
                 If sLayerset.Contains(Tri_DLG.ComboBox5.Text) = False Then sLayerset.Add(Tri_DLG.ComboBox5.Text)
             End If
             ' Each name gets a leading comma, and the first comma is removed below. For example,
-            ' "A" and "B" give ",A,B", then "A,B". If every box is empty, sLayerName stays Nothing
-            ' and Remove throws.
+            ' "A" and "B" give ",A,B", then "A,B". If every box is empty, there is nothing to
+            ' build and the command ends.
             For Each val_1 As String In sLayerset
                 sLayerName = sLayerName & ","c & val_1
             Next
+            If sLayerset.Count = 0 Then Exit Sub
             TinMake.sLayerName = sLayerName.Remove(0, 1)
             ' Val reads the leading number and returns 0 for text that does not start with one,
             ' rather than throwing.

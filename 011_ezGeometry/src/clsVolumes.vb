@@ -12,7 +12,7 @@ Public Class clsVolumes
     ''' 횡단면적+시단면적+종단면적+종단거리+토량
     ''' </summary>
     Public Shared Sub XsecAr(ByVal GEOID() As ObjectId, ByVal LeftX As Double, ByVal RightX As Double, ByVal vsc As Double, ByVal hsc As Double, ByRef EarthVol() As Double)
-        Core.Application.DocumentManager.MdiActiveDocument.LockDocument(DocumentLockMode.AutoWrite, Nothing, Nothing, True)
+        Dim docLock As DocumentLock = Core.Application.DocumentManager.MdiActiveDocument.LockDocument(DocumentLockMode.AutoWrite, Nothing, Nothing, True)
         '---------------------------------------------------------------------------
         Dim db As Database = HostApplicationServices.WorkingDatabase
         Dim doc1 As Document = Core.Application.DocumentManager.MdiActiveDocument
@@ -219,7 +219,7 @@ Public Class clsVolumes
             MsgBox("면적계산에서 " & ex.Message.ToString)
         Finally
             oTs.Dispose()
-            Core.Application.DocumentManager.MdiActiveDocument.LockDocument.Dispose()
+            docLock.Dispose()
         End Try
     End Sub
 
@@ -228,7 +228,7 @@ Public Class clsVolumes
     ''' returns with area and Length untouched.
     ''' </summary>
     Public Shared Sub XsecAr(ByVal GL1 As ObjectId, ByVal GL2 As ObjectId, ByVal STX As Double, ByVal ENX As Double, ByVal vsc As Double, ByVal hsc As Double, ByRef area As Double, ByRef Length As Double)
-        Core.Application.DocumentManager.MdiActiveDocument.LockDocument(DocumentLockMode.AutoWrite, Nothing, Nothing, True)
+        Dim docLock As DocumentLock = Core.Application.DocumentManager.MdiActiveDocument.LockDocument(DocumentLockMode.AutoWrite, Nothing, Nothing, True)
         Try
             Dim pline As Polyline
             'Start 지표
@@ -253,7 +253,7 @@ Public Class clsVolumes
         Catch ex As Exception
             MsgBox("면적계산에서 " & ex.Message.ToString)
         Finally
-            Core.Application.DocumentManager.MdiActiveDocument.LockDocument.Dispose()
+            docLock.Dispose()
         End Try
     End Sub
     ''' <summary>
@@ -262,7 +262,7 @@ Public Class clsVolumes
     ''' with 4. Length is the ground line's length over the span.
     ''' </summary>
     Public Shared Sub XsecAr(ByVal GL1 As Polyline, ByVal GL2 As Polyline, ByVal STX As Double, ByVal ENX As Double, ByVal vsc As Double, ByVal hsc As Double, ByRef area As Double, ByRef Length As Double)
-        Core.Application.DocumentManager.MdiActiveDocument.LockDocument(DocumentLockMode.AutoWrite, Nothing, Nothing, True)
+        Dim docLock As DocumentLock = Core.Application.DocumentManager.MdiActiveDocument.LockDocument(DocumentLockMode.AutoWrite, Nothing, Nothing, True)
         Dim ThreeDPointER As New Point3dCollection
         Dim ThreeDPoints1 As New Point3dCollection
         Dim exSurfaceArea() As Double = New Double() {0, 0, 0, 0, 0}
@@ -414,7 +414,7 @@ Public Class clsVolumes
         Catch ex As Exception
             MsgBox("면적계산에서 " & ex.Message.ToString)
         Finally
-            Core.Application.DocumentManager.MdiActiveDocument.LockDocument.Dispose()
+            docLock.Dispose()
 
         End Try
     End Sub
@@ -565,7 +565,7 @@ Public Class clsVolumes
         Dim db As Database = HostApplicationServices.WorkingDatabase
         Dim doc As Document = Core.Application.DocumentManager.MdiActiveDocument
         Dim ed As Editor = doc.Editor
-        Core.Application.DocumentManager.MdiActiveDocument.LockDocument(DocumentLockMode.AutoWrite, Nothing, Nothing, True)
+        Dim docLock As DocumentLock = Core.Application.DocumentManager.MdiActiveDocument.LockDocument(DocumentLockMode.AutoWrite, Nothing, Nothing, True)
         Dim Spts As New SortedList(Of Double, Point3d)
         Dim SPTS2 As New SortedList(Of Double, ObjectId)
         Dim spts3 As New SortedList(Of Double, Integer)
@@ -575,6 +575,7 @@ Public Class clsVolumes
 
         If Not ss1.Status = PromptStatus.OK Then
             CreateEntities.MakeEntities.DrawPoint(cp, "ERROR", 1)
+            docLock.Dispose()
         Else
             Dim TS As Transaction = db.TransactionManager.StartTransaction
             Try
@@ -685,7 +686,7 @@ Public Class clsVolumes
                 MsgBox("물량읽기에서 " & ex.Message)
             Finally
                 TS.Dispose()
-                Core.Application.DocumentManager.MdiActiveDocument.LockDocument.Dispose()
+                docLock.Dispose()
             End Try
         End If
     End Function
