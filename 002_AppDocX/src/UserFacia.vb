@@ -42,35 +42,17 @@ Public Class UserFacia
     End Sub
 
     Private Sub 삽입ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 삽입ToolStripMenuItem.Click
-        ShiftConnect(SPREAD.ActiveRowIndex, True)
+        UserConnect.ShiftRows(cntrlConnect, Panel1, SPREAD.ActiveRowIndex, True)
         SPREAD.Rows(SPREAD.ActiveRowIndex).Add()
     End Sub
 
     Private Sub 삭제ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 삭제ToolStripMenuItem.Click
-        ShiftConnect(SPREAD.ActiveRowIndex, False)
+        UserConnect.ShiftRows(cntrlConnect, Panel1, SPREAD.ActiveRowIndex, False)
         SPREAD.Rows(SPREAD.ActiveRowIndex).Remove()
     End Sub
 
     Private Sub 모두삭제ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 모두삭제ToolStripMenuItem.Click
         SPREAD.ClearRange(0, 0, 500, 8, True)
-    End Sub
-
-    Private Sub ShiftConnect(ByVal row As Integer, ByVal insert As Boolean)
-        If row < 0 OrElse row > UBound(cntrlConnect) Then Exit Sub
-        If insert Then
-            For i As Integer = UBound(cntrlConnect) To row + 1 Step -1
-                cntrlConnect(i) = cntrlConnect(i - 1)
-            Next
-            cntrlConnect(row) = New UserConnect
-        Else
-            For i As Integer = row To UBound(cntrlConnect) - 1
-                cntrlConnect(i) = cntrlConnect(i + 1)
-            Next
-            cntrlConnect(UBound(cntrlConnect)) = New UserConnect
-        End If
-        ' The active row now has another connection input: show that one.
-        Panel1.Controls.Clear()
-        Panel1.Controls.Add(cntrlConnect(row))
     End Sub
 
 End Class
