@@ -33,7 +33,10 @@ Public Class AcadDrawTests
         Dim circles = Added("AddCircle").Cast(Of Circle)().ToList()
         Assert.Equal({20.0, 30.0, 40.0}, circles.Select(Function(c) Math.Round(c.Radius, 6)))
         Assert.All(circles, Sub(c) Assert.Equal(New Point3d(100, 100, 0), c.Center))
-        Assert.Equal(4, Added("AddArc").OfType(Of Arc)().Count())
+        Dim arcs = Added("AddArc").OfType(Of Arc)().ToList()
+        Assert.Equal(4, arcs.Count)
+        ' The arcs close a loop: the first starts at the corner (0,0) where the last ends.
+        Assert.Equal(0, arcs(0).StartPoint.DistanceTo(arcs(3).EndPoint), 6)
         Dim plines = Added("AddPolyline")
         Assert.Equal(5, plines.OfType(Of Polyline)().Count())
         Assert.Single(plines.OfType(Of Polyline3d)())
@@ -59,10 +62,12 @@ Public Class AcadDrawTests
         Assert.Equal(200, regions.Min(Function(r) r.Area), 6)
         Assert.Contains("2", StandIn.Host.Output.ToString().Split(ChrW(10)).Last())
         ' The hatch takes the pattern the command names.
-        MakeEntities.AddEntity(MakeEntities.MakeRectangle(1100, 0, 1110, 10))
+        Dim boundary = MakeEntities.AddEntity(MakeEntities.MakeRectangle(1100, 0, 1110, 10))
         Dim hatch = Added("AddHatch", "W 1090,-5 1120,15").Cast(Of Hatch)().Single()
         Assert.Equal("SOLID", hatch.PatternName)
         Assert.Equal(100, hatch.Area, 6)
+        ' It is associative: its boundary tells it of the boundary's changes.
+        Assert.True(DirectCast(MakeEntities.GetEntityObjectId(boundary, OpenMode.ForRead), Entity).HasPersistentReactor(hatch.ObjectId))
     End Sub
 
     <Fact>

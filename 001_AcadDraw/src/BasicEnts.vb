@@ -22,7 +22,7 @@ Public Class Commands1
     <CommandMethod("AddArc")>
     Public Sub AddArc()
         Dim center As New Point2d(50, 50)
-        CreateEnt.CreateArc(center, 100 * Sqrt(2) / 2, 5 * PI, 7 * PI / 4)
+        CreateEnt.CreateArc(center, 100 * Sqrt(2) / 2, 5 * PI / 4, 7 * PI / 4)
         CreateEnt.CreateArc(New Point2d(100, 0), New Point2d(120, 50), New Point2d(100, 100))
         CreateEnt.CreateArcSCE(New Point2d(100, 100), New Point2d(50, 50), New Point2d(0, 100))
         CreateEnt.CreateArc(New Point2d(0, 100), New Point2d(50, 50), Calculation.GtoR(90))

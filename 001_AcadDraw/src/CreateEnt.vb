@@ -295,12 +295,14 @@ Public Class CreateEnt
 #Region "Create Ellipse"
 
     Public Shared Function CreateEllipse(ByVal pt1 As Point2d, ByVal pt2 As Point2d) As ObjectId
-        ' The major axis always lies along X with half the box width, and ratio is height over
-        ' width. For example, (0,0) and (10,4) give center (5,2,0), major axis (5,0,0) and
-        ' ratio 0.4. Points with equal X make the ratio infinite or NaN.
+        ' The major axis lies along the longer side of the box with half its length, and ratio is
+        ' the shorter side over the longer. For example, (0,0) and (10,4) give center (5,2,0),
+        ' major axis (5,0,0) and ratio 0.4; (0,0) and (4,10) give major axis (0,5,0). A box of zero
+        ' height or width gives ratio 0, and two equal points NaN.
         Dim ptCenter As Point3d = Calculation.MiddlePoint(Calculation.Pt2dTo3d(pt1), Calculation.Pt2dTo3d(pt2))
         Dim axisMajor As New Vector3d(Math.Abs(pt1.X - pt2.X) / 2, 0.0, 0.0)
         Dim ratio As Double = Math.Abs((pt1.Y - pt2.Y) / (pt1.X - pt2.X))
+        If ratio > 1 Then axisMajor = New Vector3d(0.0, Math.Abs(pt1.Y - pt2.Y) / 2, 0.0) : ratio = 1 / ratio
 
         Return CreateEllipse(ptCenter, Vector3d.ZAxis, axisMajor, ratio)
     End Function
@@ -430,7 +432,7 @@ Public Class CreateEnt
                     For Each id As ObjectId In objIds
                         Dim ent As Entity = trans.GetObject(id, OpenMode.ForWrite)
 
-                        ent.HasPersistentReactor(id)
+                        ent.AddPersistentReactor(idHatch)
                     Next
                 Catch ex As Autodesk.AutoCAD.Runtime.Exception
                     Util.Output(ex.Message)

@@ -114,8 +114,15 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             layerName = other.layerName : Color = other.Color : Visible = other.Visible : Linetype = other.Linetype
         End Sub
 
+        ''' <summary>The objects told of this one's changes (an associative hatch over its boundary).</summary>
+        Private ReadOnly reactors As New List(Of ObjectId)
+
+        Public Sub AddPersistentReactor(id As ObjectId)
+            If Not reactors.Contains(id) Then reactors.Add(id)
+        End Sub
+
         Public Function HasPersistentReactor(id As ObjectId) As Boolean
-            Return False
+            Return reactors.Contains(id)
         End Function
 
         Public Sub RecordGraphicsModified(setModified As Boolean)

@@ -247,7 +247,7 @@ Partial Public Class MakeEntities
     ''' <summary>
     ''' Prompts the user for one object per call and hatches it.
     ''' </summary>
-    Public Shared Sub DrawHatch2(sHatchPatternType As String, PatternScale As Single, color As Integer, la As Integer) '실행 시 마다 해치 넣기
+    Public Shared Sub DrawHatch2(sHatchPatternType As String, PatternScale As Single, color As Integer, la As String) '실행 시 마다 해치 넣기
 
         Dim acCurDb As Database = Application.DocumentManager.MdiActiveDocument.Database
         Dim acDoc As Autodesk.AutoCAD.ApplicationServices.Document = Application.DocumentManager.MdiActiveDocument
@@ -277,6 +277,7 @@ Partial Public Class MakeEntities
                 .SetDatabaseDefaults()
 
                 .Layer = la
+                .ColorIndex = color
 
                 .PatternAngle = 0
                 .PatternScale = PatternScale
@@ -542,16 +543,8 @@ Partial Public Class MakeEntities
             endAngle = v2.GetAngleTo(New Vector3d(1, 0, 0))
         End If
 
-        ' After the swap the arc always runs counterclockwise from the smaller angle to the larger
-        ' one. Example: sp at 350° and ep at 10° become 10° to 350°, the arc that does not cross
-        ' 0°.
-        If startAngle > endAngle Then
-
-            Dim t = startAngle
-            startAngle = endAngle
-            endAngle = t
-
-        End If
+        ' The arc runs counterclockwise from sp to ep, across 0° when ep's angle is the smaller:
+        ' sp at 350° and ep at 10° give the 20° arc through 0°.
 
         Dim ids As ObjectId = DrawArc(center, ra, startAngle, endAngle, la, co)
 
