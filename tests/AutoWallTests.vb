@@ -119,6 +119,10 @@ Public Class AutoWallTests
             f.rbNon.Checked = True
             TypeCell(f.spWall, 2, 0, "14+5")
             Assert.Equal({"NO.12+0.00", "STA.13+0.00", "14+5"}, Column(s, 0, 3))
+            ' A station typed with its prefix keeps it once.
+            f.rbSTA.Checked = True
+            TypeCell(f.spWall, 1, 0, "STA.13+5")
+            Assert.Equal("STA.13+5", s.GetText(1, 0))
             TypeCell(f.spWall, 4, 0, "20")
             Assert.Equal("", s.GetText(4, 0))
             Assert.Contains("데모버전은 4구간 이상처리 할 수 없습니다", box.Texts)
@@ -381,6 +385,33 @@ Public Class AutoWallTests
             f.Button2.PerformClick()
             Assert.Equal({Path.Combine(folder, "none.txt").Replace("/", "\") & "파일이 없습니다", "완료"}, box.Texts.Select(Function(t) t.Replace("/", "\")))
             Assert.Empty(Ents())
+            ' So does a layer record that is not a number (the second layer's first record).
+            Module1.iConWall = 1
+            WriteCalc(1, "bad")
+            Dim bad = Path.Combine(folder, "bad.dat")
+            File.WriteAllLines(bad, File.ReadAllLines(bad).Select(Function(l, i) If(i = 335, "x", l)))
+            f.spWallHeight_Sheet1.SetText(0, 6, "bad")
+            box.Texts.Clear()
+            f.Button2.PerformClick()
+            Assert.StartsWith("구조계산 읽기에서 1번", box.Texts(0))
+            Assert.Equal("완료", box.Texts(1))
+            Assert.Empty(Ents())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub W3_BrokenBackWallRisesByTheBackslopeRiseOfTheMSEWFile()
+        Using f = WallMain(), box As New DialogAnswer
+            Module1.OptDir = folder
+            f.spWallHeight_Sheet1.SetText(0, 0, "1")
+            f.spWallHeight_Sheet1.SetText(0, 5, "4.8")
+            f.spWallHeight_Sheet1.SetText(0, 6, "bb")
+            WriteCalc(2, "bb")
+            Dim file = Path.Combine(folder, "bb.txt")
+            IO.File.WriteAllLines(file, {"Backslope,  beta   26.57 [deg]", "Wall type: Broken back   Backslope rise   1.50 [m]"}.Concat(IO.File.ReadAllLines(file)))
+            f.Button2.PerformClick()
+            Assert.Equal({"완료"}, box.Texts)
+            Assert.Contains(Ents("2").OfType(Of Line)(), Function(l) Math.Round(l.EndPoint.Y - l.StartPoint.Y) = 1500)
         End Using
     End Sub
 

@@ -385,6 +385,7 @@ Public Class clsReadFile
             End Using
         Catch ex As Exception
             MsgBox("구조계산 읽기에서 " & nn & "번" & file_name & "에서 " & ex.Message.ToString)
+            ReadSRwall = False
         End Try
     End Function
 
@@ -545,6 +546,7 @@ Public Class clsReadFile
 
                 'Wall Type..broken back
                 If (lin.IndexOf("Broken back") > -1) Then
+                    If lin.IndexOf("Backslope rise") > -1 Then lin = lin.Remove(0, lin.IndexOf("Backslope rise"))
                     lin = lin.Replace("Backslope rise", "")
                     lin = lin.Remove(lin.IndexOf("[") + 1)
                     lin = lin.Replace(" ", "")

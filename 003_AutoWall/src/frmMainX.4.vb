@@ -90,19 +90,19 @@ Partial Public Class frmMainX
             If spWall_Sheet1.ActiveColumnIndex = 0 Then
                 Dim Text As String
                 Text = spWall_Sheet1.GetText(rown, 0).ToString
-                ' AddStrigNo comes from the radio buttons: 1 adds "NO.", 2 adds "STA.", 0 leaves
-                ' the text as typed. A station without "+" gets "+0.00", so "12" becomes
-                ' "STA.12+0.00".
+                ' AddStrigNo comes from the radio buttons: 1 adds "NO.", 2 adds "STA." (unless the
+                ' text starts with it), 0 leaves the text as typed. A station without "+" gets
+                ' "+0.00", so "12" becomes "STA.12+0.00".
                 If AddStrigNo = 1 Then
                     If Text.IndexOf("+") = -1 Then
                         Text = Text & "+0.00"
                     End If
-                    spWall_Sheet1.SetText(rown, 0, "NO." & Text)
+                    spWall_Sheet1.SetText(rown, 0, If(Text.StartsWith("NO."), "", "NO.") & Text)
                 ElseIf AddStrigNo = 2 Then
                     If Text.IndexOf("+") = -1 Then
                         Text = Text & "+0.00"
                     End If
-                    spWall_Sheet1.SetText(rown, 0, "STA." & Text)
+                    spWall_Sheet1.SetText(rown, 0, If(Text.StartsWith("STA."), "", "STA.") & Text)
                 End If
             End If
 
