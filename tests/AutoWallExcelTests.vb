@@ -48,30 +48,47 @@ Public Class AutoWallExcelTests
         Return a
     End Function
 
+    ''' <summary>Answers atwexcel's dialogs: strip reinforcement, and xls as the workbook.</summary>
+    Private Shared Function Answers(xls As String) As DialogAnswer
+        Return New DialogAnswer(Sub(form)
+                                    Dim d = TryCast(form, Dialog1)
+                                    If d Is Nothing Then Return
+                                    d.rbStrip.Checked = True
+                                    d.OK_Button.PerformClick()
+                                End Sub, xls)
+    End Function
+
+    ''' <summary>Draws a 40 m wall of two 20 m strips and lays its grid from the calculation file beside xls.</summary>
+    Private Shared Sub DrawWall(f As frmMainX, xls As String)
+        Module1.oBRW = 0.4 : Module1.oBRH = 0.2 : Module1.oBRL = 0.3 : Module1.oCBRW = 0.4 : Module1.oCBRH = 0.1 : Module1.oCBRL = 0.3
+        Module1.fgCAP = True : Module1.fgDrawBrick = True : Module1.FACIA_TYPE = 0 : Module1.dHorizentalSpace = 0.5
+        For Each r In {"STA.0+0.00,,12,10,9,0", "STA.1+0.00,,13,10,9,20", "STA.2+0.00,,12,10,9,20"}.Select(Function(t, i) (i, t.Split(","c)))
+            For c = 0 To 5
+                f.spWall_Sheet1.SetText(r.i, c, r.Item2(c))
+            Next
+        Next
+        f.spGrid_Sheet1.SetText(0, 0, "STA.0+0.00")
+        f.spGrid_Sheet1.SetText(1, 0, "STA.2+0.00")
+        WallDrawing(1)
+        ' The grid section's calculation (MSEW): two layers of GG-30, which the grid layout pads every 0.6 m up to the section's top.
+        Module1.GridProName(1) = "GG-30" : Module1.iConWall = 2 : Module1.OptDir = Path.GetDirectoryName(xls)
+        f.spWallHeight_Sheet1.SetText(0, 6, Path.GetFileNameWithoutExtension(xls))
+        File.WriteAllLines(Path.ChangeExtension(xls, ".txt"), {"DIRECT SLIDING for each layer", "", "", "", "", "", "", "", "1 0.2 3 0 0 1", "2 0.8 3.5 0 0 1", ""})
+        f.btnGridDraw.PerformClick()
+    End Sub
+
+    ''' <summary>A cell of the workbook: its text or number.</summary>
+    Private Shared Function Cell(wb As HSSFWorkbook, sheet As String, name As String) As Object
+        Dim a As New NPOI.SS.Util.CellReference(name)
+        Dim c = wb.GetSheet(sheet).GetRow(a.Row).GetCell(a.Col)
+        Return If(c.CellType = NPOI.SS.UserModel.CellType.String, CObj(c.StringCellValue), c.NumericCellValue)
+    End Function
+
     <Fact>
     Public Sub X1_AtwexcelWritesTheQuantitiesOfTheDrawnWall()
         Dim xls = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".xls")
-        Using f = AutoWallTests.NewMain(), box As New DialogAnswer(Sub(form)
-                                                                      Dim d = TryCast(form, Dialog1)
-                                                                      If d Is Nothing Then Return
-                                                                      d.rbStrip.Checked = True
-                                                                      d.OK_Button.PerformClick()
-                                                                  End Sub, xls)
-            Module1.oBRW = 0.4 : Module1.oBRH = 0.2 : Module1.oBRL = 0.3 : Module1.oCBRW = 0.4 : Module1.oCBRH = 0.1 : Module1.oCBRL = 0.3
-            Module1.fgCAP = True : Module1.fgDrawBrick = True : Module1.FACIA_TYPE = 0 : Module1.dHorizentalSpace = 0.5
-            For Each r In {"STA.0+0.00,,12,10,9,0", "STA.1+0.00,,13,10,9,20", "STA.2+0.00,,12,10,9,20"}.Select(Function(t, i) (i, t.Split(","c)))
-                For c = 0 To 5
-                    f.spWall_Sheet1.SetText(r.i, c, r.Item2(c))
-                Next
-            Next
-            f.spGrid_Sheet1.SetText(0, 0, "STA.0+0.00")
-            f.spGrid_Sheet1.SetText(1, 0, "STA.2+0.00")
-            WallDrawing(1)
-            ' The grid section's calculation (MSEW): two layers of GG-30, which the grid layout pads every 0.6 m up to the section's top.
-            Module1.GridProName(1) = "GG-30" : Module1.iConWall = 2 : Module1.OptDir = Path.GetDirectoryName(xls)
-            f.spWallHeight_Sheet1.SetText(0, 6, Path.GetFileNameWithoutExtension(xls))
-            File.WriteAllLines(Path.ChangeExtension(xls, ".txt"), {"DIRECT SLIDING for each layer", "", "", "", "", "", "", "", "1 0.2 3 0 0 1", "2 0.8 3.5 0 0 1", ""})
-            f.btnGridDraw.PerformClick()
+        Using f = AutoWallTests.NewMain(), box = Answers(xls)
+            DrawWall(f, xls)
             StandIn.Host.RunCommand("atwexcel")
             Assert.Equal({"완료"}, box.Texts)
             Assert.Equal(2, Module1.iReinforcement)
@@ -79,11 +96,7 @@ Public Class AutoWallExcelTests
         Dim bricks = BrickAreas()
         Using s = File.OpenRead(xls)
             Dim wb As New HSSFWorkbook(s)
-            Dim v = Function(sheet As String, cell As String)
-                        Dim a As New NPOI.SS.Util.CellReference(cell)
-                        Dim c = wb.GetSheet(sheet).GetRow(a.Row).GetCell(a.Col)
-                        Return If(c.CellType = NPOI.SS.UserModel.CellType.String, CObj(c.StringCellValue), c.NumericCellValue)
-                    End Function
+            Dim v = Function(sheet As String, name As String) Cell(wb, sheet, name)
             ' 면적: heights FH - BH at the strip's ends, its length, and the area of the drawn wall in it.
             Assert.Equal({3.0, 4.0, 20.0, Math.Round(bricks(0), 2)}, {v("면적", "C12"), v("면적", "D12"), v("면적", "F12"), v("면적", "G12")})
             Assert.Equal({4.0, 3.0, 20.0, Math.Round(bricks(1), 2)}, {v("면적", "C13"), v("면적", "D13"), v("면적", "F13"), v("면적", "G13")})
@@ -100,6 +113,22 @@ Public Class AutoWallExcelTests
             Assert.Equal({"GG-30", 1360.0}, {v("집계표", "B19"), v("집계표", "D19")})
             ' 토공: embedment GL - BH per strip.
             Assert.Equal({1.0, 1.0}, {v("토공,운반", "F7"), v("토공,운반", "F8")})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub X2_AStripRunningPastTheDrawnWallTakesTheHeightAtItsEnd()
+        Dim xls = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".xls")
+        Using f = AutoWallTests.NewMain(), box = Answers(xls)
+            DrawWall(f, xls)
+            ' The last strip is made 25 m long after the wall was drawn 20 m long.
+            f.spWall_Sheet1.SetText(2, 5, "25")
+            StandIn.Host.RunCommand("atwexcel")
+            Assert.Equal({"완료"}, box.Texts)
+        End Using
+        Using s = File.OpenRead(xls)
+            Dim wb As New HSSFWorkbook(s)
+            Assert.Equal({4.0, 3.0, 25.0}, {Cell(wb, "면적", "C13"), Cell(wb, "면적", "D13"), Cell(wb, "면적", "F13")})
         End Using
     End Sub
 End Class

@@ -172,11 +172,12 @@ Partial Public Class WallArea
                 Dim H As Collection = Me.getWallFH(X1)
                 Dim L As Collection = Me.getWallBH(X1)
                 ' Height at the strip's left edge is the top crossing minus the bottom crossing,
-                ' scaled back by 1000.
+                ' scaled back by 1000. A strip that runs past the outline takes its right height at
+                ' the outline's end.
                 Me.STA(StaNO).LeftTOP = (H.Item(1) - L.Item(1)) / 1000
 
-                H = Me.getWallFH(X2)
-                L = Me.getWallBH(X2)
+                H = Me.getWallFH(Math.Min(X2, pt2.X))
+                L = Me.getWallBH(Math.Min(X2, pt2.X))
                 Me.STA(StaNO).RightTOP = (H.Item(1) - L.Item(1)) / 1000
             Else
                 Me.WallAreas.Add(0)
