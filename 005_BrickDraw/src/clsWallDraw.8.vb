@@ -16,14 +16,15 @@ Partial Public Class clsWallDraw
     ''' <summary>
     ''' Builds one panel outline from the start point: left edge upward, top edge rightward, then
     ''' right edge downward. Closing draws the bottom back to the start. AddY raises the top of
-    ''' types 1 and 3 under LEVEL and of type 4 always. Cut only changes types 1 and 3.
+    ''' types 1 and 3 under LEVEL, type 1's left corner under RIGHT2, and the top of type 4 always.
+    ''' Cut only changes types 1 and 3.
     ''' </summary>
     Private Function PanelLines(ByVal x1 As Double, ByVal y1 As Double, ByVal Cut As emCutSlope, Optional ByVal AddY As Double = 0) As Polyline
         Dim pl As New Polyline
         pl.AddVertexAt(pl.NumberOfVertices, New Point2d(x1, y1), 0, 0, 0)
         Select Case PanelType
             Case 1
-                If Cut = emCutSlope.LEVEL Then
+                If Cut = emCutSlope.LEVEL Or Cut = emCutSlope.RIGHT2 Then
                     y1 = y1 + PanelA + AddY
                 ElseIf Cut = emCutSlope.LEFT2 Then
                     ' For LEFT2 the left edge is half height and the top edge climbs the other

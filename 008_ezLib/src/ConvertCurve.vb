@@ -988,9 +988,8 @@ Public Class ConvertCurve
                     dbs.Add(ply)
                 End If
                 If cvs.Count = 0 Then Exit Do
-                ' The last pass joined nothing, so the remaining curves do not continue this
-                ' chain; the loop stops and they are disposed below.
-                If cvs.Count = cnt Then Exit Do
+                ' The remaining curves do not continue this chain; the next turn starts another
+                ' from them.
 
             End If
 
