@@ -385,17 +385,20 @@ Public Class AutoWallTests
             f.Button2.PerformClick()
             Assert.Equal({Path.Combine(folder, "none.txt").Replace("/", "\") & "파일이 없습니다", "완료"}, box.Texts.Select(Function(t) t.Replace("/", "\")))
             Assert.Empty(Ents())
-            ' So does a layer record that is not a number (the second layer's first record).
-            Module1.iConWall = 1
-            WriteCalc(1, "bad")
-            Dim bad = Path.Combine(folder, "bad.dat")
-            File.WriteAllLines(bad, File.ReadAllLines(bad).Select(Function(l, i) If(i = 335, "x", l)))
+            ' So does a file that can't be read: in the .dat a layer record (the second layer's first), in the
+            ' others the wall height, that is not a number.
             f.spWallHeight_Sheet1.SetText(0, 6, "bad")
-            box.Texts.Clear()
-            f.Button2.PerformClick()
-            Assert.StartsWith("구조계산 읽기에서 1번", box.Texts(0))
-            Assert.Equal("완료", box.Texts(1))
-            Assert.Empty(Ents())
+            For Each format As Integer In {1, 3, 4}
+                Module1.iConWall = format
+                WriteCalc(format, "bad")
+                Dim bad = Path.Combine(folder, "bad" & {".xls", ".dat", ".txt", ".rtf", ".txt"}(format))
+                File.WriteAllLines(bad, File.ReadAllLines(bad).Select(Function(l, i) If(format = 1 AndAlso i = 335, "x", l.Replace("4.80", "x"))))
+                box.Texts.Clear()
+                f.Button2.PerformClick()
+                Assert.Equal(2, box.Texts.Count)
+                Assert.Equal("완료", box.Texts(1))
+                Assert.Empty(Ents())
+            Next
         End Using
     End Sub
 

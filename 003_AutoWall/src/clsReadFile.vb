@@ -120,6 +120,7 @@ Public Class clsReadFile
             End Using
         Catch ex As Exception
             MsgBox("구조계산 읽기에서 " & nn & "번" & mg & "에서 " & ex.Message.ToString)
+            ReadGDT = False
         End Try
     End Function
 
@@ -143,6 +144,7 @@ Public Class clsReadFile
             ReadReco = True
         Catch ex As Exception
             MsgBox("구조계산 읽기에서 " & nn & "번" & file_name & "에서 " & ex.Message.ToString)
+            ReadReco = False
         End Try
     End Function
     ''' <summary>sr-wall style(dat파일 읽기)
@@ -802,6 +804,7 @@ Public Class clsReadFile
             End Using
         Catch ex As Exception
             MsgBox("띠형 그리드 읽기에서 " & ex.Message.ToString)
+            ReadStrip = False
         End Try
     End Function
     Public Shared Function ReadRTF(nn As Integer, mg As String) As Boolean
@@ -931,6 +934,7 @@ Public Class clsReadFile
             End If
         Catch ex As Exception
             MsgBox("rtf읽기 " & ex.Message.ToString)
+            ReadRTF = False
         End Try
     End Function
     ''' <summary>
