@@ -278,8 +278,8 @@ Public Class AutoWallTests
     ''' <summary>Reinforcement of the calculation files: elevation above the base and length (m), type; the wall is 4.8 m.</summary>
     Private Shared ReadOnly Layers As (El As Double, L As Double, T As Integer)() = {(0.4, 3.5, 1), (1.2, 3.5, 1), (2, 3.5, 1), (2.8, 3.5, 1), (3.6, 4, 2), (4.4, 4, 2)}
 
-    ''' <summary>Writes the calculation file of one section in the format of iConWall (0 xls, 1 dat, 2 MSEW txt, 3 rtf, 4 strip txt).</summary>
-    Private Sub WriteCalc(format As Integer, name As String)
+    ''' <summary>Writes the calculation file of one section in the format of iConWall (0 xls, 1 dat, 2 MSEW txt, 3 rtf, 4 strip txt) and returns its path.</summary>
+    Private Function WriteCalc(format As Integer, name As String) As String
         Dim file = Path.Combine(folder, name & {".xls", ".dat", ".txt", ".rtf", ".txt"}(format))
         Select Case format
             Case 0
@@ -313,7 +313,8 @@ Public Class AutoWallTests
                 IO.File.WriteAllLines(file, {"total Design wall height H 4.80 m", "Minimum wall embedment depth Hemb 0.60 m", "Reinforcement Position", "", "", "", ""}.
                     Concat(Layers.Select(Function(a, i) $"{i + 1} {a.El} 0 {a.L} 0 0 0.5 GS{30 + 20 * a.T}kN")).Concat({""}))
         End Select
-    End Sub
+        Return file
+    End Function
 
     <Fact>
     Public Sub W1_DevelopmentDrawing()
@@ -390,8 +391,7 @@ Public Class AutoWallTests
             f.spWallHeight_Sheet1.SetText(0, 6, "bad")
             For Each format As Integer In {1, 3, 4}
                 Module1.iConWall = format
-                WriteCalc(format, "bad")
-                Dim bad = Path.Combine(folder, "bad" & {".xls", ".dat", ".txt", ".rtf", ".txt"}(format))
+                Dim bad = WriteCalc(format, "bad")
                 File.WriteAllLines(bad, File.ReadAllLines(bad).Select(Function(l, i) If(format = 1 AndAlso i = 335, "x", l.Replace("4.80", "x"))))
                 box.Texts.Clear()
                 f.Button2.PerformClick()
@@ -409,8 +409,7 @@ Public Class AutoWallTests
             f.spWallHeight_Sheet1.SetText(0, 0, "1")
             f.spWallHeight_Sheet1.SetText(0, 5, "4.8")
             f.spWallHeight_Sheet1.SetText(0, 6, "bb")
-            WriteCalc(2, "bb")
-            Dim file = Path.Combine(folder, "bb.txt")
+            Dim file = WriteCalc(2, "bb")
             IO.File.WriteAllLines(file, {"Backslope,  beta   26.57 [deg]", "Wall type: Broken back   Backslope rise   1.50 [m]"}.Concat(IO.File.ReadAllLines(file)))
             f.Button2.PerformClick()
             Assert.Equal({"완료"}, box.Texts)
